@@ -1,0 +1,516 @@
+Imports System.IO
+
+Partial Public Module Runing
+
+    Partial Public NotInheritable Class AcquisitionTask
+
+#Region "保存采集任务"
+        Private Sub SaveToXml()
+            Dim mXmlDom As New Xml.XmlDocument()
+            Dim mXmlnode As Xml.XmlNode
+            Dim mXmlelem As Xml.XmlElement
+            Dim xmlDec As Xml.XmlDeclaration
+            Dim rootNode As Xml.XmlNode
+            xmlDec = mXmlDom.CreateXmlDeclaration("1.0", String.Empty, String.Empty)
+            xmlDec.Encoding = "UTF-8"
+
+            rootNode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "AcquisitionTask", String.Empty) '创建一个根节点（一级）
+
+            mXmlelem = mXmlDom.CreateElement("Mission") '创建二级节点
+            mXmlelem.InnerText = GetWebsite()
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("CreatTime")
+            mXmlelem.InnerText = GetCaseName()
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("API")
+            mXmlelem.InnerText = GetUrl()
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("淘宝Session")
+            mXmlelem.InnerText = GetKeyword()
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("淘宝Pid")
+            mXmlelem.InnerText = GetPicLocation()
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("Cookie")
+            mXmlelem.InnerText = GetDataLocation()
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("CleanRepeat")
+            ' VB converts True to -1 and False to 0, so a Boolean flag is stored as "-1" or "0",
+            ' not "1" or "0". The same applies to the other CStr(CInt(...)) flags below.
+            mXmlelem.InnerText = CStr(CInt(GetOnlyShopping()))
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("CleanMore")
+            mXmlelem.InnerText = CStr(CInt(GetOnlyInfomation()))
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("多余价格为整数")
+            mXmlelem.InnerText = CStr(CInt(GetExecute()))
+            rootNode.AppendChild(mXmlelem)
+            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "Resolution", String.Empty)
+            mXmlelem = mXmlDom.CreateElement("Width")
+            ' Negative coordinates are clamped to 0, e.g. X = -5 is written as "0". IIf evaluates
+            ' both branches, so GetPage() runs more than once per value.
+            mXmlelem.InnerText = IIf(GetPage().X > 0, GetPage().X, 0)
+            mXmlnode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("Height")
+            mXmlelem.InnerText = IIf(GetPage().Y > 0, GetPage().Y, 0)
+            mXmlnode.AppendChild(mXmlelem)
+            rootNode.AppendChild(mXmlnode)
+            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "Position", String.Empty)
+            mXmlelem = mXmlDom.CreateElement("Width")
+            mXmlelem.InnerText = IIf(GetPriceRange().X > 0, GetPriceRange().X, 0)
+            mXmlnode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("Height")
+            mXmlelem.InnerText = IIf(GetPriceRange().Y > 0, GetPriceRange().Y, 0)
+            mXmlnode.AppendChild(mXmlelem)
+            rootNode.AppendChild(mXmlnode)
+            If Not ApiAcquisition Is Nothing Then
+                Dim mXmlNode1 As Xml.XmlNode
+                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "ApiAcquisition", String.Empty)
+                For Each pair As KeyValuePair(Of String, String) In ApiAcquisition
+                    ' XmlDocument.CreateElement throws XmlException when a key is not a valid XML
+                    ' name, e.g. a key with a space or one starting with a digit. Because
+                    ' SaveToXml has no Try, that exception reaches the caller.
+                    mXmlelem = mXmlDom.CreateElement(pair.Key)
+                    mXmlelem.InnerText = pair.Value
+                    mXmlNode1.AppendChild(mXmlelem)
+                Next
+                rootNode.AppendChild(mXmlNode1)
+            End If
+            If Not PidAcquisition Is Nothing Then
+                Dim mXmlNode1 As Xml.XmlNode
+                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "PidAcquisition", String.Empty)
+                For Each pair As KeyValuePair(Of String, String) In PidAcquisition
+                    ' The "mmp_" part of each key becomes "mKey" in the element name. A reader has
+                    ' to map it back to get the original dictionary key.
+                    mXmlelem = mXmlDom.CreateElement(pair.Key.Replace("mmp_", "mKey"))
+                    mXmlelem.InnerText = pair.Value
+                    mXmlNode1.AppendChild(mXmlelem)
+                Next
+                rootNode.AppendChild(mXmlNode1)
+            End If
+            If Not ApiShopAcquisition Is Nothing Then
+                Dim mXmlNode1 As Xml.XmlNode
+                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "ApiShopAcquisition", String.Empty)
+                For Each pair As KeyValuePair(Of String, String) In ApiShopAcquisition
+                    mXmlelem = mXmlDom.CreateElement(pair.Key)
+                    mXmlelem.InnerText = pair.Value
+                    mXmlNode1.AppendChild(mXmlelem)
+                Next
+                rootNode.AppendChild(mXmlNode1)
+            End If
+            If Not URLAcquisition Is Nothing Then
+                Dim mXmlNode1 As Xml.XmlNode
+                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "URLAcquisition", String.Empty)
+                For Index As Integer = 0 To URLAcquisition.Count - 1
+                    ' Every URL goes into its own "API" element under URLAcquisition, in list
+                    ' order. This is separate from the top-level "API" element.
+                    mXmlelem = mXmlDom.CreateElement("API")
+                    mXmlelem.InnerText = URLAcquisition.Item(Index)
+                    mXmlNode1.AppendChild(mXmlelem)
+                Next
+                rootNode.AppendChild(mXmlNode1)
+            End If
+            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "ActivationTime", String.Empty)
+            For i As Integer = 0 To GetAcqTime().Count - 1
+                mXmlelem = mXmlDom.CreateElement("Time")
+                ' Only the time of day is kept and the date part is dropped. For example, an entry
+                ' at 2:30 PM is written as "14:30:00".
+                mXmlelem.InnerText = GetAcqTime()(i).TimeOfDay.ToString
+                mXmlnode.AppendChild(mXmlelem)
+            Next
+            rootNode.AppendChild(mXmlnode)
+            mXmlelem = mXmlDom.CreateElement("IsScript")
+            mXmlelem.InnerText = CStr(CInt(GetEveryDay()))
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("ThumadVolume")
+            mXmlelem.InnerText = CStr(GetRatePage())
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("PicAcquisition")
+            mXmlelem.InnerText = CStr(CInt(GetRateRnd()))
+            rootNode.AppendChild(mXmlelem)
+            mXmlelem = mXmlDom.CreateElement("IntervalTime")
+            mXmlelem.InnerText = CStr(CInt(GetAcqShop()))
+            rootNode.AppendChild(mXmlelem)
+            ' The rules node must be created from mXmlDom. AppendChild throws if the node belongs
+            ' to a different XmlDocument.
+            mXmlnode = GetUploadRules().BuildConfigNode(mXmlDom)
+            rootNode.AppendChild(mXmlnode)
+            mXmlDom.AppendChild(rootNode)
+            ' Nothing is written to disk here. The finished document is handed over through
+            ' SetXmlDoc.
+            SetXmlDoc(mXmlDom)
+        End Sub
+        ''' <summary>
+        ''' Writes the result IDs first and then the shop IDs, one per line, to StartupPath\&lt;task
+        ''' file name&gt;.txt. For example, task file "abc.xml" gives "abc.txt". An existing file is
+        ''' overwritten.
+        ''' </summary>
+        Public Sub SaveTextFile()
+            Dim s As String = String.Empty
+            If GetCompleteResultId().Count > 0 Then s = Join(GetCompleteResultId().ToArray, vbCrLf)
+            ' The CRLF separator is added only when result IDs came before, so the text never
+            ' starts with an empty line.
+            If GetCompleteShopId().Count > 0 Then s &= IIf(s.Length > 0, vbCrLf, String.Empty) & Join(GetCompleteShopId().ToArray, vbCrLf)
+            ' When both lists are empty, no file is written and any earlier .txt file stays as it
+            ' was.
+            If s.Length > 0 Then File.WriteAllText(Application.StartupPath & IO.Path.DirectorySeparatorChar & Path.GetFileNameWithoutExtension(GetTaskFileName()) & ".txt", s)
+        End Sub
+#End Region
+
+        ''' <summary>
+        ''' The five ReportStep methods pass identical arguments to ReportTask and differ only in
+        ''' name. DebuggerStepThrough makes the debugger step over them.
+        ''' </summary>
+        <DebuggerStepThrough()> _
+        Private Shared Sub ReportStepOne(ByVal message As String)
+            ReportTask(message, -1, -16777216)
+        End Sub
+        <DebuggerStepThrough()> _
+        Private Shared Sub ReportStepTwo(ByVal message As String)
+            ReportTask(message, -1, -16777216)
+        End Sub
+        <DebuggerStepThrough()> _
+        Private Shared Sub ReportStepThree(ByVal message As String)
+            ReportTask(message, -1, -16777216)
+        End Sub
+        <DebuggerStepThrough()> _
+        Private Shared Sub ReportStepFour(ByVal message As String)
+            ReportTask(message, -1, -16777216)
+        End Sub
+        <DebuggerStepThrough()> _
+        Private Shared Sub ReportStepFive(ByVal message As String)
+            ReportTask(message, -1, -16777216)
+        End Sub
+
+        Public Delegate Sub MissionOverHandler(ByVal task As AcquisitionTask)
+        Public Delegate Sub MissionStartHandler(ByVal task As AcquisitionTask)
+    End Class
+    Partial Public Class ApplicationData
+        Private _dataBaseCases As Dictionary(Of String, DataBaseConfig)
+        Private _domainNameList As List(Of String)
+        Private _waterMarkCaseMap As Dictionary(Of String, WaterMarkConfig)
+        Private _picZoomCaseMap As Dictionary(Of String, ThumbnailCase)
+        Private _thumbnailCaseMap As Dictionary(Of String, ThumbnailCase)
+        Private _bodyCodeMap As Dictionary(Of String, BodyCodeEntry)
+        Private _keyLinkLibMap As Dictionary(Of String, Dictionary(Of String, String))
+        Private _tagLibMap As Dictionary(Of String, List(Of String))
+        Private _synonymsLibMap As Dictionary(Of String, SynonymConfig)
+        Private _segmenter As WordSegmenter
+        Private _randomNameSource As ListPairSettings
+
+        ''' <summary>
+        ''' KeyLinkLib, TagLib and SynonymsLib are not created here. The two Load methods create
+        ''' their maps on first use, and SynonymsLib stays Nothing until it is assigned.
+        ''' </summary>
+        Public Sub New()
+            DataBases = New Dictionary(Of String, DataBaseConfig)
+            WaterMarkCases = New Dictionary(Of String, WaterMarkConfig)
+            PicZoomCases = New Dictionary(Of String, ThumbnailCase)
+            ThumbnailCases = New Dictionary(Of String, ThumbnailCase)
+            BodyCodes = New Dictionary(Of String, BodyCodeEntry)
+            DomainNames = New List(Of String)
+        End Sub
+
+        Public Property DataBases() As Dictionary(Of String, DataBaseConfig)
+            Get
+                Return Me._dataBaseCases
+            End Get
+            Set(ByVal value As Dictionary(Of String, DataBaseConfig))
+                Me._dataBaseCases = value
+            End Set
+        End Property
+        Public Property DomainNames() As List(Of String)
+            Get
+                Return Me._domainNameList
+            End Get
+            Set(ByVal value As List(Of String))
+                Me._domainNameList = value
+            End Set
+        End Property
+        Public Property WaterMarkCases() As Dictionary(Of String, WaterMarkConfig)
+            Get
+                Return Me._waterMarkCaseMap
+            End Get
+            Set(ByVal value As Dictionary(Of String, WaterMarkConfig))
+                Me._waterMarkCaseMap = value
+            End Set
+        End Property
+        Public Property PicZoomCases() As Dictionary(Of String, ThumbnailCase)
+            Get
+                Return Me._picZoomCaseMap
+            End Get
+            Set(ByVal value As Dictionary(Of String, ThumbnailCase))
+                Me._picZoomCaseMap = value
+            End Set
+        End Property
+        Public Property ThumbnailCases() As Dictionary(Of String, ThumbnailCase)
+            Get
+                Return Me._thumbnailCaseMap
+            End Get
+            Set(ByVal value As Dictionary(Of String, ThumbnailCase))
+                Me._thumbnailCaseMap = value
+            End Set
+        End Property
+        Public Property BodyCodes() As Dictionary(Of String, BodyCodeEntry)
+            Get
+                Return Me._bodyCodeMap
+            End Get
+            Set(ByVal value As Dictionary(Of String, BodyCodeEntry))
+                Me._bodyCodeMap = value
+            End Set
+        End Property
+        Public Property KeyLinkLib() As Dictionary(Of String, Dictionary(Of String, String))
+            Get
+                Return Me._keyLinkLibMap
+            End Get
+            Set(ByVal value As Dictionary(Of String, Dictionary(Of String, String)))
+                Me._keyLinkLibMap = value
+            End Set
+        End Property
+        Public Property TagLib() As Dictionary(Of String, List(Of String))
+            Get
+                Return Me._tagLibMap
+            End Get
+            Set(ByVal value As Dictionary(Of String, List(Of String)))
+                Me._tagLibMap = value
+            End Set
+        End Property
+        Public Property SynonymsLib() As Dictionary(Of String, SynonymConfig)
+            Get
+                Return Me._synonymsLibMap
+            End Get
+            Set(ByVal value As Dictionary(Of String, SynonymConfig))
+                Me._synonymsLibMap = value
+            End Set
+        End Property
+        Public ReadOnly Property RndName() As String
+            Get
+                ' The name source is created on first read and then reused by later reads.
+                If Me._randomNameSource Is Nothing Then Me._randomNameSource = New ListPairSettings
+                Return Me._randomNameSource.RndRiverName
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Reads StartupPath\Conf\&lt;filename&gt;.txt and stores its key|link pairs under
+        ''' filename. Returns False when that file does not exist and leaves KeyLinkLib unchanged.
+        ''' </summary>
+        Public Function LoadKeyLinkLib(ByVal filename As String) As Boolean
+            Dim base As String = Application.StartupPath
+            ' This appends a separator so the path does not become "...binConf\" when StartupPath
+            ' lacks a trailing separator.
+            If base.Substring(base.Length - 1, 1) <> Path.DirectorySeparatorChar Then base &= "\"
+            If File.Exists(base & "Conf\" & filename & ".txt") Then
+                If Me.KeyLinkLib Is Nothing Then Me.KeyLinkLib = New Dictionary(Of String, Dictionary(Of String, String))
+                ' Splitting on CR alone leaves the LF of a CRLF file at the start of the next
+                ' line. The Trim calls below remove it from both key and link.
+                Dim redict() As String = File.ReadAllText(base & "Conf\" & filename & ".txt").Split(vbCr)
+                Dim linklib As New Dictionary(Of String, String)
+                For Each line As String In redict
+                    Dim xs() As String = line.Split("|")
+                    ' Lines without "|" are skipped, and fields after the second are ignored. When
+                    ' a key appears more than once, the first link is kept. For example,
+                    ' "shoes|a|b" gives key "shoes" and link "a".
+                    If xs.Length > 1 AndAlso Not linklib.ContainsKey(xs(0).Trim) Then linklib.Add(xs(0).Trim, xs(1).Trim)
+                Next
+                ' Dictionary.Add throws ArgumentException if the same filename is loaded a second
+                ' time, so each name can be loaded only once per ApplicationData.
+                Me.KeyLinkLib.Add(filename, linklib)
+                Return True
+            Else
+                Return False
+            End If
+        End Function
+        ''' <summary>
+        ''' The local TagLib list hides the property of the same name, so the property is reached
+        ''' only through Me.TagLib.
+        ''' </summary>
+        Public Function LoadTagLib(ByVal filename As String) As Boolean
+            Dim base As String = Application.StartupPath
+            If base.Substring(base.Length - 1, 1) <> Path.DirectorySeparatorChar Then base &= "\"
+            If File.Exists(base & "Conf\" & filename & ".txt") Then
+                If Me.TagLib Is Nothing Then Me.TagLib = New Dictionary(Of String, List(Of String))
+                Dim TagLib As New List(Of String)
+                ' Entries are neither trimmed nor filtered. For example, "a, b," gives "a", " b"
+                ' and "".
+                Dim redict() As String = File.ReadAllText(base & "Conf\" & filename & ".txt").Split(",")
+                TagLib.AddRange(redict)
+                ' As in LoadKeyLinkLib, loading the same filename twice throws ArgumentException.
+                Me.TagLib.Add(filename, TagLib)
+                Return True
+            Else
+                Return False
+            End If
+        End Function
+        ''' <summary>
+        ''' Any exception while building or writing, including a Nothing map replacing one of the
+        ''' constructor's dictionaries, is caught and reported only as False.
+        ''' </summary>
+        Public Function Save() As Boolean
+            Try
+                Dim oXmlDom As New System.Xml.XmlDocument()
+                Dim xmlDec As System.Xml.XmlDeclaration
+                xmlDec = oXmlDom.CreateXmlDeclaration("1.0", String.Empty, String.Empty)
+                xmlDec.Encoding = "UTF-8"
+
+                Dim rootNode As System.Xml.XmlNode
+                rootNode = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "Runing", String.Empty)
+
+                Dim mXmlelem As Xml.XmlElement
+
+                Dim mXmlNode1, mXmlNode2, mXmlNode3, mXmlNode4, mXmlNode5 As Xml.XmlNode
+                mXmlNode1 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "SourceDatabases", String.Empty)
+                mXmlNode2 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "WaterMarkers", String.Empty)
+                mXmlNode3 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "PicZoomers", String.Empty)
+                mXmlNode4 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "Thumbnailers", String.Empty)
+                mXmlNode5 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "BodyCodes", String.Empty)
+
+                ' Only each value's content is written, never the dictionary key.
+                For Each dataBase As KeyValuePair(Of String, DataBaseConfig) In Me.DataBases
+                    Dim mXmlnode As Xml.XmlNode
+                    mXmlnode = oXmlDom.CreateElement("Cites")
+                    mXmlelem = oXmlDom.CreateElement("DataBase")
+                    mXmlelem.InnerText = dataBase.Value.GetSetups
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("DatabaseType")
+                    ' CByte throws OverflowException if SourceType falls outside 0 to 255, and the
+                    ' whole save then returns False.
+                    mXmlelem.InnerText = CByte(dataBase.Value.SourceType)
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("排序")
+                    mXmlelem.InnerText = dataBase.Value.排序能力
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("数据处理能力")
+                    mXmlelem.InnerText = dataBase.Value.分页数据处理
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("对应关系")
+                    mXmlelem.InnerText = dataBase.Value.返回字段定义
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("计算算符")
+                    mXmlelem.InnerText = dataBase.Value.计算字段函数
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("运算符")
+                    mXmlelem.InnerText = dataBase.Value.Value转换
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("数据库初始值")
+                    mXmlelem.InnerText = dataBase.Value.数据库初始值
+                    mXmlnode.AppendChild(mXmlelem)
+                    ' The four optional 赋值到… entries and 数据库结束值 are left out when they are
+                    ' Nothing. A reader has to treat a missing element as Nothing, not as an empty
+                    ' string.
+                    If Not dataBase.Value.数据库结束值 Is Nothing Then
+                        mXmlelem = oXmlDom.CreateElement("数据库结束值")
+                        mXmlelem.InnerText = dataBase.Value.数据库结束值
+                        mXmlnode.AppendChild(mXmlelem)
+                    End If
+                    If Not dataBase.Value.赋值到二级数据库 Is Nothing Then
+                        mXmlelem = oXmlDom.CreateElement("赋值到二级数据库")
+                        mXmlelem.InnerText = dataBase.Value.赋值到二级数据库
+                        mXmlnode.AppendChild(mXmlelem)
+                    End If
+                    If Not dataBase.Value.赋值到三级数据库 Is Nothing Then
+                        mXmlelem = oXmlDom.CreateElement("赋值到三级数据库")
+                        mXmlelem.InnerText = dataBase.Value.赋值到三级数据库
+                        mXmlnode.AppendChild(mXmlelem)
+                    End If
+                    If Not dataBase.Value.赋值到四级数据库 Is Nothing Then
+                        mXmlelem = oXmlDom.CreateElement("赋值到四级数据库")
+                        mXmlelem.InnerText = dataBase.Value.赋值到四级数据库
+                        mXmlnode.AppendChild(mXmlelem)
+                    End If
+                    If Not dataBase.Value.赋值到五级数据库 Is Nothing Then
+                        mXmlelem = oXmlDom.CreateElement("赋值到五级数据库")
+                        mXmlelem.InnerText = dataBase.Value.赋值到五级数据库
+                        mXmlnode.AppendChild(mXmlelem)
+                    End If
+                    mXmlNode1.AppendChild(mXmlnode)
+                Next
+                For Each piczoomer As KeyValuePair(Of String, WaterMarkConfig) In Me.WaterMarkCases
+                    Dim mXmlnode As Xml.XmlNode
+                    mXmlnode = oXmlDom.CreateElement("Cites")
+                    mXmlelem = oXmlDom.CreateElement("DataBase")
+                    mXmlelem.InnerText = piczoomer.Value.GetSetups
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("DatabaseType")
+                    mXmlelem.InnerText = CByte(piczoomer.Value.SourceType)
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("WaterMarker")
+                    mXmlelem.InnerText = piczoomer.Value.WaterMarker
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("DlgWaterMarkZoome")
+                    mXmlelem.InnerText = CByte(piczoomer.Value.DlgWaterMarkZoome)
+                    mXmlnode.AppendChild(mXmlelem)
+                    Dim mXmlNode1_ As Xml.XmlNode
+                    mXmlNode1_ = oXmlDom.CreateElement("WaterMarkPosition")
+                    mXmlelem = oXmlDom.CreateElement("X")
+                    mXmlelem.InnerText = piczoomer.Value.WaterMarkPosition.X
+                    mXmlNode1_.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("Y")
+                    mXmlelem.InnerText = piczoomer.Value.WaterMarkPosition.Y
+                    mXmlNode1_.AppendChild(mXmlelem)
+                    mXmlnode.AppendChild(mXmlNode1_)
+                    mXmlNode2.AppendChild(mXmlnode)
+                Next
+                ' PicZoomCases and ThumbnailCases use the same "Cites"/"PicZoomerPosition" layout.
+                ' Only their parent element, PicZoomers or Thumbnailers, tells them apart.
+                For Each piczoomer As KeyValuePair(Of String, ThumbnailCase) In Me.PicZoomCases
+                    Dim mXmlnode As Xml.XmlNode
+                    mXmlnode = oXmlDom.CreateElement("Cites")
+                    mXmlelem = oXmlDom.CreateElement("DataBase")
+                    mXmlelem.InnerText = piczoomer.Value.GetSetups
+                    mXmlnode.AppendChild(mXmlelem)
+                    Dim mXmlNode1_ As Xml.XmlNode
+                    mXmlNode1_ = oXmlDom.CreateElement("PicZoomerPosition")
+                    mXmlelem = oXmlDom.CreateElement("X")
+                    mXmlelem.InnerText = piczoomer.Value.PicZoomerPosition.X
+                    mXmlNode1_.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("Y")
+                    mXmlelem.InnerText = piczoomer.Value.PicZoomerPosition.Y
+                    mXmlNode1_.AppendChild(mXmlelem)
+                    mXmlnode.AppendChild(mXmlNode1_)
+                    mXmlNode3.AppendChild(mXmlnode)
+                Next
+                For Each piczoomer As KeyValuePair(Of String, ThumbnailCase) In Me.ThumbnailCases
+                    Dim mXmlnode As Xml.XmlNode
+                    mXmlnode = oXmlDom.CreateElement("Cites")
+                    mXmlelem = oXmlDom.CreateElement("DataBase")
+                    mXmlelem.InnerText = piczoomer.Value.GetSetups
+                    mXmlnode.AppendChild(mXmlelem)
+                    Dim mXmlNode1_ As Xml.XmlNode
+                    mXmlNode1_ = oXmlDom.CreateElement("PicZoomerPosition")
+                    mXmlelem = oXmlDom.CreateElement("X")
+                    mXmlelem.InnerText = piczoomer.Value.PicZoomerPosition.X
+                    mXmlNode1_.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("Y")
+                    mXmlelem.InnerText = piczoomer.Value.PicZoomerPosition.Y
+                    mXmlNode1_.AppendChild(mXmlelem)
+                    mXmlnode.AppendChild(mXmlNode1_)
+                    mXmlNode4.AppendChild(mXmlnode)
+                Next
+                For Each bodycode As KeyValuePair(Of String, BodyCodeEntry) In Me.BodyCodes
+                    Dim mXmlnode As Xml.XmlNode
+                    mXmlnode = oXmlDom.CreateElement("Codes")
+                    mXmlelem = oXmlDom.CreateElement("DataBase")
+                    mXmlelem.InnerText = bodycode.Value.GetSetups
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlelem = oXmlDom.CreateElement("Body")
+                    mXmlelem.InnerText = bodycode.Value.Body
+                    mXmlnode.AppendChild(mXmlelem)
+                    mXmlNode5.AppendChild(mXmlnode)
+                Next
+                ' The five group elements are attached even when their maps are empty, so the file
+                ' always holds all five sections, in this order.
+                rootNode.AppendChild(mXmlNode1)
+                rootNode.AppendChild(mXmlNode2)
+                rootNode.AppendChild(mXmlNode3)
+                rootNode.AppendChild(mXmlNode4)
+                rootNode.AppendChild(mXmlNode5)
+                oXmlDom.AppendChild(rootNode)
+                公共.写文件(oXmlDom.OuterXml, "环境设置", 公共.Data)
+            Catch ex As Exception
+                Return False
+            End Try
+            Return True
+        End Function
+    End Class
+End Module

@@ -1,0 +1,14 @@
+Option Strict On
+Option Explicit On
+
+<Global.Microsoft.VisualBasic.HideModuleNameAttribute(), _
+ Global.System.Diagnostics.DebuggerNonUserCodeAttribute()> _
+Friend Module SettingsAccessor
+
+    ''' <summary>
+    ''' Returns the shared default instance; all callers see the same settings.
+    ''' </summary>
+    Friend Function GetSettings() As My.MySettings
+        Return My.MySettings.Default
+    End Function
+End Module

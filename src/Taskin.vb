@@ -1,0 +1,83 @@
+Imports System.IO
+
+Partial Public Class 采集
+    Inherits UserControl
+
+#Region "已更改事件"
+    Private Sub HandleDragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
+        If e.Data.GetDataPresent(DataFormats.Text) Then
+            Dim value As String = e.Data.GetData(DataFormats.Text).ToString
+            ' Passing vbCrLf here splits on the carriage return only, so each line keeps its
+            ' line feed and Trim below removes it.
+            Dim lines = value.Split(vbCrLf)
+            For Each line As String In lines
+                If line.Trim.Length = 0 Then Continue For
+                Dim RS As String = line.Trim
+                If RS.Length >= 7 = False OrElse RS.Substring(0, 7) <> "http://" Then RS = "http://" & RS
+                ' An unparsable line throws here and is skipped, so the rest of the drop is
+                ' still read.
+                Try
+                    Dim parsedUri As New Uri(RS)
+                    If parsedUri.HostNameType = UriHostNameType.Unknown Then Continue For
+                    ' Exact string match, so each address is added once.
+                    If Runing.商城链接.Items.Contains(RS) = False Then
+                        Runing.商城链接.Items.Add(RS)
+                    End If
+                    Me.结束页码NumericUpDown.Value = Runing.商城链接.Items.Count
+                    ' The link setting is marked only when UserEdit is False, and EditValue
+                    ' stays sorted without duplicates.
+                    If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("商城链接") = False Then
+                        Runing.EditValue.Add("商城链接")
+                        Runing.EditValue.Sort()
+                    End If
+                Catch ex As Exception
+
+                End Try
+            Next
+        ElseIf e.Data.GetDataPresent(DataFormats.FileDrop) Then
+            Dim files() As String = e.Data.GetData(DataFormats.FileDrop)
+            Dim added As Boolean
+            For Each file As String In files
+                If Path.GetExtension(file).ToLower <> ".txt" Then Continue For
+                Dim lines = getText(file).Split(vbCrLf)
+                For Each line As String In lines
+                    If line.Trim.Length = 0 Then Continue For
+                    Dim RS As String = line.Trim
+                    If RS.Length >= 7 = False OrElse RS.Substring(0, 7) <> "http://" Then RS = "http://" & RS
+                    Try
+                        Dim parsedUri As New Uri(RS)
+                        If parsedUri.HostNameType = UriHostNameType.Unknown Then Continue For
+                        If Runing.商城链接.Items.Contains(RS) = False Then
+                            Runing.商城链接.Items.Add(RS)
+                            added = True
+                        End If
+                    Catch ex As Exception
+
+                    End Try
+                Next
+            Next
+            If added Then
+                Me.结束页码NumericUpDown.Value = Runing.商城链接.Items.Count
+                If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("商城链接") = False Then
+                    Runing.EditValue.Add("商城链接")
+                    Runing.EditValue.Sort()
+                End If
+            End If
+        End If
+    End Sub
+
+    Private Sub HandleDragEnter(ByVal sender As Object, ByVal e As DragEventArgs)
+        If e.Data.GetDataPresent(DataFormats.Text) Then
+            e.Effect = DragDropEffects.Copy
+        ElseIf e.Data.GetDataPresent(DataFormats.FileDrop) Then
+            Dim files() As String = e.Data.GetData(DataFormats.FileDrop)
+            ' Only the first file's extension decides whether the drop is accepted; otherwise
+            ' the effect stays None.
+            If Path.GetExtension(files(0)).ToLower = ".txt" Then
+                e.Effect = DragDropEffects.Copy
+            End If
+        End If
+    End Sub
+
+#End Region
+End Class

@@ -1,0 +1,534 @@
+Partial Public Class 采集
+    Inherits System.Windows.Forms.UserControl
+
+    Private Sub ShowEndPageTip(ByVal sender As Object, ByVal e As System.EventArgs) Handles 结束页码NumericUpDown.ValueChanged
+        If CInt(公共.ShowTip) = 0 AndAlso CInt(结束页码NumericUpDown.Validate()) > 1 Then
+
+            GetToolTip1().ToolTipTitle = "提示"
+            GetToolTip1().Show("你的采集运行出错。", 结束页码NumericUpDown, 5000)
+
+        End If
+
+        ' Nothing is recorded while Runing.UserEdit is True. Each key is added once, and the list
+        ' is kept sorted for ShowEditValues.
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("結尾頁") Then
+            '记录用户编辑信息
+            Runing.EditValue.Add("結尾頁")
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnOptionCheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858332)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858332))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnSourceChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793878152)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793878152))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnTabChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858219)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858219))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub UpdateNormalModeState(ByVal sender As Object)
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858268)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858268))
+            Runing.EditValue.Sort()
+        End If
+
+        ' The fourth source is enabled only while the primary box is in the Norma state.
+        GetQuaternarySource().Enabled = GetPrimarySource().GetCheckState() = TristateCheckBox.BoxState.Norma
+    End Sub
+
+    Private Sub OnGridLoad(ByVal sender As Object)
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858251)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858251))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnCloseRequested(ByVal sender As Object)
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858298)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858298))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnPrintRequested(ByVal sender As Object)
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858283)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858283))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub UpdateCheckedModeState(ByVal sender As Object)
+        ' The thread panel is usable only while the fifth source is Checked.
+        GetThreadPanel().Enabled = GetFifthSource().GetCheckState() = TristateCheckBox.BoxState.Checked
+
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858311)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858311))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnPrimaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' Setting the other count to zero keeps only one of the two counts above zero. That change
+        ' raises the other handler, but a zero value stops the exchange there.
+        If GetRetryUpDown().Value > 0 Then
+            GetAlternateUpDown().Value = 0
+        End If
+
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858311)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858311))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnSecondaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If GetAlternateUpDown().Value > 0 Then
+            GetRetryUpDown().Value = 0
+        End If
+
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858311)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858311))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnSaveSettingsClick(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793878158)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793878158))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub ShowEditValues(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' This shows every recorded key, joined with "|".
+        MessageBox.Show(Join(Runing.EditValue.ToArray, "|"))
+    End Sub
+
+    Private Sub ShowSelectedTag(ByVal sender As Object, ByVal e As System.EventArgs)
+        If GetFilterTextBox().Tag IsNot Nothing Then
+            MessageBox.Show(GetFilterTextBox().Tag.ToString)
+        End If
+    End Sub
+
+    Private Sub FocusLogOnShow(ByVal sender As Object, ByVal e As System.EventArgs)
+        If Runing.ShowLog Then GetLogTextBox().Focus()
+    End Sub
+
+#Region "程序设置常规设置标签栏 "
+
+    Private Sub ToggleLogPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+        '设置和空闲标签
+        GetSettingsTabControl().Visible = Not GetSettingsTabControl().Visible
+        ' The general tab is usable only while the settings tabs are shown.
+        GetGeneralTabPage().Enabled = GetSettingsTabControl().Visible
+
+        If GetSettingsTabControl().Visible Then
+            GetSettingsButton().Image = LocalizedResources.LoadBitmap22()
+        Else
+            ' Hiding the tabs resets them to the first page, so they open there next time. Focus
+            ' goes back to the log.
+            GetSettingsTabControl().SelectedIndex = 0
+            GetSettingsButton().Image = LocalizedResources.LoadBitmap38()
+            GetLogTextBox().Focus()
+
+        End If
+    End Sub
+    Private Sub UpdateLogIconOn(ByVal sender As Object, ByVal e As System.EventArgs)
+        '鼠标放上面
+        GetSettingsButton().Image = IIf(GetSettingsTabControl().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
+
+    End Sub
+    Private Sub UpdateLogIconOff(ByVal sender As Object, ByVal e As System.EventArgs)
+        '鼠标离开
+        GetSettingsButton().Image = IIf(GetSettingsTabControl().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
+    End Sub
+
+#End Region
+
+#Region "增加新任务地址LinkLabel"
+
+
+    Private Sub RemoveSelectedUrl(ByVal sender As Object, ByVal e As System.EventArgs)
+        If GetUrlListBox().SelectedItem IsNot Nothing Then
+
+            GetUrlListBox().Items.Remove(GetUrlListBox().SelectedItem)
+
+            If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("采集任务") Then
+                '记录用户编辑信息
+                Runing.EditValue.Add("采集任务")
+                Runing.EditValue.Sort()
+            End If
+
+            GetUrlTextBox().ResetText()
+
+        End If
+
+        结束页码NumericUpDown.Value = IIf(GetUrlListBox().Items.Count = 0, 1, GetUrlListBox().Items.Count)
+
+
+    End Sub
+
+    Private Sub ClearUrlList(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        If MessageBox.Show("确认要清空所有任务地址", "警告", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.OK Then
+
+            GetUrlListBox().Items.Clear()
+
+
+            If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("采集任务") Then
+                '记录用户编辑信息
+                Runing.EditValue.Add("采集任务")
+                Runing.EditValue.Sort()
+            End If
+
+
+            GetUrlTextBox().ResetText()
+
+            结束页码NumericUpDown.Value = 1
+
+        End If
+
+    End Sub
+#End Region
+
+    Private Sub OnListOptionAChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 点击数上限NumericUpDown.ValueChanged, 点击数下限NumericUpDown.ValueChanged
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858343)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858343))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+    Private Sub OnListOptionBChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 喜欢数下限NumericUpDown.ValueChanged, 喜欢数上限NumericUpDown.ValueChanged
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858392)) Then
+            '记录用户编辑信息
+            Runing.EditValue.Add(StringTable.GetString(-1793858392))
+            Runing.EditValue.Sort()
+        End If
+    End Sub
+
+#Region "增加新任务LinkLabel操作"
+
+    Private Sub UpdateAddButtonState(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' Add is enabled only for text that is not blank.
+        GetAddButton().Enabled = GetUrlTextBox().Text.Trim.Length > 0
+    End Sub
+
+    Private Sub AddUrlFromInput(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        '初始化并清理字符串
+        Dim 检测任务地址 As String
+        Dim 任务地址 As Uri
+
+        If GetUrlTextBox().Text.Trim.Length > 0 Then
+            检测任务地址 = GetUrlTextBox().Text.Trim
+
+            If (检测任务地址.Length < 7 OrElse (检测任务地址.Length >= 7 AndAlso 检测任务地址.Substring(0, 7) <> "http://")) AndAlso Not 检测任务地址.StartsWith("https://", StringComparison.Ordinal) Then
+                检测任务地址 = "http://" & 检测任务地址
+
+            End If
+
+            Try
+                任务地址 = New Uri(检测任务地址)
+
+                ' The text parsed, but Uri could not classify its host, so it is rejected.
+                If 任务地址.HostNameType = UriHostNameType.Unknown Then
+                    MessageBox.Show("你输入的不是一个合法链接", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Return
+                End If
+
+
+                If Not GetUrlListBox().Items.Contains(检测任务地址) Then
+                    GetUrlListBox().Items.Add(检测任务地址)
+                End If
+
+
+                GetUrlTextBox().ResetText()
+
+                结束页码NumericUpDown.Value = GetUrlListBox().Items.Count
+
+
+                If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("采集任务") Then
+                    '记录用户编辑信息
+                    Runing.EditValue.Add("采集任务")
+                    Runing.EditValue.Sort()
+                End If
+
+            Catch ex As Exception
+                MessageBox.Show("你输入的不是一个合法链接", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
+
+
+        Else
+            MessageBox.Show("你没有输入采集的地址", "错误", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            GetUrlTextBox().Focus()
+        End If
+
+
+    End Sub
+
+#End Region
+
+#Region "显示更多设置"
+
+    Private Sub ToggleSettingsPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+        GetExtraOptionsPanel().Visible = Not GetExtraOptionsPanel().Visible
+
+        ' Exactly one of the extra options panel and the layout panel is visible at a time.
+        GetLayoutPanel().Visible = Not GetExtraOptionsPanel().Visible
+        If GetExtraOptionsPanel().Visible Then
+            GetMoreOptionsLink().Text = "收起"
+        Else
+            GetMoreOptionsLink().Text = "更多设置"
+        End If
+
+    End Sub
+
+    Private Sub ToggleSecondaryPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+        GetSchedulePanel().Visible = Not GetSchedulePanel().Visible
+
+    End Sub
+
+    '设置鼠标经过的效果
+
+    Private Sub UpdateSecondaryIconOn(ByVal sender As Object, ByVal e As System.EventArgs)
+        GetScheduleButton().Image = IIf(GetSchedulePanel().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
+
+    End Sub
+
+    Private Sub UpdateSecondaryIconOff(ByVal sender As Object, ByVal e As System.EventArgs)
+        GetScheduleButton().Image = IIf(GetSchedulePanel().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
+
+    End Sub
+#End Region
+
+#Region "显示采集定时"
+
+
+    Private Sub OnIntervalModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' Hours range from 1 to 24 and minutes from 30 to 999. Both minimums keep the divisor in
+        ' GenerateTimeSlots above zero.
+        If GetHourRadio().Checked Then
+            GetIntervalUpDown().Maximum = 24
+            GetIntervalUpDown().Minimum = 1
+        Else
+            GetIntervalUpDown().Maximum = 999
+            GetIntervalUpDown().Minimum = 30
+        End If
+
+    End Sub
+
+    Private Sub GenerateTimeSlots(ByVal sender As Object, ByVal e As System.EventArgs)
+
+        If GetMinuteRadio().Checked Then
+            Dim ss As Integer = Convert.ToInt32(GetIntervalUpDown().Value)
+            ' With 30 to 999 minutes the divisor is never zero. "/" divides as a Double and the
+            ' Integer takes the rounded result, so 100 minutes gives round(14.4) = 14, cc = 13,
+            ' and 14 slots from 00:00 to 21:40. The last slot is always before 24:00.
+            Dim cc As Integer = 1440 / ss - 1
+            Dim cv As DateTime = Date.Parse("00:00")
+
+            GetTimeListBox().Items.Clear()
+            For id As Integer = 0 To cc
+                GetTimeListBox().Items.Add(Format(cv, "HH:mm"))
+                cv = cv.AddMinutes(ss)
+
+            Next
+
+        ElseIf GetHourRadio().Checked Then
+            Dim ss As Integer = Convert.ToInt32(GetIntervalUpDown().Value)
+            ' Same rounding in hours, with 1 to 24 hours. For example, 5 gives round(4.8) = 5, cc
+            ' = 4, and slots 00:00, 05:00, 10:00, 15:00, 20:00. 24 gives a single slot at 00:00.
+            Dim cc As Integer = 24 / ss - 1
+            Dim cv As DateTime = Date.Parse("00:00")
+
+            GetTimeListBox().Items.Clear()
+            For id As Integer = 0 To cc
+                GetTimeListBox().Items.Add(Format(cv, "HH:mm"))
+                cv = cv.AddHours(ss)
+
+            Next
+
+        End If
+
+        ' The schedule is refreshed so the timer and the highlight follow the new slots.
+        RefreshSchedule(Nothing, Nothing)
+    End Sub
+
+    Private Sub DrawUrlItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+
+        e.DrawBackground()
+        If e.Index >= 0 Then
+
+            If GetTimeListBox().Tag IsNot Nothing AndAlso e.Index = GetTimeListBox().Tag Then
+                ' The selected icon is used only for these exact state combinations. Any other
+                ' state gets the normal icon.
+                Dim image As Bitmap = IIf(e.State = (System.Windows.Forms.DrawItemState.Focus Or System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect) Or e.State = (System.Windows.Forms.DrawItemState.Focus Or System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected) Or e.State = (System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected), LocalizedResources.LoadBitmap68(), LocalizedResources.LoadBitmap67())
+                e.Graphics.DrawImage(image, New Rectangle(e.Bounds.X, e.Bounds.Y, image.Width, image.Height), New Rectangle(0, 0, image.Width, image.Height), GraphicsUnit.Pixel)
+            End If
+
+
+            ' Text starts 18 px in to leave room for the slot icon. It is white only in the two
+            ' selected states.
+            e.Graphics.DrawString(GetTimeListBox().Items(e.Index), GetTimeListBox().Font, New SolidBrush(IIf(e.State = (System.Windows.Forms.DrawItemState.Focus Or System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected) Or e.State = (System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected), Color.White, GetTimeListBox().ForeColor)), New PointF(e.Bounds.X + 18, e.Bounds.Y + 2))
+
+        End If
+    End Sub
+
+    Private Sub RefreshSchedule(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' When the box is checked and there are no missions, the box is unchecked and no timer is
+        ' set. OrElse stops before Count is read when Missions is Nothing.
+        If (GetTimerCheckBox().Checked AndAlso Runing.Missions Is Nothing) OrElse (GetTimerCheckBox().Checked AndAlso Runing.Missions.Count = 0) Then
+            MessageBox.Show("你的采集任务为空", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            GetTimerCheckBox().Checked = False
+
+        ElseIf (GetTimerCheckBox().Checked = False AndAlso Runing.Missions Is Nothing) OrElse (GetTimerCheckBox().Checked = False AndAlso Runing.Missions.Count = 0) Then
+
+        ElseIf GetTimerCheckBox().Checked Then
+            ' Tag holds the index of the highlighted next slot. It is cleared before redrawing, so
+            ' the old row is painted without its icon before a new slot is marked.
+            If GetTimeListBox().Tag IsNot Nothing Then
+                Dim ii As Integer = GetTimeListBox().Tag
+                GetTimeListBox().Tag = Nothing
+                If GetTimeListBox().Items.Count > 0 Then
+                    DrawUrlItem(GetTimeListBox(), New DrawItemEventArgs(GetTimeListBox().CreateGraphics, GetTimeListBox().Font, GetTimeListBox().GetItemRectangle(ii), ii, DrawItemState.None))
+                End If
+            End If
+
+
+            Dim items As Integer = GetTimeListBox().Items.Count - 1
+            For ios As Integer = 0 To items
+                ' This takes the first slot later than now plus one second, so the list must stay
+                ' in ascending time order, as GenerateTimeSlots builds it.
+                If CDate(GetTimeListBox().Items(ios)).TimeOfDay > Now.AddSeconds(1).TimeOfDay Then
+                    GetTimeListBox().Tag = ios
+                    DrawUrlItem(GetTimeListBox(), New DrawItemEventArgs(GetTimeListBox().CreateGraphics, GetTimeListBox().Font, GetTimeListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+
+
+                    Dim currTime As DateTime = Now
+                    Dim updateTime As DateTime = currTime.Add(CDate(GetTimeListBox().Items(ios)).TimeOfDay - currTime.TimeOfDay)
+
+                    ' The timer fires one second after the slot. For example, if it is now
+                    ' 13:59:30 and the slot is 14:00, that is 31 s, so 31000 ms. On the next
+                    ' refresh the slot just reached is then no longer later than now + 1 s, and
+                    ' the following slot is chosen.
+                    Dim ddcr As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
+                    GetScheduleTimer().Stop()
+                    GetScheduleTimer().Interval = ddcr
+                    GetScheduleTimer().Start()
+
+                    Runing.Mform.GetTaskStatusLabel().Image = LocalizedResources.LoadBitmap31()
+                    Runing.Mform.GetTaskStatusLabel().Text = "已開啟定時"
+                    Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetTimeListBox().Items(ios)
+
+                    Runing.Mform.GetTaskStatusMenuItem().Text = "已開啟定時"
+                    Exit Sub
+                End If
+
+            Next
+
+            ' No slot is left today, so the first slot of tomorrow is used. A full day is about
+            ' 86,401,000 ms, which fits the Integer interval.
+            If GetTimeListBox().Items.Count > 0 Then
+                GetTimeListBox().Tag = 0
+
+                DrawUrlItem(GetTimeListBox(), New DrawItemEventArgs(GetTimeListBox().CreateGraphics, GetTimeListBox().Font, GetTimeListBox().GetItemRectangle(0), 0, DrawItemState.None))
+
+
+                Dim currTime As DateTime = Now
+                Dim updateTime As DateTime = CDate(currTime.AddDays(1).Date & " " & GetTimeListBox().Items(0))
+
+                Dim ddcr As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
+                GetScheduleTimer().Stop()
+                GetScheduleTimer().Interval = ddcr
+                GetScheduleTimer().Start()
+
+                Runing.Mform.GetTaskStatusLabel().Image = LocalizedResources.LoadBitmap31()
+                Runing.Mform.GetTaskStatusLabel().Text = "已開啟定時"
+                Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetTimeListBox().Items(0)
+
+
+                Runing.Mform.GetTaskStatusMenuItem().Text = "已開啟定時"
+
+
+            End If
+
+
+        Else
+            ' GetItemRectangle throws for an index no longer in the list, for example after rows
+            ' were removed. A failed redraw here is ignored.
+            Runing.StopTimeing()
+            If GetTimeListBox().Tag IsNot Nothing Then
+                Dim ios As Integer = GetTimeListBox().Tag
+                GetTimeListBox().Tag = Nothing
+                If GetTimeListBox().Items.Count > 0 Then
+                    Try
+                        DrawUrlItem(GetTimeListBox(), New DrawItemEventArgs(GetTimeListBox().CreateGraphics, GetTimeListBox().Font, GetTimeListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+
+                    Catch ex As Exception
+
+                    End Try
+                End If
+            End If
+
+
+        End If
+
+    End Sub
+
+
+#End Region
+
+    Private Sub UpdateClearButtonState(ByVal sender As Object, ByVal e As System.EventArgs)
+        清除RToolStripMenuItem.Enabled = GetTimeListBox().SelectedIndex >= 0
+    End Sub
+
+    ''' <summary>
+    ''' RunTasks runs before the next interval is computed. RefreshSchedule then measures from the
+    ''' time the tasks were started.
+    ''' </summary>
+    Private Sub OnTimerElapsed(ByVal sender As Object, ByVal e As System.EventArgs)
+        Runing.RunTasks()
+        GetScheduleTimer().Stop()
+
+        RefreshSchedule(Nothing, Nothing)
+    End Sub
+
+    Private Sub RemoveAllSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除RToolStripMenuItem.Click
+
+        ' Each removal shifts the remaining indices down, so the first selected index is removed
+        ' until none is selected.
+        While GetTimeListBox().SelectedIndices.Count <> 0
+            GetTimeListBox().Items.RemoveAt(GetTimeListBox().SelectedIndices(0))
+        End While
+
+    End Sub
+
+    Private Sub OpenHelpLink(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)
+        Process.Start(StringTable.GetString(-1793891232))
+    End Sub
+
+End Class

@@ -1,0 +1,53 @@
+Partial Class 采集
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents _mainSplitContainer As System.Windows.Forms.SplitContainer
+    Friend WithEvents _taskListGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents _taskListDataGridView As System.Windows.Forms.DataGridView
+    Friend WithEvents _taskLogGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents _addTaskGroupBox As System.Windows.Forms.GroupBox
+    Public WithEvents 结束页码NumericUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents _label1 As System.Windows.Forms.Label
+    Friend WithEvents _collectColumnGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents _getColumnButton As System.Windows.Forms.Button
+    Public WithEvents 采集网站ComboBox As System.Windows.Forms.ComboBox
+    Friend WithEvents _addWebButton As System.Windows.Forms.Button
+    Friend WithEvents _keywordTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _label4 As System.Windows.Forms.Label
+    Friend WithEvents _removeWebButton As System.Windows.Forms.Button
+    Friend WithEvents _collectColumnTreeView As System.Windows.Forms.TreeView
+    Friend WithEvents _collectColumnTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _storeColumnTreeView As System.Windows.Forms.TreeView
+    Friend WithEvents _groupBox4 As System.Windows.Forms.GroupBox
+    Friend WithEvents _storeColumnTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _myWebsiteTreeView As System.Windows.Forms.TreeView
+    Friend WithEvents _groupBox5 As System.Windows.Forms.GroupBox
+    Friend WithEvents _panel1 As System.Windows.Forms.Panel
+    Friend WithEvents _basicSettingsTableLayoutPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents _panel4 As System.Windows.Forms.Panel
+    Friend WithEvents _groupBox6 As System.Windows.Forms.GroupBox
+    Friend WithEvents _storeColumnLabel As System.Windows.Forms.Label
+    Friend WithEvents _collectColumnLabel As System.Windows.Forms.Label
+    Friend WithEvents _toolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents _toolStripSplitButton1 As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents _addNewTaskToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _editSelectedTaskToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _deleteSelectedTaskToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents _submitTaskToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents _toolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents _downloadImagesCheckBox As TristateCheckBox
+    Friend WithEvents _pseudoOriginalCheckBox As TristateCheckBox
+    Friend WithEvents _addTagCheckBox As TristateCheckBox
+    Friend WithEvents _pseudoStaticImageCheckBox As TristateCheckBox
+    Friend WithEvents _thumbnailCheckBox As TristateCheckBox
+    Friend WithEvents _splitter1 As System.Windows.Forms.Splitter
+    Friend WithEvents _siteListTreeView As System.Windows.Forms.TreeView
+    Friend WithEvents _taskNameTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents _label3 As System.Windows.Forms.Label
+    Friend WithEvents _commentPageNumericUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents _label6 As System.Windows.Forms.Label
+    Friend WithEvents _label5 As System.Windows.Forms.Label
+    Friend WithEvents _thumbnailPanel As System.Windows.Forms.Panel
+    Friend WithEvents _thumbnailHeightNumericUpDown As System.Windows.Forms.NumericUpDown
+    Friend WithEvents _thumbnailWidthNumericUpDown As System.Windows.Forms.NumericUpDown
+End Class
