@@ -513,28 +513,28 @@ Public Partial Class Form2
         If tag <> "自动采集" Then
 
             With gz
-                .Database = upct
-                .SystemType = net.生成系统类型
-                .LitPicName = "自动采集"
-                .WaterMarkName = String.Empty
-                .PseBody = False
-                .PseTitle = False
-                .PseudoStaticImageLink = True
-                .KeyLinkName = String.Empty
-                .TagName = "替换为"
-                .BodyName = "KeyI"
-                .LikeNum = "KeyW"
-                .Source = String.Empty
-                .Click = "100"
-                .Arcrank = 0
-                .Typeid = tag
-                .TypeName = t_title
-                .Typeid2 = t_url
-                .TypeName2 = ct
-                .AppKey = String.Empty
-                .AppSecret = String.Empty
-                .Pid = String.Empty
-                .UpToFtp = False
+                .Database(upct)
+                .SystemType(net.生成系统类型)
+                .LitPicName("自动采集")
+                .WaterMarkName(String.Empty)
+                .PseBody(False)
+                .PseTitle(False)
+                .PseudoStaticImageLink(True)
+                .KeyLinkName(String.Empty)
+                .TagName("替换为")
+                .BodyName("KeyI")
+                .LikeNum("KeyW")
+                .Source(String.Empty)
+                .Click("100")
+                .Arcrank(0)
+                .Typeid(tag)
+                .TypeName(t_title)
+                .Typeid2(t_url)
+                .TypeName2(ct)
+                .AppKey(String.Empty)
+                .AppSecret(String.Empty)
+                .Pid(String.Empty)
+                .UpToFtp(False)
                 .Tags = New Dictionary(Of String, String)
                 Dim pnodesname As New List(Of String)
                 Dim pnodes As TreeNodeCollection
@@ -551,16 +551,16 @@ Public Partial Class Form2
                 .Tags.Add("栏目链接", Join(pnodesname.ToArray, ","))
                 Select Case net.生成系统类型
                     Case 公共.Website.SystemType.DedeCMS
-                        .MediasDir = "/{typedir}/{timestamp}{rand}.html"
-                        .AddonSavetype = "/list/{typedir}/"
-                        .ChannelTypeid = "product"
-                        .AddTable = "身体按摩仪器加盟"
+                        .MediasDir("/{typedir}/{timestamp}{rand}.html")
+                        .AddonSavetype("/list/{typedir}/")
+                        .ChannelTypeid("product")
+                        .AddTable("身体按摩仪器加盟")
                     Case 公共.Website.SystemType.DiGuo
                     Case 公共.Website.SystemType.Dz
                     Case 公共.Website.SystemType.PHPCMS
                     Case 公共.Website.SystemType.WordPress
-                        .MediasDir = "/{typeid}/{timestamp}{rand}.html"
-                        .AddonSavetype = "/?cat={typeid}"
+                        .MediasDir("/{typeid}/{timestamp}{rand}.html")
+                        .AddonSavetype("/?cat={typeid}")
                     Case 公共.Website.SystemType.Fangwei
                 End Select
             End With
@@ -593,7 +593,7 @@ Public Partial Class Form2
         ' Tasks are keyed by caption, "自动采集-" plus the title. Recreating one replaces the old task
         ' but carries over its completion result id.
         If Runing.Missions.ContainsKey(ListItem.GetCaption()) Then
-            ListItem.SetAcqTime(Runing.Missions(ListItem.GetCaption()).GetCompleteResultId())
+            ListItem.SetCompleteResultId(Runing.Missions(ListItem.GetCaption()).GetCompleteResultId())
             Runing.Missions.Item(ListItem.GetCaption()) = ListItem
             ListItem.SaveConfig()
             Me.BeginInvoke(New MethodInvoker(AddressOf update))

@@ -13,19 +13,19 @@ Partial Public Module Runing
             If Web Is Nothing Then Web = New Website(AcqR.UploadRule.Database, String.Empty, Nothing)
 
             If Web.akc = False Then
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus13), TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & StringTable.io(-1793902778))
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & StringTable.io(-1793902778))
                 Exit Sub
             End If
 
             Dim UploadIndex As Integer = -1
-            UploadIndex = Mform.Invoke(New ProgressCallback(AddressOf ReportValue05), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793904268), UploadIndex)
+            UploadIndex = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793904268), UploadIndex)
 
             Dim UserCheck As String = String.Empty
             Dim TableConfig As ApplicationData.DataBaseConfig = Web.akh
 
             Dim UploadTable As DataTable = Web.akm(StringTable.io(-1793900563) & TableConfig.afo() & StringTable.io(-1793900598), UserCheck, False)
             If UploadTable Is Nothing OrElse UploadTable.Rows.Count = 0 Then
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus14), TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & StringTable.io(-1793902778))
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & StringTable.io(-1793902778))
                 Exit Sub
             End If
             Dim RecordAddNum As Integer = 0
@@ -36,7 +36,7 @@ Partial Public Module Runing
             End If
             UploadTable.Dispose()
 
-            Mform.Invoke(New ProgressCallback(AddressOf ReportValue06), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793902868), UploadIndex)
+            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793902868), UploadIndex)
             Dim UseTag As Boolean = AcqR.UploadRule.TagName.Length > 0
             Dim UpdateSQLList As New List(Of ImportRow)
             Dim UploadKey As String = StringTable.io(-1793900586)
@@ -124,10 +124,10 @@ Partial Public Module Runing
                 If UseTag Then
                     AcqR.Tags.acl(Record.GetTag, RecordAddNum)
                 End If
-                Mform.Invoke(New ProgressCallback(AddressOf ReportValue07), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793903284) & Format(ErrRecord / TotalRecord, "0%"), UploadIndex)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793903284) & Format(ErrRecord / TotalRecord, "0%"), UploadIndex)
             Next
 
-            Mform.Invoke(New LogCallback(AddressOf ReportStatus15), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793903280))
+            Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793903280))
 
             Dim Bool As Boolean = Web.akm(UpdateSQLList, AcqR.Records, UserCheck)
             If Bool = True Then
@@ -154,12 +154,12 @@ Partial Public Module Runing
                         TagListString = TagListString & StringTable.io(-1793863146)
                         TaglistResultString.Add(StringTable.io(-1793894857) & TableConfig.afo() & StringTable.io(-1793862161) & TagListString & StringTable.io(-1793862195) & Record.GetTotalId & StringTable.io(-1793862183))
                     Next
-                    Mform.Invoke(New LogCallback(AddressOf ReportStatus16), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793902593))
+                    Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793902593))
                     Web.akn(Join(TaglistResultString.ToArray, "¤"), UserCheck)
                 End If
             End If
 
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus17), TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & StringTable.io(-1793902659) & AcqR.ErrRecords.Count & StringTable.io(-1793902720))
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & StringTable.io(-1793902659) & AcqR.ErrRecords.Count & StringTable.io(-1793902720))
         Catch ex As Exception
             ForwardMessage(StringTable.io(-1793908237) & ex.Message & StringTable.io(-1793901561) & ErrIndex)
         End Try

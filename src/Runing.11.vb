@@ -39,12 +39,12 @@ Partial Public Module Runing
                 ws = New Website(ue, rebody, Nothing)
             End If
             If Not ws.Logined Then
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus18), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902778))
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902778))
                 Return
             End If
             i = 1
             ThraedID = -1
-            ThraedID = Mform.Invoke(New ProgressCallback(AddressOf ReportValue08), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), ThraedID)
+            ThraedID = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), ThraedID)
             categoryid = String.Empty
             Dim cinfo As ApplicationData.DataBaseConfig = ws.GetCategoryinfo
             Dim caturl As String = StringTable.GetString(-1793902813) & cinfo.detail_cat() & StringTable.GetString(-1793862234)
@@ -52,7 +52,7 @@ Partial Public Module Runing
 
             i = 2
             If tablePage Is Nothing OrElse tablePage.Rows.Count = 0 Then
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus19), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902778))
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902778))
                 Return
             End If
             If IsDBNull(tablePage.Rows(0)(StringTable.GetString(-1793904285))) Then
@@ -63,7 +63,7 @@ Partial Public Module Runing
             tablePage.Dispose()
 
             i = 3
-            Mform.Invoke(New ProgressCallback(AddressOf ReportValue09), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902868), ThraedID)
+            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902868), ThraedID)
             itemid = AcqR.UploadRule.TagName.Length > 0
             articleList = New List(Of ImportRow)
             CountSum = AcqR.Records.Count
@@ -128,11 +128,11 @@ Partial Public Module Runing
 
                     AcqR.Tags.AddTag(mm.GetTag(), articleid)
                 End If
-                Mform.Invoke(New ProgressCallback(AddressOf ReportValue10), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(LineCount / CountSum, StringTable.GetString(-1793903265)), ThraedID)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(LineCount / CountSum, StringTable.GetString(-1793903265)), ThraedID)
             Next
 
             i = 12
-            Mform.Invoke(New LogCallback(AddressOf ReportStatus20), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903280))
+            Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903280))
             is_success = ws.Addarticle(articleList, AcqR.Records, categoryid)
             If is_success Then
 
@@ -153,13 +153,13 @@ Partial Public Module Runing
 
                     Next
                     i = 16
-                    Mform.Invoke(New LogCallback(AddressOf ReportStatus21), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902593))
+                    Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902593))
                     ws.Addtags(Join(itemList.ToArray(), StringTable.GetString(-1793903238)), categoryid)
 
                 End If
             End If
             i = 17
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus22), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902659) & AcqR.ErrRecords.Count & StringTable.GetString(-1793902720))
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902659) & AcqR.ErrRecords.Count & StringTable.GetString(-1793902720))
         Catch ex
             ForwardMessage(StringTable.GetString(-1793908237) & ex.Message & StringTable.GetString(-1793861562) & i)
         End Try

@@ -17,7 +17,7 @@ Partial Module Runing
         If WebInterface.WebAvailable = False Then
             ' Clearing the records leaves nothing for later steps to publish from this task.
             AcqR.Records.Clear()
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus23), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.UploadInterfaceInitializationFailed & AcqR.Task.Line & My.Resources.coll & AcqR.UploadRule.Database & My.Resources.fa})
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.UploadInterfaceInitializationFailed & AcqR.Task.Line & My.Resources.coll & AcqR.UploadRule.Database & My.Resources.fa})
 
         Else
             Dim ThumbnailCans As Boolean
@@ -152,7 +152,7 @@ Partial Module Runing
             For h As Integer = 0 To TempFullAddress.Count - 1
 
 
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus24), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.StarttoaccessFTPpage & AcqR.Task.Line & My.Resources.ddagdr & CStr(h + 1) & My.Resources.GrouptotalNeedsto & CStr(TempFullAddress(h).Count) & My.Resources.Useraddresspanelthe})
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.StarttoaccessFTPpage & AcqR.Task.Line & My.Resources.ddagdr & CStr(h + 1) & My.Resources.GrouptotalNeedsto & CStr(TempFullAddress(h).Count) & My.Resources.Useraddresspanelthe})
 
                 '连接FTP并获取远程目录的结构
                 Dim str As String = String.Empty
@@ -188,7 +188,7 @@ Partial Module Runing
                         End If
                     Next
                 ElseIf UserNameAlpha Then
-                    Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus25), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.AcquireCurrentGroupUserAddress & AcqR.Task.Line & My.Resources.yyyacu})
+                    Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.AcquireCurrentGroupUserAddress & AcqR.Task.Line & My.Resources.yyyacu})
                     ' -1 is passed as the starting value, and each progress callback returns the
                     ' value to send next time.
                     Dim CurrentSuccess As Integer = -1
@@ -225,7 +225,7 @@ Partial Module Runing
                                 AcqR.Records(CInt(TempFileAddress(h)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.FailCreateFolder)
                                 AcqR.ErrRecords.Add(AcqR.Records(CInt(TempFileAddress(h)(j)(0))))
                                 FailCount += 1
-                                CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportValue11), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwothmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.PiecesFailedtoprocessim, CurrentSuccess}))
+                                CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwothmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.PiecesFailedtoprocessim, CurrentSuccess}))
                                 Continue For
                             End If
 
@@ -280,7 +280,7 @@ Partial Module Runing
                                 AcqR.Records(CInt(TempFileAddress(h)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.FailCreateFolder)
                                 AcqR.ErrRecords.Add(AcqR.Records(CInt(TempFileAddress(h)(j)(0))))
                                 FailCount += 1
-                                CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportValue12), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwothmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.PiecesFailedtoprocessim, CurrentSuccess}))
+                                CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwothmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.PiecesFailedtoprocessim, CurrentSuccess}))
                                 Continue For
                             End Try
                         End If
@@ -293,12 +293,12 @@ Partial Module Runing
                             wc.UploadFile(TempFileAddress(h)(j)(2), TempLocalImage)
                             wc.Dispose()
                             SuccessCount += 1
-                            CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportValue13), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.Piecesdownloadimages, CurrentSuccess}))
+                            CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.Piecesdownloadimages, CurrentSuccess}))
                         Catch ex As Exception
                             AcqR.Records(CInt(TempFileAddress(h)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.FailUploadImage)
                             AcqR.ErrRecords.Add(AcqR.Records(CInt(TempFileAddress(h)(j)(0))))
                             FailCount += 1
-                            CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportValue14), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.Piecesdownloadimages, CurrentSuccess}))
+                            CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.Piecesdownloadimages, CurrentSuccess}))
                             Continue For
                         End Try
                     Next
@@ -306,7 +306,7 @@ Partial Module Runing
                     '程序流到了这里，说明FTP下载失败了
                     AcqR.Records.Clear()
                     AcqR.ErrRecords.Clear()
-                    Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus26), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.FailedtogetGroup & AcqR.Task.Line & My.Resources.acuu})
+                    Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.FailedtogetGroup & AcqR.Task.Line & My.Resources.acuu})
                     Exit Sub
                 End If
 
@@ -315,7 +315,7 @@ Partial Module Runing
             公共.RemoveApplicationFolder(Application.StartupPath & "\TempImage\")
             ' ErrQuantity counts only failures reported by the site. Local download and upload
             ' failures go to FailCount in the progress log instead.
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus27), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.Thetaskcompleted & AcqR.Task.Line & My.Resources.dnjamm & ErrQuantity & My.Resources.download})
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.Thetaskcompleted & AcqR.Task.Line & My.Resources.dnjamm & ErrQuantity & My.Resources.download})
 
 
         End If

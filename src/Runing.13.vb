@@ -2,7 +2,6 @@ Imports System.IO
 Imports System.Net
 
 Partial Module Runing
-    Public Property Mform As Form1
 
     ''' <summary>
     ''' 下载记录的缩略图，分批提交上传命令，提交不成功时改用 FTP 本地上传
@@ -40,7 +39,7 @@ Partial Module Runing
         ' With no usable account, the records are cleared, not marked as errors.
         If Not 那个上传账号.IsValid Then
             AcqR.Records.Clear()
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus28), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793861592) & AcqR.UploadRule.Database & StringTable.io(-1793861573))
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793861592) & AcqR.UploadRule.Database & StringTable.io(-1793861573))
         Else
             ' The FTP fallback is armed only when the remote root, the FTP user and the FTP
             ' password are all non-empty.
@@ -133,14 +132,14 @@ Partial Module Runing
 
             Loop
             For i = 0 To MainCommand.Count - 1
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus29), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 本次批量上传：" & (i + 1) & " 共上传：" & MainCommand(i).Count & "个缩略图片")
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 本次批量上传：" & (i + 1) & " 共上传：" & MainCommand(i).Count & "个缩略图片")
                 ErrInfo0 = String.Empty
                 '得到了文件名列表和服务器列表列表数组 ，可以开始上传了。。
                 那个上传账号.SendCommand(StringTable.io(-1793860779) & String.Join(vbTab, MainCommand(i).ToArray) & StringTable.io(-1793907555), ErrInfo0)
                 ' Both an empty reply and the one listed reply count as a failed submission.
                 ' Either one switches this batch to local download and FTP upload.
                 If ErrInfo0.Length = 0 OrElse ErrInfo0 = StringTable.io(-1793860819) Then
-                    Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus30), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片提交申请上传失败，将尝试本地上传")
+                    Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片提交申请上传失败，将尝试本地上传")
                     RtryNumber = -1
                     '首先创建临时图片文件夹位置
                     If Not System.IO.Directory.Exists(Application.StartupPath & "Mytemp\") Then
@@ -173,7 +172,7 @@ Partial Module Runing
                             AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.PicDownloadFailed) '无法获取图片
                             AcqR.ErrRecords.Add(AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))))
                             ErrNumber = ErrNumber + 1
-                            RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportValue15), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                            RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
                         Else
                             ' The resize keeps the aspect ratio and never enlarges. Width limit
                             ' 200 on an 800x600 image gives 200x150. Height limit 150 on the same
@@ -209,19 +208,19 @@ Partial Module Runing
                                 WebClient1.UploadFile(AddImgsToRecord2(i)(j)(2), tmpLocUrl) '上传图片了
                                 WebClient1.Dispose()
                                 SuccNumber = SuccNumber + 1
-                                RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportValue16), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                                RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
                             Catch ex As Exception
                                 AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.PicUploadFailed)
                                 AcqR.ErrRecords.Add(AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))))
                                 ErrNumber = ErrNumber + 1
-                                RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportValue17), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                                RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
                             End Try
                         End If
                     Next
                 End If
             Next
             公共.清空临时文件夹(System.Windows.Forms.Application.StartupPath & "Mytemp\")
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus31), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片回调完毕，共处理完 " & CommandPerPost & " 条缩略图片命令。")
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片回调完毕，共处理完 " & CommandPerPost & " 条缩略图片命令。")
         End If
     End Sub
     ''' <summary>
@@ -318,23 +317,23 @@ Partial Module Runing
             If _collector.GetExportSplitButton().Tag IsNot Nothing Then
                 If _categoryCache IsNot Nothing AndAlso _categoryCache.ContainsKey(_collector.GetSiteTree().SelectedNode.Text) Then
                     加载网站分类(_categoryCache(_collector.GetSiteTree().SelectedNode.Text).Table, _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site, String.Empty)
-                    _collector.GetSyncCategoryButton().Visible = _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site.CmsType = 公共.Website.SystemType.DedeCMS
+                    _collector.GetRecollectButton().Visible = _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site.aki = 公共.Website.SystemType.DedeCMS
                 Else
                     If _categories.MyDomainCategory.ContainsKey(_collector.GetSiteTree().SelectedNode.Text) Then
                         BuildCategoryTree(_categories.MyDomainCategory(_collector.GetSiteTree().SelectedNode.Text))
-                        _collector.GetSyncCategoryButton().Visible = _categories.MyDomainCategory(_collector.GetSiteTree().SelectedNode.Text).Type = 1
+                        _collector.GetRecollectButton().Visible = _categories.MyDomainCategory(_collector.GetSiteTree().SelectedNode.Text).Type = 1
                     End If
                 End If
             Else
                 If _categoryCache Is Nothing Then _categoryCache = New Dictionary(Of String, CategoryCache)
                 If _categoryCache.ContainsKey(_collector.GetSiteTree().SelectedNode.Text) Then
                     加载网站分类(_categoryCache(_collector.GetSiteTree().SelectedNode.Text).Table, _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site, String.Empty)
-                    _collector.GetSyncCategoryButton().Visible = _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site.CmsType = 公共.Website.SystemType.DedeCMS
+                    _collector.GetRecollectButton().Visible = _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site.aki = 公共.Website.SystemType.DedeCMS
                 Else
                     ' The panel is shown before the worker starts. The fetch runs off the UI
                     ' thread and hands its result back through Invoke.
-                    _collector.GetProgressPanel().Visible = True
-                    Dim Ml As New System.Threading.Thread(New System.Threading.ParameterizedThreadStart(AddressOf LoadSiteCategory))
+                    _collector.GetThreadLabel().Visible = True
+                    Dim Ml As New System.Threading.Thread(New System.Threading.ParameterizedThreadStart(AddressOf 获取网站分类))
                     Ml.Start(_collector.GetSiteTree().SelectedNode.Text)
                 End If
             End If
@@ -361,7 +360,7 @@ Partial Module Runing
             If Not _categories.MyDomainCategory.ContainsKey(Domn) Then
                 ' A new entry stores the CMS type. An existing entry only has its table replaced
                 ' and keeps its stored type.
-                _categories.MyDomainCategory.Add(Domn, New Categorys.DomCat(tm1, TmpWebType.CmsType))
+                _categories.MyDomainCategory.Add(Domn, New Categorys.DomCat(tm1, TmpWebType.aki))
                 _categories.Save2()
             Else
                 _categories.MyDomainCategory(Domn).Dtb = tm1

@@ -6,7 +6,7 @@ Partial Public Module Runing
             ' A reply for a site the user has since moved away from is dropped. The check only
             ' applies while a node is selected whose text differs from the key, so with no
             ' selection the tree is still built.
-            If Not _collector.__ndce6eda197b0db3bea418018.SelectedNode Is Nothing AndAlso _collector.__ndce6eda197b0db3bea418018.SelectedNode.Text <> ckey Then Exit Sub
+            If Not _collector.GetChapterTree().SelectedNode Is Nothing AndAlso _collector.GetChapterTree().SelectedNode.Text <> ckey Then Exit Sub
             If err.Length = 0 Then
                 If dtb.Rows.Count = 0 Then
                     MessageBox.Show("没有获取到此网站的分类信息，无法完成选择，请先检查网站地址是否正确，这个网站是否可正常登陆", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -16,7 +16,7 @@ Partial Public Module Runing
                     Exit Sub
                 End If
                 ' Shown only for DedeCMS sites.
-                _collector.__nd0d3eddbecc4828e5ddc66d2.Visible = web.aki = Website.SystemType.DedeCMS
+                _collector.GetRecollectButton().Visible = web.aki = Website.SystemType.DedeCMS
                 ' Nodes are appended and the tree is not cleared here. System types without a case
                 ' add nothing.
                 Select Case web.aki
@@ -33,7 +33,7 @@ Partial Public Module Runing
             End If
             ' Reached after a tree build or an error message, but not after an empty table or an
             ' exception.
-            _collector.__n7be39520ceda0576599e2f44.Visible = False
+            _collector.GetThreadLabel().Visible = False
             Exit Sub
         Catch ex As Exception
             MessageBox.Show("请求网站分类数据时发生错误，请检查网址是否正确！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -80,7 +80,7 @@ Partial Public Module Runing
     ''' </summary>
     Public Sub SetDEDEArcType(ByVal dtb As DataTable, ByRef Nodes As TreeNodeCollection, ByVal reid As Integer)
         Dim adr() As DataRow
-        adr = dtb.Select("favo_id=" & reid & " Order By favo_id")
+        adr = dtb.Select("favo_id=" & reid, "favo_id")
         If Not (adr Is Nothing OrElse adr.Length <= 0) Then
             For i As Integer = 0 To UBound(adr)
                 Dim Rtn As New TreeNode(adr(i).Item("favo_title"))
@@ -99,7 +99,7 @@ Partial Public Module Runing
     ''' </summary>
     Public Sub SetFangweiArcType(ByVal dtb As DataTable, ByRef Nodes As TreeNodeCollection, ByVal reid As Integer)
         Dim adr() As DataRow
-        adr = dtb.Select("catOrder=" & reid & " Order By favo_id")
+        adr = dtb.Select("catOrder=" & reid, "favo_id")
         If Not (adr Is Nothing OrElse adr.Length <= 0) Then
             For i As Integer = 0 To UBound(adr)
                 Dim Rtn As New TreeNode(adr(i).Item("catName"))
@@ -116,7 +116,7 @@ Partial Public Module Runing
     ''' </summary>
     Public Sub SetDiscuzArcType(ByVal dtb As DataTable, ByRef Nodes As TreeNodeCollection, ByVal reid As Integer)
         Dim adr() As DataRow
-        adr = dtb.Select("fup=" & reid & " Order By favo_id")
+        adr = dtb.Select("fup=" & reid, "favo_id")
         If Not (adr Is Nothing OrElse adr.Length <= 0) Then
             For i As Integer = 0 To UBound(adr)
                 Dim Rtn As New TreeNode(adr(i).Item("name"))
@@ -130,7 +130,7 @@ Partial Public Module Runing
     End Sub
     Public Sub SetPHPWindArcType(ByVal dtb As DataTable, ByRef Nodes As TreeNodeCollection, ByVal reid As Integer)
         Dim adr() As DataRow
-        adr = dtb.Select("fup=" & reid & " Order By favo_id")
+        adr = dtb.Select("fup=" & reid, "favo_id")
         If Not (adr Is Nothing OrElse adr.Length <= 0) Then
             For i As Integer = 0 To UBound(adr)
                 Dim Rtn As New TreeNode(adr(i).Item("name"))
@@ -147,7 +147,7 @@ Partial Public Module Runing
     ''' </summary>
     Public Sub SetDiguoArcType(ByVal dtb As DataTable, ByRef Nodes As TreeNodeCollection, ByVal reid As Integer)
         Dim adr() As DataRow
-        adr = dtb.Select("pid=" & reid & " Order By favo_id")
+        adr = dtb.Select("pid=" & reid, "favo_id")
         If Not (adr Is Nothing OrElse adr.Length <= 0) Then
             For i As Integer = 0 To UBound(adr)
                 Dim Rtn As New TreeNode(adr(i).Item("typename"))
@@ -161,7 +161,7 @@ Partial Public Module Runing
     End Sub
     Public Sub SetWordPressArcType(ByVal dtb As DataTable, ByRef Nodes As TreeNodeCollection, ByVal reid As Integer)
         Dim adr() As DataRow
-        adr = dtb.Select("XPath=" & reid & " Order By favo_id")
+        adr = dtb.Select("XPath=" & reid, "favo_id")
         If Not (adr Is Nothing OrElse adr.Length <= 0) Then
             For i As Integer = 0 To UBound(adr)
                 Dim Rtn As New TreeNode(adr(i).Item("name"))
@@ -178,7 +178,7 @@ Partial Public Module Runing
     ''' </summary>
     Public Sub SetPhpCMSArcType(ByVal dtb As DataTable, ByRef nodes As TreeNodeCollection, ByVal reid As Integer)
         Dim adr() As DataRow
-        adr = dtb.Select("parentid=" & reid & " Order By favo_id")
+        adr = dtb.Select("parentid=" & reid, "favo_id")
         If Not (adr Is Nothing OrElse adr.Length <= 0) Then
             For i As Integer = 0 To UBound(adr)
                 Dim Rtn As New TreeNode(adr(i).Item("name"))

@@ -32,12 +32,12 @@ Partial Public Module Runing
                 Return
             End If
             sd = 101
-            If _collector.GetSiteTreeView().SelectedNode Is Nothing Then
+            If _collector.GetChapterTree().SelectedNode Is Nothing Then
                 MessageBox.Show("请在左边选择要要采集的网站！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
             sd = 102
-            If _collector.采集网站ComboBox.SelectedItem = "采集地址" AndAlso _collector.GetAddressListBox().Items.Count = 0 Then
+            If _collector.采集网站ComboBox.SelectedItem = "采集地址" AndAlso _collector.GetKeywordListBox().Items.Count = 0 Then
                 MessageBox.Show("您还没有指定要添加的采集网址！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
@@ -63,8 +63,8 @@ Partial Public Module Runing
             End If
 
             sd = 1
-            Dim site As String = _collector.GetSiteTreeView().SelectedNode.Text
-            Dim scode As String = _collector.GetSiteTreeView().SelectedNode.Text
+            Dim site As String = _collector.GetChapterTree().SelectedNode.Text
+            Dim scode As String = _collector.GetChapterTree().SelectedNode.Text
             Dim web As New 公共.Website(scode, String.Empty, Nothing)
             If Not web.HasImplement Then
                 MessageBox.Show(site & "　该网站规则还没有实现采集！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -73,8 +73,8 @@ Partial Public Module Runing
 
             Dim newtab As String = String.Empty
             sd = 6
-            Dim url As String = _collector.GetTypeTextBox().Tag
-            Dim urlname As String = _collector.GetTypeTextBox().Text
+            Dim url As String = _collector.GetKeywordTextBox().Tag
+            Dim urlname As String = _collector.GetKeywordTextBox().Text
             Dim original As String = "new"
             Dim filelen As String = String.Empty
             sd = 7
@@ -83,8 +83,8 @@ Partial Public Module Runing
             If url <> "new" Then
                 sd = 9
                 With rule
-                    .Database = _collector.GetSiteTreeView().SelectedNode.Text
-                    .SystemType = web.SystemType
+                    .Database(_collector.GetChapterTree().SelectedNode.Text)
+                    .SystemType(web.aki)
                     If _collector.GetFifthSource().GetCheckState() = TristateCheckBox.BoxState.Checked Then
                         Dim thufile As String = String.Empty
                         ' Width takes precedence over height. For example, width 200 gives key
@@ -97,43 +97,43 @@ Partial Public Module Runing
                                 Runing.AppInfo.ThumbnailCases.Add(thufile, New ApplicationData.ThumbnailCase(thufile, New Point(_collector.GetRetryUpDown().Value, 0)))
                                 AppInfo.Save()
                             End If
-                        ElseIf _collector.GetHeightUpDown().Value > 0 Then
-                            thufile = "h" & _collector.GetHeightUpDown().Value
+                        ElseIf _collector.GetDelayUpDown().Value > 0 Then
+                            thufile = "h" & _collector.GetDelayUpDown().Value
                             If Not Runing.AppInfo.ThumbnailCases.ContainsKey(thufile) Then
-                                Runing.AppInfo.ThumbnailCases.Add(thufile, New ApplicationData.ThumbnailCase(thufile, New Point(0, _collector.GetHeightUpDown().Value)))
+                                Runing.AppInfo.ThumbnailCases.Add(thufile, New ApplicationData.ThumbnailCase(thufile, New Point(0, _collector.GetDelayUpDown().Value)))
                                 AppInfo.Save()
                             End If
                         End If
-                        .LitPicName = thufile
+                        .LitPicName(thufile)
                     Else
-                        .LitPicName = String.Empty
+                        .LitPicName(String.Empty)
                     End If
-                    .WaterMarkName = String.Empty
+                    .WaterMarkName(String.Empty)
                     sd = 10
                     ' CBool turns any nonzero check state into True. Body and title both follow
                     ' the same checkbox.
-                    .PseBody = CBool(_collector.GetSecondarySource().GetCheckState())
-                    .PseTitle = CBool(_collector.GetSecondarySource().GetCheckState())
-                    .PseudoStaticImageLink = CBool(_collector.GetQuaternarySource().GetCheckState())
-                    .KeyLinkName = String.Empty
-                    .TagName = IIf(CBool(_collector.GetTertiarySource().GetCheckState()), StringTable.GetString(-1793859497), String.Empty)
-                    .BodyName = StringTable.GetString(-1793914819)
+                    .PseBody(CBool(_collector.GetSecondarySource().GetCheckState()))
+                    .PseTitle(CBool(_collector.GetSecondarySource().GetCheckState()))
+                    .PseudoStaticImageLink(CBool(_collector.GetQuaternarySource().GetCheckState()))
+                    .KeyLinkName(String.Empty)
+                    .TagName(IIf(CBool(_collector.GetTertiarySource().GetCheckState()), StringTable.GetString(-1793859497), String.Empty))
+                    .BodyName(StringTable.GetString(-1793914819))
                     ' This stores the range as "min~max". For example, 10 and 500 give "10~500".
                     ' Click uses the same format.
-                    .LikeNum = _collector.喜欢数下限NumericUpDown.Value & "~" & _collector.喜欢数上限NumericUpDown.Value
-                    .Source = String.Empty
-                    .Click = _collector.点击数下限NumericUpDown.Value & "~" & _collector.点击数上限NumericUpDown.Value
+                    .LikeNum(_collector.喜欢数下限NumericUpDown.Value & "~" & _collector.喜欢数上限NumericUpDown.Value)
+                    .Source(String.Empty)
+                    .Click(_collector.点击数下限NumericUpDown.Value & "~" & _collector.点击数上限NumericUpDown.Value)
                     sd = 11
-                    .Arcrank = CStr(0)
-                    .Typeid = url
-                    .TypeName = urlname
-                    .Typeid2 = original
-                    .TypeName2 = filelen
-                    .AppKey = String.Empty
-                    .AppSecret = String.Empty
-                    .Pid = String.Empty
-                    .UpToFtp = False
-                    Select Case web.SystemType
+                    .Arcrank(CStr(0))
+                    .Typeid(url)
+                    .TypeName(urlname)
+                    .Typeid2(original)
+                    .TypeName2(filelen)
+                    .AppKey(String.Empty)
+                    .AppSecret(String.Empty)
+                    .Pid(String.Empty)
+                    .UpToFtp(False)
+                    Select Case web.aki
                         Case 1
                             ' If a row is missing, Select(...)(0) and Rows(0) throw. The catch
                             ' block then reports step 11.
@@ -143,16 +143,16 @@ Partial Public Module Runing
                                 MessageBox.Show("pur 表不存在，请联系我们，谢谢！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Return
                             End If
-                            .MediasDir = Str1Ds.Select("pname='起始符'")(0)("tag") & "seed="
-                            .AddonSavetype = Str1Ds.Select("pname='终止符'")(0)("tag")
+                            .MediasDir(Str1Ds.Select("pname='起始符'")(0)("tag") & "seed=")
+                            .AddonSavetype(Str1Ds.Select("pname='终止符'")(0)("tag"))
                             newtab = "FROM_" & web.DbOperation() & "_pur WHERE ptype='获取站点'"
                             Str1Ds = web.DbOperation(newtab, String.Empty, False)
                             If Str1Ds Is Nothing Then
                                 MessageBox.Show("pur 表不存在，请联系我们，谢谢！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Return
                             End If
-                            .ChannelTypeid = Str1Ds.Rows(0)("起始符")
-                            .AddTable = Str1Ds.Rows(0)("终止符")
+                            .ChannelTypeid(Str1Ds.Rows(0)("起始符"))
+                            .AddTable(Str1Ds.Rows(0)("终止符"))
                         ' Types 2 and 6 leave MediasDir and AddonSavetype unset.
                         Case 2
                         Case 3
@@ -165,25 +165,25 @@ Partial Public Module Runing
                             ' The first cell must have at least one character, or Substring
                             ' throws. A value such as "id" becomes "id=" and then gets a quote
                             ' appended.
-                            .MediasDir = Str1Ds.Rows(0)(0)
+                            .MediasDir(Str1Ds.Rows(0)(0))
                             If Not .MediasDir.Substring(.MediasDir.Length - 1, 1) = "=" Then
-                                .MediasDir += "="
+                                .MediasDir(.MediasDir & "=")
                             End If
-                            .MediasDir += """"
-                            .AddonSavetype = """"
+                            .MediasDir(.MediasDir & """")
+                            .AddonSavetype("""")
                             ' For type 3, the thumbnail chosen above is replaced by the fixed
                             ' "(未设置)" case, which has width 203.
                             If Not AppInfo.ThumbnailCases.ContainsKey("(未设置)") Then
                                 Runing.AppInfo.ThumbnailCases.Add("(未设置)", New ApplicationData.ThumbnailCase("(未设置)", New Point(203, 0)))
                                 AppInfo.Save()
                             End If
-                            .LitPicName = "(未设置)"
+                            .LitPicName("(未设置)")
                         Case 4
-                            .MediasDir = "tag="
-                            .AddonSavetype = "type="
+                            .MediasDir("tag=")
+                            .AddonSavetype("type=")
                         Case 5
-                            .MediasDir = "http://www.wangzhi.tv/"
-                            .AddonSavetype = "type="
+                            .MediasDir("http://www.wangzhi.tv/")
+                            .AddonSavetype("type=")
                         Case 6
                     End Select
                 End With
@@ -218,14 +218,14 @@ Partial Public Module Runing
                 ElseIf _collector.采集网站ComboBox.SelectedItem = "采集地址" Then
                     .SetWebsite("采集地址")
                     .URLAcquisition = New List(Of String)
-                    Dim ns As String() = New String(_collector.GetAddressListBox().Items.Count - 1) {}
-                    Call _collector.GetAddressListBox().Items.CopyTo(ns, 0)
+                    Dim ns As String() = New String(_collector.GetKeywordListBox().Items.Count - 1) {}
+                    Call _collector.GetKeywordListBox().Items.CopyTo(ns, 0)
                     .URLAcquisition.AddRange(ns)
                     .SetCaseName("采集地址")
                     .SetUrl(String.Empty)
                     ' Each address counts as one page, so the range runs from 1 to the number of
                     ' addresses.
-                    .SetPage(New Point(1, _collector.GetAddressListBox().Items.Count))
+                    .SetPage(New Point(1, _collector.GetKeywordListBox().Items.Count))
                 Else
                     sd = 16
                     .SetKeyword(_collector.GetUrlTextBox().Text)
@@ -255,10 +255,10 @@ Partial Public Module Runing
             sd = 18
             ''创建启动任务
             sd = 19
-            ' The new task takes the old task's GetCompleteResultId as its caption. The next line
-            ' stores it under that caption, not under the typed identifier.
+            ' The new task replaces the old one under the same caption and carries over its
+            ' completed result ids.
             If Missions.ContainsKey(mi.GetCaption()) Then
-                mi.SetCaption(Missions(mi.GetCaption()).GetCompleteResultId())
+                mi.SetCompleteResultId(Missions(mi.GetCaption()).GetCompleteResultId())
                 Missions(mi.GetCaption()) = mi
                 mi.SaveConfig()
                 MessageBox.Show("任务修改成功,重新开始运行！")

@@ -59,8 +59,8 @@ Partial Public Module Runing
                                 ob.URLAcquisition = New List(Of String)
                                 ' An empty list box gives a zero-length array, so the task ends up
                                 ' with an empty URL list rather than Nothing.
-                                Dim ss(_collector.GetUrlListBox().Items.Count - 1) As String
-                                _collector.GetUrlListBox().Items.CopyTo(ss, 0)
+                                Dim ss(_collector.GetKeywordListBox().Items.Count - 1) As String
+                                _collector.GetKeywordListBox().Items.CopyTo(ss, 0)
                                 ob.URLAcquisition.AddRange(ss)
                                 ob.SetCaseName("其他网址")
                                 ob.SetUrl(String.Empty)
@@ -71,9 +71,9 @@ Partial Public Module Runing
                             End If
 
                         Case "PlateDate"
-                            ob.GetUploadRules().Database(_collector.GetPlateTreeView().SelectedNode.Text)
-                            ob.GetUploadRules().Typeid(_collector.GetTypeSelector().Tag)
-                            ob.GetUploadRules().TypeName(_collector.GetTypeSelector().Text)
+                            ob.GetUploadRules().Database(_collector.GetChapterTree().SelectedNode.Text)
+                            ob.GetUploadRules().Typeid(_collector.GetKeywordTextBox().Tag)
+                            ob.GetUploadRules().TypeName(_collector.GetKeywordTextBox().Text)
 
                         Case "URLDefinition"
                             If CInt(公共.VersionLevel) = 0 Then
@@ -117,10 +117,10 @@ Partial Public Module Runing
                                         AppInfo.ThumbnailCases.Add(name, New ApplicationData.ThumbnailCase(name, New Point(Convert.ToInt32(_collector.GetRetryUpDown().Value), 0)))
                                         AppInfo.Save()
                                     End If
-                                ElseIf _collector.GetLengthUpDown().Value > 0 Then
-                                    name = "长度" & _collector.GetLengthUpDown().Value
+                                ElseIf _collector.GetDelayUpDown().Value > 0 Then
+                                    name = "长度" & _collector.GetDelayUpDown().Value
                                     If Not AppInfo.ThumbnailCases.ContainsKey(name) Then
-                                        AppInfo.ThumbnailCases.Add(name, New ApplicationData.ThumbnailCase(name, New Point(0, Convert.ToInt32(_collector.GetLengthUpDown().Value))))
+                                        AppInfo.ThumbnailCases.Add(name, New ApplicationData.ThumbnailCase(name, New Point(0, Convert.ToInt32(_collector.GetDelayUpDown().Value))))
                                         AppInfo.Save()
                                     End If
                                 End If
@@ -134,8 +134,8 @@ Partial Public Module Runing
                             If _collector.采集网站ComboBox.SelectedItem = "其他网址" Then
                                 ob.SetWebsite("其他网址")
                                 ob.URLAcquisition = New List(Of String)
-                                Dim ss(_collector.GetUrlListBox().Items.Count - 1) As String
-                                _collector.GetUrlListBox().Items.CopyTo(ss, 0)
+                                Dim ss(_collector.GetKeywordListBox().Items.Count - 1) As String
+                                _collector.GetKeywordListBox().Items.CopyTo(ss, 0)
                                 ob.URLAcquisition.AddRange(ss)
                                 ob.SetCaseName("其他网址")
                                 ob.SetUrl(String.Empty)
@@ -179,11 +179,11 @@ Partial Public Module Runing
 
             End If
             AddMissionList()
-            _collector.GetMissionGrid().CurrentCell = Nothing
+            _collector.GetPageGrid().CurrentCell = Nothing
             ' Reselects the row of the first edited task, since AddMissionList rebuilt every row.
-            For i = 0 To _collector.GetMissionGrid().RowCount - 1
-                If _collector.GetMissionGrid().Rows(i).Tag Is EditChooseMissions(0) Then
-                    _collector.GetMissionGrid().CurrentCell = _collector.GetMissionGrid().Rows(i).Cells(1)
+            For i = 0 To _collector.GetPageGrid().RowCount - 1
+                If _collector.GetPageGrid().Rows(i).Tag Is EditChooseMissions(0) Then
+                    _collector.GetPageGrid().CurrentCell = _collector.GetPageGrid().Rows(i).Cells(1)
                     Exit For
                 End If
             Next
@@ -275,8 +275,8 @@ js:
 
     Public Sub AddMissionList()
         Try
-            _collector.GetMissionTreeView().Nodes.Clear()
-            _collector.GetMissionGrid().Rows.Clear()
+            _collector.GetConfigTree().Nodes.Clear()
+            _collector.GetPageGrid().Rows.Clear()
 
             ' With no tasks, the tree and grid are left empty.
             If Missions.Count > 0 Then
@@ -294,15 +294,15 @@ js:
                 Dim node1 As New TreeNode("总采集任务" & Missions.Count & "套")
                 node1.Tag = Missions
                 node1.Name = "任务列表"
-                _collector.GetMissionTreeView().Nodes.Add(node1)
+                _collector.GetConfigTree().Nodes.Add(node1)
                 ' Site nodes are added at the root, beside the total node rather than under it.
                 For Each ob In tmp
                     Dim node2 As New TreeNode(ob.Key & "方案" & ob.Value.Count & "套")
                     node2.Tag = ob.Value
                     node2.Name = ob.Key
-                    _collector.GetMissionTreeView().Nodes.Add(node2)
+                    _collector.GetConfigTree().Nodes.Add(node2)
                 Next
-                _collector.GetMissionTreeView().SelectedNode = _collector.GetMissionTreeView().Nodes(0)
+                _collector.GetConfigTree().SelectedNode = _collector.GetConfigTree().Nodes(0)
             End If
         Catch ex As Exception
             ForwardMessage("方法AddMissionList异常" & ex.Message & "$$")
@@ -311,11 +311,11 @@ js:
     End Sub
     Public Sub Showssion(ByVal Mis As Dictionary(Of String, AcquisitionTask))
 
-        _collector.GetMissionGrid().Rows.Clear()
+        _collector.GetPageGrid().Rows.Clear()
         For Each ob In Mis
             Dim Mission As AcquisitionTask = ob.Value
-            Dim i As Integer = _collector.GetMissionGrid().Rows.Add
-            Dim row As DataGridViewRow = _collector.GetMissionGrid().Rows(i)
+            Dim i As Integer = _collector.GetPageGrid().Rows.Add
+            Dim row As DataGridViewRow = _collector.GetPageGrid().Rows(i)
             row.Cells("任务类型").Value = Mission.GetExecute()
 
 
@@ -337,17 +337,17 @@ js:
             row.Cells(StringTable.GetString(-1793857709)).Value = Mission.GetPage().Y
             row.Cells("状态").Value = Mission.GetState().ToString()
 
-            Mission.SetListRow(_collector.GetMissionGrid().Rows(i))
-            _collector.GetMissionGrid().Rows(i).Tag = Mission
+            Mission.SetListRow(_collector.GetPageGrid().Rows(i))
+            _collector.GetPageGrid().Rows(i).Tag = Mission
         Next
     End Sub
     Public Sub Showssion(ByVal Mis As List(Of AcquisitionTask))
         Dim i As Integer
-        _collector.GetMissionGrid().Rows.Clear()
+        _collector.GetPageGrid().Rows.Clear()
         For a As Integer = 0 To Mis.Count - 1
             Dim Mission As AcquisitionTask = Mis(a)
-            i = _collector.GetMissionGrid().Rows.Add
-            Dim row As DataGridViewRow = _collector.GetMissionGrid().Rows(i)
+            i = _collector.GetPageGrid().Rows.Add
+            Dim row As DataGridViewRow = _collector.GetPageGrid().Rows(i)
             row.Cells("任务类型").Value = Mission.GetExecute()
 
             row.Cells("ID").Value = Mission.GetCaption()
@@ -369,11 +369,11 @@ js:
             row.Cells(StringTable.GetString(-1793857709)).Value = Mission.GetPage().Y
             row.Cells("状态").Value = Mission.GetState().ToString()
 
-            _collector.GetMissionGrid().Rows(i).Tag = Mission
+            _collector.GetPageGrid().Rows(i).Tag = Mission
         Next
     End Sub
 
-    Private Sub TreeNodeSelected(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles Mform.RuningMessageCom
+    Private Sub TreeNodeSelected(ByVal sender As Object, ByVal e As TreeViewEventArgs)
         If e.Node.Tag IsNot Nothing Then
             ' Tag is typed as Object, so the overload is chosen at run time from the Tag's actual
             ' type.

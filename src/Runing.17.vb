@@ -75,7 +75,7 @@ Partial Public Module Runing
         If EditChooseMissions.Count > 0 Then
             Dim userarr As New List(Of String)
             ' Per-task fields are editable only when exactly one task is selected.
-            _collector.GetSingleTaskControl().Enabled = EditChooseMissions.Count = 1
+            _collector.GetListPanel().Enabled = EditChooseMissions.Count = 1
             _collector.GetConfigTextBox().Enabled = EditChooseMissions.Count = 1
             _collector.GetRuleTree().SelectedNode = Nothing
             For Each our As AcquisitionTask In EditChooseMissions
@@ -113,23 +113,23 @@ Partial Public Module Runing
                             If Not userarr.Contains("最低价") Then userarr.Add("最低价")
                         Else
                             If Not userarr.Contains("最低价") Then
-                                If .GetMaxPriceUpDown().Value = 0 Then
+                                If .GetDelayUpDown().Value = 0 Then
                                     .GetRetryUpDown().Value = 1
                                 End If
                                 .GetRetryUpDown().Value = cuus.X
                             End If
                         End If
-                        If notFirst AndAlso .GetMaxPriceUpDown().Value <> cuus.Y Then
-                            .GetMaxPriceUpDown().ResetText()
+                        If notFirst AndAlso .GetDelayUpDown().Value <> cuus.Y Then
+                            .GetDelayUpDown().ResetText()
 
                             If Not userarr.Contains("最低价") Then userarr.Add("最低价")
                         Else
 
                             If Not userarr.Contains("最低价") Then
                                 If .GetRetryUpDown().Value = 0 Then
-                                    .GetMaxPriceUpDown().Value = 1
+                                    .GetDelayUpDown().Value = 1
                                 End If
-                                .GetMaxPriceUpDown().Value = cuus.Y
+                                .GetDelayUpDown().Value = cuus.Y
                             End If
                         End If
                     End If
@@ -137,20 +137,20 @@ Partial Public Module Runing
                     If notFirst AndAlso .GetSecondarySource().GetCheckState() <> our.GetUploadRules().PseTitle Then .GetSecondarySource().SetCheckState(2) Else .GetSecondarySource().SetCheckState(IIf(our.GetUploadRules().PseTitle, 1, 0))
                     ' A later task with a different database clears the class selection, the rule
                     ' tree and the selected task text.
-                    If notFirst AndAlso .GetLocalClassTree().SelectedNode IsNot Nothing AndAlso .GetLocalClassTree().SelectedNode.Text <> our.GetUploadRules().Database Then
-                        .GetLocalClassTree().SelectedNode = Nothing : .GetRuleTree().Nodes.Clear() : .GetSelectedTaskTextBox().Text = String.Empty
+                    If notFirst AndAlso .GetChapterTree().SelectedNode IsNot Nothing AndAlso .GetChapterTree().SelectedNode.Text <> our.GetUploadRules().Database Then
+                        .GetChapterTree().SelectedNode = Nothing : .GetRuleTree().Nodes.Clear() : .GetKeywordTextBox().Text = String.Empty
                     Else
                         ' The "任务" marker selects the database node once, from the first task that
                         ' reaches here.
                         If Not userarr.Contains("任务") Then
-                            .GetLocalClassTree().SelectedNode = .GetLocalClassTree().Nodes(our.GetUploadRules().Database)
+                            .GetChapterTree().SelectedNode = .GetChapterTree().Nodes(our.GetUploadRules().Database)
                             If Not userarr.Contains("任务") Then userarr.Add("任务")
                         End If
                     End If
-                    If .GetLocalClassTree().SelectedNode IsNot Nothing Then
+                    If .GetChapterTree().SelectedNode IsNot Nothing Then
 
                         If notFirst AndAlso .GetRuleTree().SelectedNode IsNot Nothing AndAlso .GetRuleTree().SelectedNode.FullPath <> our.GetUploadRules().TypeName Then
-                            .GetRuleTree().SelectedNode = Nothing : .GetSelectedTaskTextBox().Text = String.Empty
+                            .GetRuleTree().SelectedNode = Nothing : .GetKeywordTextBox().Text = String.Empty
                         Else
                             If Not userarr.Contains("补充分类") Then
                                 ' The type is a full tree path; if no node matches, the selection
@@ -175,13 +175,13 @@ Partial Public Module Runing
                                 ' The 逛统计 tree is built only while GuangClassify is still Nothing
                                 ' and category data is loaded.
                                 If GuangClassify Is Nothing AndAlso _categories.GuangClassify IsNot Nothing Then
-                                    BuildAitaobaoTree(_categories.GuangClassify, False)
+                                    BuildGuangTree(_categories.GuangClassify, False)
                                 End If
                             Case "爱淘宝"
                                 BuildAitaobaoTree(_categories.AitaobaoClassify, False)
                             Case "指定"
-                                .GetUrlListBox().Items.Clear()
-                                .GetUrlListBox().Items.AddRange(our.URLAcquisition.ToArray)
+                                .GetKeywordListBox().Items.Clear()
+                                .GetKeywordListBox().Items.AddRange(our.URLAcquisition.ToArray)
 
                         End Select
                         If .GetSiteTree().Nodes.Count > 0 Then
@@ -211,14 +211,14 @@ Partial Public Module Runing
                 .GetQuaternarySource().SetCheckState(0)
                 .GetFifthSource().SetCheckState(0)
                 .GetRetryUpDown().Value = 0
-                .GetMaxPriceUpDown().Value = 0
+                .GetDelayUpDown().Value = 0
                 .GetPageSizeUpDown().Value = 0
-                .GetLocalClassTree().SelectedNode = Nothing
+                .GetChapterTree().SelectedNode = Nothing
                 .GetSiteTree().SelectedNode = Nothing
                 .GetSiteTree().CollapseAll()
                 .GetFilterTextBox().Text = String.Empty
                 .GetRuleTree().Nodes.Clear()
-                .GetSelectedTaskTextBox().Text = String.Empty
+                .GetKeywordTextBox().Text = String.Empty
                 .GetConfigTextBox().Text = String.Empty
             End With
         End If

@@ -5,32 +5,32 @@ Imports System.Text
 Partial Public Module Runing
 #Region "淘宝采集"
     Private Sub OnHeaderCellClick(ByVal e As Object, ByVal as_ As System.Windows.Forms.DataGridViewCellEventArgs)
-        If GetTaskGrid().Rows.Count = 0 OrElse GetTaskGrid().CurrentRow Is Nothing Then Exit Sub
+        If _collector.GetPageGrid().Rows.Count = 0 OrElse _collector.GetPageGrid().CurrentRow Is Nothing Then Exit Sub
         ' The flag starts True and is flipped before use, so the first click on the column-0
         ' header clears every tick and the next one sets them all.
         Static _menuWired As Boolean = True
         If as_.ColumnIndex = 0 AndAlso as_.RowIndex < 0 Then
             _menuWired = Not _menuWired
-            GetTaskGrid().CurrentRow.Cells(1).Selected = True
-            For i As Integer = 0 To GetTaskGrid().Rows.Count - 1
-                GetTaskGrid().Rows(i).Cells("col_C网站").Value = _menuWired
-                DirectCast(GetTaskGrid().Rows(i).Tag, AcquisitionTask).SetExecute(_menuWired)
+            _collector.GetPageGrid().CurrentRow.Cells(1).Selected = True
+            For i As Integer = 0 To _collector.GetPageGrid().Rows.Count - 1
+                _collector.GetPageGrid().Rows(i).Cells("col_C网站").Value = _menuWired
+                DirectCast(_collector.GetPageGrid().Rows(i).Tag, AcquisitionTask).SetExecute(_menuWired)
             Next
         ElseIf as_.ColumnIndex = 7 AndAlso as_.RowIndex < 0 Then
             ' This flag starts False, so the first click on the column-7 header ticks every row
             ' for batch editing.
             Static _chooseAllChecked As Boolean
             _chooseAllChecked = Not _chooseAllChecked
-            GetTaskGrid().CurrentRow.Cells(1).Selected = True
+            _collector.GetPageGrid().CurrentRow.Cells(1).Selected = True
             If EditChooseMissions Is Nothing Then EditChooseMissions = New List(Of AcquisitionTask)
             ' The selection is rebuilt from scratch on every click. EditValue is not created here,
             ' so it must already be assigned before this runs.
             EditChooseMissions.Clear()
             EditValue.Clear()
-            For i As Integer = 0 To GetTaskGrid().Rows.Count - 1
-                GetTaskGrid().Rows(i).Cells("col_批量编辑").Value = _chooseAllChecked
+            For i As Integer = 0 To _collector.GetPageGrid().Rows.Count - 1
+                _collector.GetPageGrid().Rows(i).Cells("col_批量编辑").Value = _chooseAllChecked
                 ' Every row's Tag must hold an AcquisitionTask.
-                If _chooseAllChecked Then EditChooseMissions.Add(GetTaskGrid().Rows(i).Tag)
+                If _chooseAllChecked Then EditChooseMissions.Add(_collector.GetPageGrid().Rows(i).Tag)
             Next
             If ForceEditMessage AndAlso _collector.GetExportSplitButton().Tag IsNot Nothing Then EditMessions()
         End If
@@ -39,17 +39,17 @@ Partial Public Module Runing
         If as_.ColumnIndex = 0 AndAlso as_.RowIndex >= 0 Then
             ' EditedFormattedValue is read because the click arrives before the checkbox edit is
             ' committed, so Value would still hold the old state.
-            Dim b As Boolean = GetTaskGrid().Rows(as_.RowIndex).Cells("col_C网站").EditedFormattedValue
-            DirectCast(GetTaskGrid().Rows(as_.RowIndex).Tag, AcquisitionTask).SetExecute(b)
+            Dim b As Boolean = _collector.GetPageGrid().Rows(as_.RowIndex).Cells("col_C网站").EditedFormattedValue
+            DirectCast(_collector.GetPageGrid().Rows(as_.RowIndex).Tag, AcquisitionTask).SetExecute(b)
         ElseIf as_.ColumnIndex = 7 AndAlso as_.RowIndex >= 0 Then
             If EditChooseMissions Is Nothing Then EditChooseMissions = New List(Of AcquisitionTask)
             EditChooseMissions.Clear()
             EditValue.Clear()
-            For i As Integer = 0 To GetTaskGrid().Rows.Count - 1
+            For i As Integer = 0 To _collector.GetPageGrid().Rows.Count - 1
                 ' Uses the pending edited state for the same reason. The clicked row's new tick is
                 ' only visible through EditedFormattedValue.
-                If GetTaskGrid().Rows(i).Cells("col_批量编辑").EditedFormattedValue Then
-                    EditChooseMissions.Add(GetTaskGrid().Rows(i).Tag)
+                If _collector.GetPageGrid().Rows(i).Cells("col_批量编辑").EditedFormattedValue Then
+                    EditChooseMissions.Add(_collector.GetPageGrid().Rows(i).Tag)
                 End If
             Next
             If ForceEditMessage AndAlso _collector.GetExportSplitButton().Tag IsNot Nothing Then EditMessions()
@@ -96,7 +96,7 @@ Partial Public Module Runing
             Select Case indexs
                 Case 0
                     _collector.GetTargetGroup().Visible = True
-                    _collector.GetPageRangePanel().Visible = False
+                    _collector.GetKeywordGroup().Visible = False
                     ' Cached categories are rebuilt locally. Start is offered only when a download
                     ' is still needed.
                     If GuangClassify Is Nothing Then
@@ -107,7 +107,7 @@ Partial Public Module Runing
                     End If
                 Case 1
                     _collector.GetTargetGroup().Visible = True
-                    _collector.GetPageRangePanel().Visible = False
+                    _collector.GetKeywordGroup().Visible = False
                     If AitaobaoClassify Is Nothing Then
                         _collector.GetStartButton().Enabled = True
                     Else
@@ -116,8 +116,8 @@ Partial Public Module Runing
                     End If
                 Case 2
                     _collector.GetTargetGroup().Visible = False
-                    _collector.GetPageRangePanel().Visible = True
-                    _collector.GetPageRangePanel().Dock = DockStyle.Fill
+                    _collector.GetKeywordGroup().Visible = True
+                    _collector.GetKeywordGroup().Dock = DockStyle.Fill
             End Select
             ' The end page stays editable unless the selected item's text is exactly this string.
             _collector.结束页码NumericUpDown.Enabled = Not (_collector.采集网站ComboBox.SelectedItem = "设置采集页码")
@@ -187,7 +187,7 @@ Partial Public Module Runing
                 Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "已读取商品类别:" & st, False, -1, -1)
                 hb = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String)))
                 lvi = tmps.Groups(1).Value
-                doc0 = GetXmlDoc(lvi, Encoding.Default, Nothing, Nothing)
+                doc0 = 公共.GetXmlDocument(lvi, Encoding.Default, Nothing, Nothing)
                 lindex2 = doc0.SelectNodes("//li")
                 dpv = New Dictionary(Of String, String)
                 dpv.Add("URL", "http://users.mjzj.com/" & lvi.Split("?")(1))

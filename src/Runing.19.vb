@@ -70,7 +70,7 @@ Partial Public Module Runing
                 If DicDictionary1.Count = 0 Then
                     MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     MeilishuoClassify = Nothing
-                    Mform.Invoke(New CategoriesUpdate(AddressOf BuildAitaobaoTree), MeilishuoClassify, True)
+                    Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MeilishuoClassify, True)
                     Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
                     Exit Sub
                 Else
@@ -118,7 +118,7 @@ Partial Public Module Runing
                 If DicDictionary1.Count = 0 Then
                     MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     MeilishuoClassify = Nothing
-                    Mform.Invoke(New CategoriesUpdate(AddressOf BuildAitaobaoTree), MeilishuoClassify, True)
+                    Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MeilishuoClassify, True)
                     Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
                     Exit Sub
                 Else
@@ -131,7 +131,7 @@ Partial Public Module Runing
         ' of _categories, so it also rewrites the other two sites' trees.
         _categories.MeilishuoClassify = MeilishuoClassify
         _categories.Save2()
-        Mform.Invoke(New CategoriesUpdate(AddressOf BuildAitaobaoTree), MeilishuoClassify, False)
+        Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MeilishuoClassify, False)
         Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
     End Sub
 
@@ -222,10 +222,10 @@ Partial Public Module Runing
         Try
             _categories.MogujieClassify = MogujieClassify
             _categories.Save2()
-            Mform.Invoke(New CategoriesUpdate(AddressOf BuildAitaobaoTree), MogujieClassify, False)
+            Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MogujieClassify, False)
         Catch ex As Exception
             AitaobaoClassify = Nothing
-            Mform.Invoke(New CategoriesUpdate(AddressOf BuildAitaobaoTree), MogujieClassify, True)
+            Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MogujieClassify, True)
             MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
         Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
@@ -294,21 +294,21 @@ Partial Public Module Runing
     ''' AppInfo.DataBases.
     ''' </summary>
     Private Sub OnDeleteCategoryClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        If _collector.AppINTreeView.SelectedNode Is Nothing Then
+        If _collector.GetChapterTree().SelectedNode Is Nothing Then
             MessageBox.Show("您还没有选择要删除的数据库名称,请选择后操作", "提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         Else
-            If MessageBox.Show("数据库：" & _collector.AppINTreeView.SelectedNode.Text & ",删除后将不可恢复,", "提示", MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = DialogResult.OK Then
+            If MessageBox.Show("数据库：" & _collector.GetChapterTree().SelectedNode.Text & ",删除后将不可恢复,", "提示", MessageBoxButtons.OKCancel, MessageBoxIcon.Exclamation) = DialogResult.OK Then
                 ' The stores are cleared and saved before the node is removed from the tree, so
                 ' the node stays visible if a save throws.
-                If _categoryCache.ContainsKey(_collector.AppINTreeView.SelectedNode.Text) Then _categoryCache.Remove(_collector.AppINTreeView.SelectedNode.Text)
-                If _categories.MyDomainCategory.ContainsKey(_collector.AppINTreeView.SelectedNode.Text) Then
-                    _categories.MyDomainCategory.Remove(_collector.AppINTreeView.SelectedNode.Text)
+                If _categoryCache.ContainsKey(_collector.GetChapterTree().SelectedNode.Text) Then _categoryCache.Remove(_collector.GetChapterTree().SelectedNode.Text)
+                If _categories.MyDomainCategory.ContainsKey(_collector.GetChapterTree().SelectedNode.Text) Then
+                    _categories.MyDomainCategory.Remove(_collector.GetChapterTree().SelectedNode.Text)
                     ' Save2 runs only when MyDomainCategory actually held the name.
                     _categories.Save2()
                 End If
-                AppInfo.DataBases.Remove(_collector.AppINTreeView.SelectedNode.Text)
+                AppInfo.DataBases.Remove(_collector.GetChapterTree().SelectedNode.Text)
                 AppInfo.Save()
-                _collector.AppINTreeView.Nodes.Remove(_collector.AppINTreeView.SelectedNode)
+                _collector.GetChapterTree().Nodes.Remove(_collector.GetChapterTree().SelectedNode)
             End If
         End If
     End Sub
@@ -318,9 +318,9 @@ Partial Public Module Runing
     ''' so the delete handler and Nodes.Find can use it.
     ''' </summary>
     Public Sub UpDomainNameInfo()
-        _collector.AppINTreeView.Nodes.Clear()
+        _collector.GetChapterTree().Nodes.Clear()
         For Each appiMy As KeyValuePair(Of String, ApplicationData.DataBaseConfig) In AppInfo.DataBases
-            Dim AppINTNode As TreeNode = _collector.AppINTreeView.Nodes.Add(appiMy.Key)
+            Dim AppINTNode As TreeNode = _collector.GetChapterTree().Nodes.Add(appiMy.Key)
             AppINTNode.Name = appiMy.Key
         Next
     End Sub

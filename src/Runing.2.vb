@@ -21,8 +21,8 @@ Partial Public Module Runing
                 End If
             Next
             If abcd = False Then
-                GetStartButton().Text = "开始检测"
-                GetStartButton().Image = LocalizedResources.LoadBitmap29()
+                开始采集Button.Text = "开始检测"
+                开始采集Button.Image = LocalizedResources.LoadBitmap29()
                 Mform.StartCheckToolStripMenuItem.Text = "开始检测"
 
             End If
@@ -51,7 +51,7 @@ Partial Public Module Runing
 
                 ' The value each progress call returns is passed into the next call; -1 is the
                 ' starting value.
-                k = Mform.Invoke(New ProgressCallback(AddressOf ReportProgress01), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & "记录NO." & (e.Records.Count - ik) & "条记录没", k)
+                k = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & "记录NO." & (e.Records.Count - ik) & "条记录没", k)
                 Dim stk As String = e.Records(ik).GetLink()
                 ' An unresolved http link drops the record only when the task is limited to
                 ' shopping items.
@@ -68,7 +68,7 @@ Partial Public Module Runing
                         If e.Task.GetOnlyShopping() Then
                             taobaoke.Add(e.Records(ik))
                             zk += 1
-                            zl = Mform.Invoke(New ProgressCallback(AddressOf ReportProgress02), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & ",第" & zk & "条不是淘客链接，丢弃~", zl)
+                            zl = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & ",第" & zk & "条不是淘客链接，丢弃~", zl)
                         End If
                     End If
                 ElseIf stk.Contains("s.click.taobao.com") Then
@@ -82,14 +82,14 @@ Partial Public Module Runing
                     Else
                         taobaoke.Add(e.Records(ik))
                         zk += 1
-                        zl = Mform.Invoke(New ProgressCallback(AddressOf ReportProgress03), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & ",第" & zk & "条不是淘客链接，丢弃~", zl)
+                        zl = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & ",第" & zk & "条不是淘客链接，丢弃~", zl)
                     End If
 
                 Else
                     If e.Task.GetOnlyShopping() Then
                         taobaoke.Add(e.Records(ik))
                         zk += 1
-                        zl = Mform.Invoke(New ProgressCallback(AddressOf ReportProgress04), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & ",第" & zk & "条不是淘客链接，丢弃~", zl)
+                        zl = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & ",第" & zk & "条不是淘客链接，丢弃~", zl)
                     End If
                 End If
                 Threading.Thread.Sleep(200)
@@ -127,7 +127,7 @@ Partial Public Module Runing
                 ' With no usable node, all records are cleared and the method returns without
                 ' SaveResult or FinishRun.
                 If poesjk.Task.WebInterface.IsAvailable = False Then
-                    Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage06), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "一个可用的ＤＺ结点都没有")
+                    Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "一个可用的ＤＺ结点都没有")
                     poesjk.Records.Clear()
                     poesjk.ErrRecords.Clear()
                     Exit Sub
@@ -140,14 +140,14 @@ Partial Public Module Runing
 
                     If Not poesjk.UploadRule.Pid Is Nothing Then
                         S8GetTaokeLink(poesjk)
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage07), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "生成淘客链接完成")
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "生成淘客链接完成")
                         If poesjk.Task.GetPicLocation().Length > 0 Then
-                            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage08), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始下载图片...........")
+                            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始下载图片...........")
                             DownLoadFile(poesjk)
                         End If
                         sublog = 11
                         If AcquisitionUp Then
-                            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage09), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始上传........")
+                            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始上传........")
                             Select Case poesjk.UploadRule.SystemType
                                 ' Only DZ gets thumbnails after upload. Any other SystemType
                                 ' uploads nothing.
@@ -156,7 +156,7 @@ Partial Public Module Runing
 
                                 Case 公共.Website.CMSTYPE.DZ
                                     Dz_UpLoadData(poesjk)
-                                    Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage10), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始描绘缩略图.........")
+                                    Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始描绘缩略图.........")
                                     DwonLoadLitPicFoDz(poesjk)
                                 Case 公共.Website.CMSTYPE.PHPCMS
                                     PhpCMS_UpLoadData(poesjk)
@@ -240,31 +240,31 @@ Partial Public Module Runing
                         ' non-empty. The remaining count is pss.Count - iy, so 10 records show 10
                         ' at the first one.
                         If poesjk.Task.GetRatePage() > 0 AndAlso pss(iy).GetId().Length > 0 Then
-                            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage11), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "正在采集" & pss(iy).GetId() & "的评论.....")
+                            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "正在采集" & pss(iy).GetId() & "的评论.....")
 
                             GetRates(pss(iy))
-                            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage12), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "采集到评论" & pss(iy).Rates.Count & "条，剩下" & (pss.Count - iy) & "条记录没")
+                            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "采集到评论" & pss(iy).Rates.Count & "条，剩下" & (pss.Count - iy) & "条记录没")
                         Else
-                            i = Mform.Invoke(New ProgressCallback(AddressOf ReportProgress05), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & "记录NO." & (pss.Count - iy) & "条记录没", i)
+                            i = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "——" & e.Task.Line & "记录NO." & (pss.Count - iy) & "条记录没", i)
                         End If
 
 
                     Next
 
                     If poesjk.Task.GetPicLocation().Length > 0 Then
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage13), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始下载图片...........")
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始下载图片...........")
                         DownLoadFile(poesjk)
                     End If
                     sublog = 11
                     If AcquisitionUp Then
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage14), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始上传........")
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始上传........")
                         Select Case poesjk.UploadRule.SystemType
                             Case 公共.Website.CMSTYPE.帝国
                                 Dede_UpLoadData(poesjk)
 
                             Case 公共.Website.CMSTYPE.DZ
                                 Dz_UpLoadData(poesjk)
-                                Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage15), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始描绘缩略图.........")
+                                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始描绘缩略图.........")
                                 DwonLoadLitPicFoDz(poesjk)
                             Case 公共.Website.CMSTYPE.PHPCMS
 
@@ -280,12 +280,12 @@ Partial Public Module Runing
             End If
 
             sublog = 13
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage16), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "上传完毕,进入下一轮的采集~ _(:з」∠)_~~")
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "上传完毕,进入下一轮的采集~ _(:з」∠)_~~")
             poesjk.Task.FinishRun()
             mx = String.Empty
         Catch ex As Exception
             ' On failure FinishRun is not called.
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage17), TimeOfDay.TimeOfDay.ToString & "——上传记录出错~！请重试~ _(:з」∠)_~~")
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——上传记录出错~！请重试~ _(:з」∠)_~~")
 
             ForwardMessage("上上传失败原因：" & ex.Message & "——>" & sublog)
 

@@ -32,6 +32,11 @@ Partial Public Module Runing
             上传图片失败 = 4
             上传略缩图失败 = 5
             导入数据库失败 = 6
+            FailCreateFolder = 7
+            淘客链接获取失败 = 8
+            PicDownloadFailed = 下载图片失败
+            PicUploadFailed = 上传图片失败
+            FailUploadImage = 上传图片失败
         End Enum
         ''' <summary>
         ''' There is no Equals override, so list lookups such as ErrRecords.Contains compare

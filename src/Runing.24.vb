@@ -349,164 +349,64 @@ Partial Public Module Runing
         Public Function Save() As Boolean
             Try
                 Dim oXmlDom As New System.Xml.XmlDocument()
-                Dim xmlDec As System.Xml.XmlDeclaration
-                xmlDec = oXmlDom.CreateXmlDeclaration("1.0", String.Empty, String.Empty)
-                xmlDec.Encoding = "UTF-8"
-
-                Dim rootNode As System.Xml.XmlNode
-                rootNode = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "Runing", String.Empty)
-
-                Dim mXmlelem As Xml.XmlElement
-
-                Dim mXmlNode1, mXmlNode2, mXmlNode3, mXmlNode4, mXmlNode5 As Xml.XmlNode
-                mXmlNode1 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "SourceDatabases", String.Empty)
-                mXmlNode2 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "WaterMarkers", String.Empty)
-                mXmlNode3 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "PicZoomers", String.Empty)
-                mXmlNode4 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "Thumbnailers", String.Empty)
-                mXmlNode5 = oXmlDom.CreateNode(Xml.XmlNodeType.Element, "BodyCodes", String.Empty)
-
-                ' Only each value's content is written, never the dictionary key.
+                Dim rootNode As System.Xml.XmlNode = oXmlDom.AppendChild(oXmlDom.CreateElement("Runing"))
+                ' The sections and element names are those Load reads back.
+                Dim section As Func(Of String, Xml.XmlNode) = Function(name) rootNode.AppendChild(oXmlDom.CreateElement(name))
+                Dim add As Func(Of Xml.XmlNode, String, Object, Xml.XmlNode) = Function(parent, name, value)
+                                                                                   Dim element = parent.AppendChild(oXmlDom.CreateElement(name))
+                                                                                   If value IsNot Nothing Then element.InnerText = CStr(value)
+                                                                                   Return element
+                                                                               End Function
+                Dim addPoint As Action(Of Xml.XmlNode, String, Point) = Sub(parent, name, value)
+                                                                             Dim element = add(parent, name, Nothing)
+                                                                             add(element, "X", value.X)
+                                                                             add(element, "Y", value.Y)
+                                                                         End Sub
+                Dim mXmlNode1 = section("DataBases")
                 For Each dataBase As KeyValuePair(Of String, DataBaseConfig) In Me.DataBases
-                    Dim mXmlnode As Xml.XmlNode
-                    mXmlnode = oXmlDom.CreateElement("Cites")
-                    mXmlelem = oXmlDom.CreateElement("DataBase")
-                    mXmlelem.InnerText = dataBase.Value.GetSetups
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("DatabaseType")
-                    ' CByte throws OverflowException if SourceType falls outside 0 to 255, and the
-                    ' whole save then returns False.
-                    mXmlelem.InnerText = CByte(dataBase.Value.SourceType)
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("排序")
-                    mXmlelem.InnerText = dataBase.Value.排序能力
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("数据处理能力")
-                    mXmlelem.InnerText = dataBase.Value.分页数据处理
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("对应关系")
-                    mXmlelem.InnerText = dataBase.Value.返回字段定义
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("计算算符")
-                    mXmlelem.InnerText = dataBase.Value.计算字段函数
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("运算符")
-                    mXmlelem.InnerText = dataBase.Value.Value转换
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("数据库初始值")
-                    mXmlelem.InnerText = dataBase.Value.数据库初始值
-                    mXmlnode.AppendChild(mXmlelem)
-                    ' The four optional 赋值到… entries and 数据库结束值 are left out when they are
-                    ' Nothing. A reader has to treat a missing element as Nothing, not as an empty
-                    ' string.
-                    If Not dataBase.Value.数据库结束值 Is Nothing Then
-                        mXmlelem = oXmlDom.CreateElement("数据库结束值")
-                        mXmlelem.InnerText = dataBase.Value.数据库结束值
-                        mXmlnode.AppendChild(mXmlelem)
-                    End If
-                    If Not dataBase.Value.赋值到二级数据库 Is Nothing Then
-                        mXmlelem = oXmlDom.CreateElement("赋值到二级数据库")
-                        mXmlelem.InnerText = dataBase.Value.赋值到二级数据库
-                        mXmlnode.AppendChild(mXmlelem)
-                    End If
-                    If Not dataBase.Value.赋值到三级数据库 Is Nothing Then
-                        mXmlelem = oXmlDom.CreateElement("赋值到三级数据库")
-                        mXmlelem.InnerText = dataBase.Value.赋值到三级数据库
-                        mXmlnode.AppendChild(mXmlelem)
-                    End If
-                    If Not dataBase.Value.赋值到四级数据库 Is Nothing Then
-                        mXmlelem = oXmlDom.CreateElement("赋值到四级数据库")
-                        mXmlelem.InnerText = dataBase.Value.赋值到四级数据库
-                        mXmlnode.AppendChild(mXmlelem)
-                    End If
-                    If Not dataBase.Value.赋值到五级数据库 Is Nothing Then
-                        mXmlelem = oXmlDom.CreateElement("赋值到五级数据库")
-                        mXmlelem.InnerText = dataBase.Value.赋值到五级数据库
-                        mXmlnode.AppendChild(mXmlelem)
-                    End If
-                    mXmlNode1.AppendChild(mXmlnode)
+                    Dim d = dataBase.Value, mXmlnode = add(mXmlNode1, "DataBase", Nothing)
+                    add(mXmlnode, "Caption", d.Caption)
+                    add(mXmlnode, "Server", d.Server)
+                    add(mXmlnode, "CodeName", d.CodeName)
+                    add(mXmlnode, "UserName", d.UserName)
+                    add(mXmlnode, "Password", d.Password)
+                    add(mXmlnode, "DataBase", d.DataBase)
+                    add(mXmlnode, "TableName", d.TableName)
+                    add(mXmlnode, "Type", CByte(d.DbType))
+                    ' Optional entries are left out when unset, as Load treats a missing element.
+                    If d.AppKey IsNot Nothing Then add(mXmlnode, "AppKey", d.AppKey)
+                    If d.AppSecret IsNot Nothing Then add(mXmlnode, StringTable.GetString(-1793910278), d.AppSecret)
+                    If d.Pid IsNot Nothing Then add(mXmlnode, StringTable.GetString(-1793910325), d.Pid)
+                    If d.IsTDJPid IsNot Nothing Then add(mXmlnode, StringTable.GetString(-1793910311), d.IsTDJPid)
+                    If d.AddSql IsNot Nothing Then add(mXmlnode, "AddSql", d.AddSql)
                 Next
+                Dim mXmlNode2 = section("DomainNames")
+                For Each domainName As String In Me.DomainNames
+                    add(mXmlNode2, "DomainName", domainName)
+                Next
+                Dim mXmlNode3 = section("WaterMarkCases")
                 For Each piczoomer As KeyValuePair(Of String, WaterMarkConfig) In Me.WaterMarkCases
-                    Dim mXmlnode As Xml.XmlNode
-                    mXmlnode = oXmlDom.CreateElement("Cites")
-                    mXmlelem = oXmlDom.CreateElement("DataBase")
-                    mXmlelem.InnerText = piczoomer.Value.GetSetups
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("DatabaseType")
-                    mXmlelem.InnerText = CByte(piczoomer.Value.SourceType)
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("WaterMarker")
-                    mXmlelem.InnerText = piczoomer.Value.WaterMarker
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("DlgWaterMarkZoome")
-                    mXmlelem.InnerText = CByte(piczoomer.Value.DlgWaterMarkZoome)
-                    mXmlnode.AppendChild(mXmlelem)
-                    Dim mXmlNode1_ As Xml.XmlNode
-                    mXmlNode1_ = oXmlDom.CreateElement("WaterMarkPosition")
-                    mXmlelem = oXmlDom.CreateElement("X")
-                    mXmlelem.InnerText = piczoomer.Value.WaterMarkPosition.X
-                    mXmlNode1_.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("Y")
-                    mXmlelem.InnerText = piczoomer.Value.WaterMarkPosition.Y
-                    mXmlNode1_.AppendChild(mXmlelem)
-                    mXmlnode.AppendChild(mXmlNode1_)
-                    mXmlNode2.AppendChild(mXmlnode)
+                    Dim mXmlnode = add(mXmlNode3, "WaterMarkCase", Nothing)
+                    add(mXmlnode, "Caption", piczoomer.Value.Caption)
+                    add(mXmlnode, "MarkImgPath", piczoomer.Value.MarkImgPath)
+                    add(mXmlnode, "MarkImgAplace", CByte(piczoomer.Value.MarkImgAplace))
+                    addPoint(mXmlnode, "Offset", piczoomer.Value.Offset)
                 Next
-                ' PicZoomCases and ThumbnailCases use the same "Cites"/"PicZoomerPosition" layout.
-                ' Only their parent element, PicZoomers or Thumbnailers, tells them apart.
-                For Each piczoomer As KeyValuePair(Of String, ThumbnailCase) In Me.PicZoomCases
-                    Dim mXmlnode As Xml.XmlNode
-                    mXmlnode = oXmlDom.CreateElement("Cites")
-                    mXmlelem = oXmlDom.CreateElement("DataBase")
-                    mXmlelem.InnerText = piczoomer.Value.GetSetups
-                    mXmlnode.AppendChild(mXmlelem)
-                    Dim mXmlNode1_ As Xml.XmlNode
-                    mXmlNode1_ = oXmlDom.CreateElement("PicZoomerPosition")
-                    mXmlelem = oXmlDom.CreateElement("X")
-                    mXmlelem.InnerText = piczoomer.Value.PicZoomerPosition.X
-                    mXmlNode1_.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("Y")
-                    mXmlelem.InnerText = piczoomer.Value.PicZoomerPosition.Y
-                    mXmlNode1_.AppendChild(mXmlelem)
-                    mXmlnode.AppendChild(mXmlNode1_)
-                    mXmlNode3.AppendChild(mXmlnode)
+                For Each cases In {New KeyValuePair(Of String, Dictionary(Of String, ThumbnailCase))("PicZoomCases", Me.PicZoomCases), New KeyValuePair(Of String, Dictionary(Of String, ThumbnailCase))("ThumbnailCases", Me.ThumbnailCases)}
+                    Dim mXmlNode4 = section(cases.Key)
+                    For Each piczoomer As KeyValuePair(Of String, ThumbnailCase) In cases.Value
+                        Dim mXmlnode = add(mXmlNode4, "Case", Nothing)
+                        add(mXmlnode, "Caption", piczoomer.Value.Caption)
+                        addPoint(mXmlnode, "Ration", piczoomer.Value.Ration)
+                    Next
                 Next
-                For Each piczoomer As KeyValuePair(Of String, ThumbnailCase) In Me.ThumbnailCases
-                    Dim mXmlnode As Xml.XmlNode
-                    mXmlnode = oXmlDom.CreateElement("Cites")
-                    mXmlelem = oXmlDom.CreateElement("DataBase")
-                    mXmlelem.InnerText = piczoomer.Value.GetSetups
-                    mXmlnode.AppendChild(mXmlelem)
-                    Dim mXmlNode1_ As Xml.XmlNode
-                    mXmlNode1_ = oXmlDom.CreateElement("PicZoomerPosition")
-                    mXmlelem = oXmlDom.CreateElement("X")
-                    mXmlelem.InnerText = piczoomer.Value.PicZoomerPosition.X
-                    mXmlNode1_.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("Y")
-                    mXmlelem.InnerText = piczoomer.Value.PicZoomerPosition.Y
-                    mXmlNode1_.AppendChild(mXmlelem)
-                    mXmlnode.AppendChild(mXmlNode1_)
-                    mXmlNode4.AppendChild(mXmlnode)
-                Next
+                Dim mXmlNode5 = section("BodyCodes")
                 For Each bodycode As KeyValuePair(Of String, BodyCodeEntry) In Me.BodyCodes
-                    Dim mXmlnode As Xml.XmlNode
-                    mXmlnode = oXmlDom.CreateElement("Codes")
-                    mXmlelem = oXmlDom.CreateElement("DataBase")
-                    mXmlelem.InnerText = bodycode.Value.GetSetups
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlelem = oXmlDom.CreateElement("Body")
-                    mXmlelem.InnerText = bodycode.Value.Body
-                    mXmlnode.AppendChild(mXmlelem)
-                    mXmlNode5.AppendChild(mXmlnode)
+                    Dim mXmlnode = add(mXmlNode5, "BodyCode", Nothing)
+                    add(mXmlnode, "Caption", bodycode.Value.Caption)
+                    add(mXmlnode, "PattenText", bodycode.Value.PattenText)
                 Next
-                ' The five group elements are attached even when their maps are empty, so the file
-                ' always holds all five sections, in this order.
-                rootNode.AppendChild(mXmlNode1)
-                rootNode.AppendChild(mXmlNode2)
-                rootNode.AppendChild(mXmlNode3)
-                rootNode.AppendChild(mXmlNode4)
-                rootNode.AppendChild(mXmlNode5)
-                oXmlDom.AppendChild(rootNode)
-                公共.写文件(oXmlDom.OuterXml, "环境设置", 公共.Data)
+                File.WriteAllText(Application.StartupPath & "\data.xml", oXmlDom.OuterXml, 公共.DefaultEncoding)
             Catch ex As Exception
                 Return False
             End Try

@@ -415,6 +415,11 @@ Partial Public Module Runing
         排队中
         定时执行
         忽略
+        排错中
+        错误
+        任务暂停
+        已结束
+        未开始
     End Enum
 
 

@@ -58,8 +58,8 @@ Partial Public Module Runing
             .Website = AT.GetWebsite
         End With
         Try
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage18), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908308) & AT.GetCaseName})
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage19), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908341)})
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908308) & AT.GetCaseName})
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908341)})
             ' Each configured page spans four request pages, so paging starts at X*4, or at 1 when
             ' X is 1 or less. For example, X = 3 starts at request page 12.
             pageIndex = CInt(IIf(AT.GetPage.X <= 1, 1, AT.GetPage.X * 4))
@@ -69,13 +69,13 @@ Partial Public Module Runing
             stepIndex = 1
             urlPrefix = CStr(IIf(AT.GetUrl.Contains(ResourceText.GetText(-1793908370)), ResourceText.GetText(-1793908360), ResourceText.GetText(-1793908423)))
             stepIndex = 2
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage20), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908487)})
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908487)})
             If AT.GetUploadRules.TagName.Length > 0 Then
                 result.Tags = New AcquisitionResult.AcquisitionTags
                 result.Tags.TagTitle = AT.GetUploadRules.Typeid
             End If
             ids = New List(Of String)
-            If ConfigAccess.GetSettings().WebSiteSaveID Then
+            If SettingsAccessor.GetSettings().WebSiteSaveID Then
                 If AT.WebInterface Is Nothing Then
                     AT.WebInterface = New 公共.Website(AT.GetUploadRules.Database, String.Empty, Nothing)
                 End If
@@ -125,7 +125,7 @@ Partial Public Module Runing
                     ' Progress is logged once per four request pages. For example, pageIndex 8 is
                     ' reported as Decimal.Round(2) + 1 = 3.
                     If pageIndex = 1 OrElse pageIndex Mod 4 = 0 Then
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage21), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908660) & IIf(pageIndex = 1, 1, Decimal.Round(CDec(pageIndex / 4)) + 1) & ResourceText.GetText(-1793908647)})
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908660) & IIf(pageIndex = 1, 1, Decimal.Round(CDec(pageIndex / 4)) + 1) & ResourceText.GetText(-1793908647)})
                     End If
                     ' The value returned by the form is passed back on the next failure report,
                     ' which starts again at -1 on each page.
@@ -152,7 +152,7 @@ Partial Public Module Runing
                                 ' failCount accumulates across all pages of the run and is never
                                 ' reset per page.
                                 failCount += 1
-                                progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportProgress06), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907839) & CStr(failCount) & ResourceText.GetText(-1793907818), progressLine}))
+                                progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907839) & CStr(failCount) & ResourceText.GetText(-1793907818), progressLine}))
                                 Continue For
                             End If
                             For j = 0 To entries.Count - 1
@@ -160,7 +160,7 @@ Partial Public Module Runing
                                     subItems = CType(CType(entries(j), Hashtable)(ResourceText.GetText(-1793907871)), ArrayList)
                                     If subItems Is Nothing Then
                                         failCount += 1
-                                        progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportProgress07), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907839) & CStr(failCount) & ResourceText.GetText(-1793907818), progressLine}))
+                                        progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907839) & CStr(failCount) & ResourceText.GetText(-1793907818), progressLine}))
                                         Continue For
                                     End If
                                     ' An empty sub-list counts as a failure only in shopping-only
@@ -168,7 +168,7 @@ Partial Public Module Runing
                                     ' information-record branch.
                                     If subItems.Count = 0 AndAlso AT.GetOnlyShopping Then
                                         failCount += 1
-                                        progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportProgress08), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907839) & CStr(failCount) & ResourceText.GetText(-1793907818), progressLine}))
+                                        progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907839) & CStr(failCount) & ResourceText.GetText(-1793907818), progressLine}))
                                         Continue For
                                     End If
                                     If subItems.Count > 0 And Not AT.GetOnlyInfomation Then
@@ -187,7 +187,7 @@ Partial Public Module Runing
                                                         price = "0"
                                                         If result.Task.GetOnlyShopping Then
                                                             If Not _eventsWired Then
-                                                                Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage22), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907900)})
+                                                                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907900)})
                                                             End If
                                                             _eventsWired = True
                                                             Continue For
@@ -249,7 +249,7 @@ Partial Public Module Runing
                                                         result.Records.Add(record)
                                                         ids.Add(itemId)
                                                         titles.Add(record.GetTitle)
-                                                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage23), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908018) & record.GetTitle})
+                                                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908018) & record.GetTitle})
                                                     End If
                                                 End If
                                             Catch ex As Exception
@@ -288,7 +288,7 @@ Partial Public Module Runing
                                                 result.Records.Add(infoRecord)
                                                 ids.Add(itemId)
                                                 titles.Add(infoRecord.GetTitle)
-                                                Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage24), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908018) & infoRecord.GetTitle})
+                                                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908018) & infoRecord.GetTitle})
                                             End If
                                         End If
                                     End If
@@ -310,12 +310,12 @@ Partial Public Module Runing
             Loop
             ' The saved ids are the ones loaded at the start plus those accepted in this run. This
             ' line runs only when the loop exits normally.
-            If ConfigAccess.GetSettings().WebSiteSaveID Then
+            If SettingsAccessor.GetSettings().WebSiteSaveID Then
                 AT.WebInterface.SavedIds = ids
             Else
-                result.Task.SetAcqTime(ids)
+                result.Task.SetCompleteResultId(ids)
             End If
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage25), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908060) & CStr(result.Records.Count) & ResourceText.GetText(-1793908085)})
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793908060) & CStr(result.Records.Count) & ResourceText.GetText(-1793908085)})
             stepIndex = 14
         Catch ex As Exception
             ' stepIndex shows how far the run got before the exception. The partial result is

@@ -191,7 +191,7 @@ Rty1:
 
 
             '---------------------------------------------------------------
-            AT.SetAcqTime(网址信息)
+            AT.SetCompleteResultId(网址信息)
             ' The count covers only new records, not the seeded ids.
             Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点采集完成,共采集到 " & AR.Records.Count.ToString & " 篇文章"})
         Catch ex As Exception
@@ -356,7 +356,7 @@ Rty1:
         If SettingsAccessor.GetSettings.WebSiteSaveID Then
             AT.WebInterface.akl = listh
         Else
-            AT.SetAcqTime(listh)
+            AT.SetCompleteResultId(listh)
         End If
         Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点采集完成,共采集到 " & Acq.Records.Count.ToString & " 篇文章"})
         Return Acq

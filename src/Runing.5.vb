@@ -159,7 +159,7 @@ Partial Public Module Runing
                         AcqR.ErrRecords.Add(AcqR.Records(i))
                         ' The remaining count is Records.Count - i, so it includes the current
                         ' record. For example, the first of 10 reports 10.
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage39), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & " " & AcqR.Records(i).GetId() & " 淘客链接获取失败 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取"})
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & " " & AcqR.Records(i).GetId() & " 淘客链接获取失败 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取"})
                         Continue For
                     End If
                     ' In this mode the link is only checked for presence on the service page.
@@ -170,7 +170,7 @@ Partial Public Module Runing
                             AcqR.Records(i).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.淘客链接获取失败)
                             AcqR.ErrRecords.Add(AcqR.Records(i))
                             k += 1
-                            Mform.Invoke(New ProgressCallback(AddressOf ReportProgress09), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & "序列" & k & " " & AcqR.Records(i).GetId() & " 宝贝页没有提交商品淘客链接 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取", j})
+                            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & "序列" & k & " " & AcqR.Records(i).GetId() & " 宝贝页没有提交商品淘客链接 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取", j})
                             Continue For
                         End If
                     Else
@@ -178,12 +178,12 @@ Partial Public Module Runing
                         If S8TC.Length = 0 Then
                             AcqR.Records(i).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.淘客链接获取失败)
                             AcqR.ErrRecords.Add(AcqR.Records(i))
-                            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage40), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & " " & AcqR.Records(i).GetId() & " 淘客链接获取失败 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取"})
+                            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & " " & AcqR.Records(i).GetId() & " 淘客链接获取失败 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取"})
                             Continue For
                         Else
                             AcqR.Records(i).SetLink(S8TC)
                             GetItemInfo(AcqR.Task.WebInterface, AcqR.Records(i).GetLink(), AcqR.Records(i))
-                            Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage41), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & AcqR.Records(i).GetId() & " 淘客链接获取成功 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取"})
+                            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & AcqR.Records(i).GetId() & " 淘客链接获取成功 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取"})
                         End If
                     End If
                 End If
@@ -238,12 +238,12 @@ Partial Public Module Runing
                 ' Reviews are fetched only when the task asks for at least one page and the record
                 ' has an id. A record without a review URL is only logged.
                 If AcqR.Task.GetRatePage() > 0 AndAlso AcqR.Records(i).GetId().Length > 0 Then
-                    Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage42), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & AcqR.Records(i).GetId() & " 开始获取评论"})
+                    Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & AcqR.Records(i).GetId() & " 开始获取评论"})
                     If AcqR.Records(i).GetRateUrl().Length > 0 Then
                         GetRates(AcqR.Records(i))
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage43), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & "评论获取完毕 获取到" & AcqR.Records(i).Rates.Count & "条评论 ----还有" & AcqR.Records.Count - i})
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & "评论获取完毕 获取到" & AcqR.Records(i).Rates.Count & "条评论 ----还有" & AcqR.Records.Count - i})
                     Else
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage44), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & "评论获取失败 免贵的亲,这是一个扯蛋的宝贝 ----还有" & AcqR.Records.Count - i})
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & "评论获取失败 免贵的亲,这是一个扯蛋的宝贝 ----还有" & AcqR.Records.Count - i})
                     End If
                 End If
             Catch ex As Exception

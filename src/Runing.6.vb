@@ -10,12 +10,12 @@ Partial Public Module Runing
 		Dim web As 公共.Website = AT.WebInterface
 		If web Is Nothing Then web = New 公共.Website(AT.GetUploadRules().Database, String.Empty, Nothing)
 		If web.Login = False Then
-			Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage45), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 账户未登录!")
+			Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 账户未登录!")
 			Return Nothing
 		End If
 		Dim UserSetingOK As String = ReadUrl("net.php?types=selectuser", Nothing, Nothing, Nothing, True, False, Nothing)
 		If UserSetingOK.Length = 0 Then
-			Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage46), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 没有设置采集规则或用户名，密码!")
+			Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 没有设置采集规则或用户名，密码!")
 			Return Nothing
 		End If
 		Dim AR As New AcquisitionResult(AT)
@@ -24,7 +24,7 @@ Partial Public Module Runing
 			.CaseName = AT.GetCaseName()
 			.Website = AT.GetWebsite()
 		End With
-		Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage47), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 开始处理任务：" & AT.GetCaseName())
+		Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 开始处理任务：" & AT.GetCaseName())
 		' Tags exist only when the rule has a TagName. PickTagsForRecord relies on this.
 		If AT.GetUploadRules().TagName.Length > 0 Then
 			AR.Tags = New AcquisitionResult.AcquisitionTags
@@ -51,7 +51,7 @@ Partial Public Module Runing
 					' page, so a run can span two folders.
 					Savepic = AT.GetPicLocation() & IIf(AT.GetPicLocation().Substring(AT.GetPicLocation().Length - 1, 1) <> IO.Path.DirectorySeparatorChar, IO.Path.DirectorySeparatorChar, String.Empty) & IIf(AR.UploadRule.SystemType = 公共.Website.SystemType.DedeCMS, PHPDateFormat(AT.GetUploadRules().AddonSavetype, Now), Format(Now, "yyyyMMdd")) & IO.Path.DirectorySeparatorChar
 				End If
-				Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage48), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 开始采集网址：" & AT.URLAcquisition(page))
+				Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 开始采集网址：" & AT.URLAcquisition(page))
 				Dim pageString As String = web.DownloadWebCode(AT.URLAcquisition(page), String.Empty)
 
 				' Each "|"-separated part of the user setting is one regex. Group 1 is the product
@@ -93,12 +93,12 @@ Partial Public Module Runing
 						Record.SetPicFtpUrl(AT.GetUploadRules().MediasDir)
 						Record.SetResult(AR)
 						Record.SetId(baike.Key)
-						Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage49), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取数据成功：" & Record.GetTitle())
+						Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取数据成功：" & Record.GetTitle())
 						AR.Records.Add(Record)
 						' The id is added at once so later pages in this run skip the same item.
 						buyList.Add(Record.GetId())
 					Else
-						Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage50), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取宝贝数据失败：" & baike.Value & " 可能宝贝已下架！")
+						Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取宝贝数据失败：" & baike.Value & " 可能宝贝已下架！")
 					End If
 				Next
 			Next
@@ -107,9 +107,9 @@ Partial Public Module Runing
 			If My.Settings.WebSiteSaveID Then
 				AT.WebInterface.SaveBuyID = buyList
 			Else
-				AR.Task.SetAcqTime(buyList)
+				AR.Task.SetCompleteResultId(buyList)
 			End If
-			Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage51), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 处理任务列表完成：共" & AR.Records.Count & "个")
+			Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 处理任务列表完成：共" & AR.Records.Count & "个")
 		Catch ex As Exception
 		End Try
 		' After an exception this still returns whatever records were collected. Only the login
@@ -245,12 +245,12 @@ Partial Public Module Runing
 		Try
 			If Not (I < 0 OrElse _logLines.Count < I) Then
 				_logLines(I) = sender
-				If ShowLog Then _collector.GetTxtShow().Lines = _logLines.ToArray
+				If ShowLog Then _collector.GetLogTextBox().Lines = _logLines.ToArray
 			Else
 				_logLines.Add(sender)
 				I = _logLines.Count - 1
 				If ShowLog Then
-					_collector.GetTxtShow().Lines = _logLines.ToArray
+					_collector.GetLogTextBox().Lines = _logLines.ToArray
 					_logBox.SelectionStart = _logBox.TextLength
 					_logBox.ScrollToCaret()
 				End If
@@ -269,7 +269,7 @@ Partial Public Module Runing
 					' msg is Nothing.
 					.Rows(id).Cells(tstep).Value = IIf(msg IsNot Nothing, msg, state)
 				End With
-				_collector.GetTxtShow().Text = _activeSite.TotalTask.ToString
+				_collector.GetLogTextBox().Text = _activeSite.TotalTask.ToString
 				_logBox.SelectionStart = _logBox.TextLength
 				_logBox.ScrollToCaret()
 			End If
@@ -288,15 +288,15 @@ Partial Public Module Runing
 				_logBox.Clear()
 				_logLines.Clear()
 				' Index 1 keeps the newest archive directly below the live entry.
-				_collector.GetShowView().Items.Insert(1, newtaskname)
-				If _collector.GetShowView().Visible = False Then
+				_collector.GetLogListBox().Items.Insert(1, newtaskname)
+				If _collector.GetLogListBox().Visible = False Then
 					_collector.GetToolTip1().ToolTipTitle = "切换显示"
-					_collector.GetToolTip1().Show("您可以在这切换要查看的任务", _collector.GetOwnerForm(), 5000)
+					_collector.GetToolTip1().Show("您可以在这切换要查看的任务", _collector.ParentForm, 5000)
 				End If
 			Else
-				If (_collector.GetShowView().Items.Count) = 0 OrElse _collector.GetShowView().Items(0) <> "实时全部任务" Then
-					_collector.GetShowView().Items.Insert(0, "实时全部任务")
-					_collector.GetShowView().SelectedIndex = 0
+				If (_collector.GetLogListBox().Items.Count) = 0 OrElse _collector.GetLogListBox().Items(0) <> "实时全部任务" Then
+					_collector.GetLogListBox().Items.Insert(0, "实时全部任务")
+					_collector.GetLogListBox().SelectedIndex = 0
 				End If
 			End If
 		End If
@@ -305,27 +305,27 @@ Partial Public Module Runing
 	''' Selecting an archived entry stops live updates. The selected text must be a key in
 	''' _logStore.
 	''' </summary>
-	Private Sub OnLogSelectionChanged(sender As Object, e As EventArgs) Handles Mform.RuningMessageCom
-		If _collector.GetShowView().SelectedIndex >= 0 Then
-			If _collector.GetShowView().SelectedItem = "实时全部任务" Then
+	Private Sub OnLogSelectionChanged(sender As Object, e As EventArgs)
+		If _collector.GetLogListBox().SelectedIndex >= 0 Then
+			If _collector.GetLogListBox().SelectedItem = "实时全部任务" Then
 				ShowLog = True
 			Else
 				ShowLog = False
-				_logBox.Text = _logStore(_collector.GetShowView().SelectedItem)
+				_logBox.Text = _logStore(_collector.GetLogListBox().SelectedItem)
 			End If
 		End If
 	End Sub
 	Private Sub OnLogDeleteClick(sender As Object, e As EventArgs)
-		If _collector.GetShowView().SelectedIndex >= 0 Then
-			Dim del As String = _collector.GetShowView().SelectedItem
+		If _collector.GetLogListBox().SelectedIndex >= 0 Then
+			Dim del As String = _collector.GetLogListBox().SelectedItem
 			If _logStore.ContainsKey(del) Then _logStore.Remove(del)
-			_collector.GetShowView().Items.Remove(del)
+			_collector.GetLogListBox().Items.Remove(del)
 		End If
 	End Sub
 	Private Sub OnLogClearClick(sender As Object, e As EventArgs)
 		' This also removes the live entry, which only SaveLogSession(True) puts back.
 		_logStore.Clear()
-		_collector.GetShowView().Items.Clear()
+		_collector.GetLogListBox().Items.Clear()
 	End Sub
 	''' <summary>
 	''' Tags are library entries found in the title, or in the first 30 synopsis characters when the

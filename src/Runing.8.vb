@@ -11,19 +11,19 @@ Partial Public Module Runing
             If Web Is Nothing Then
                 Web = New 公共.Website(AcqR.UploadRule.Database(), String.Empty, Nothing)
             End If
-            If Web.Connected = False Then Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage52), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793904145)) : Exit Sub
+            If Web.Connected = False Then Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793904145)) : Exit Sub
 
             Dim sqlstring As String = StringTable.GetString(-1793904166) + ModuleInterface.TablePrefix() + StringTable.GetString(-1793904197)
             Dim RsObj As DataTable = Web.Execute(sqlstring, RetuStr, False)
             If (RsObj Is Nothing) Then
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage53), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793904246))
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793904246))
                 Exit Sub
             End If
 
             Dim MaxID As Integer = If(((RsObj.Rows.Count <> 0) AndAlso Not IsDBNull(RsObj.Rows(0).Item(StringTable.GetString(-1793904285)))), CInt(RsObj.Rows(0).Item(StringTable.GetString(-1793904285))), 0)
             RsObj.Dispose()
             Dim Threadid As Integer = -1
-            Threadid = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportProgress10), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), Threadid))
+            Threadid = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), Threadid))
 
             Dim sqlTableName As String = ModuleInterface.TablePrefix()
             Dim ContentFeildname As String = AcqR.UploadRule.AddTable()
@@ -120,11 +120,11 @@ Partial Public Module Runing
                 If isRealtag = True Then
                     AcqR.Tags.Add(rd.GetTag(), MaxID)
                 End If
-                Mform.Invoke(New ProgressCallback(AddressOf ReportValue01), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(CDbl(rdkdj / al), StringTable.GetString(-1793903265)), Threadid)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(CDbl(rdkdj / al), StringTable.GetString(-1793903265)), Threadid)
 
             Next
 
-            Mform.Invoke(New LogCallback(AddressOf ReportStatus01), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903280))
+            Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903280))
 
             If Web.Execute(AB_Array, AcqR.Records, RetuStr) Then
                 If (isRealtag) Then
@@ -167,19 +167,19 @@ Partial Public Module Runing
                                 End Try
                             Next
                             RsObj.Dispose()
-                            Mform.Invoke(New LogCallback(AddressOf ReportStatus02), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902593))
+                            Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902593))
 
                             Web.ExecuteBatch(Join(tagll.ToArray, StringTable.GetString(-1793903238)), RetuStr)
                         Else
-                            Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus03), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902626))
+                            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902626))
                         End If
                     Else
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus04), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902626))
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902626))
                     End If
                 End If
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus05), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902659) & AcqR.ErrRecords.Count & StringTable.GetString(-1793902720))
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902659) & AcqR.ErrRecords.Count & StringTable.GetString(-1793902720))
             Else
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus06), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902699))
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902699))
             End If
         Catch ex As Exception
             ForwardMessage(StringTable.GetString(-1793908237) & ex.Message & StringTable.GetString(-1793902722) & headdi)

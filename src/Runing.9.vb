@@ -25,13 +25,13 @@ Partial Public Module Runing
                 m_Website = New Website(Tem, String.Empty, Nothing)
             End If
             If m_Website.IsLogin = False Then
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus07), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
                 Exit Sub
             End If
             Dim CategoryNum As Integer = -1
             ' Invoke is synchronous, so the category number it returns is available to the later
             ' progress calls; it starts at -1.
-            CategoryNum = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportValue02), TimeOfDay.TimeOfDay.ToString & ":创建采集分类", CategoryNum))
+            CategoryNum = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":创建采集分类", CategoryNum))
             Dim m_treeid As String = String.Empty
             Dim PageModel As ApplicationData.DataBaseConfig = m_Website.DataBase
             ' The row with the highest D_Data among 类型=1 rows gives the last serial number, and
@@ -40,7 +40,7 @@ Partial Public Module Runing
             Dim TaleD As DataTable = m_Website.ExecuteQuery(SQL, m_treeid, False)
             ' The table must hold at least one 类型=1 row, or the run stops here.
             If TaleD Is Nothing OrElse TaleD.Rows.Count = 0 Then
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus08), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
                 Exit Sub
             End If
             Dim Seriencode As Integer
@@ -51,12 +51,12 @@ Partial Public Module Runing
                 Seriencode = CType(TaleD.Rows(0).Item("D_Data"), Integer)
             End If
             TaleD.Dispose()
-            Mform.Invoke(New ProgressCallback(AddressOf ReportValue03), TimeOfDay.TimeOfDay.ToString & ":创建采集分类成功", CategoryNum)
+            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":创建采集分类成功", CategoryNum)
             SQL = "SELECT Top 1 TreeNo FROM " & PageModel.TableName & " WHERE ObjciType=8 and B_Hide=1"
             TaleD = m_Website.ExecuteQuery(SQL, m_treeid, False)
             ' A non-empty m_treeid after this query is treated as a failure and stops the upload.
             If m_treeid.Length > 0 Then
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus09), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
                 Exit Sub
             End If
             Dim albumNo As String = CType(TaleD.Rows(0).Item(0), String)
@@ -119,9 +119,9 @@ Partial Public Module Runing
                 End If
 
                 ' "P" formats the ratio as a percentage, e.g. 3 of 4 records shows about 75%.
-                Mform.Invoke(New ProgressCallback(AddressOf ReportValue04), TimeOfDay.TimeOfDay.ToString & ":分析新增记录  进度：" & Format((NowCount / TotalInt), "P"), CategoryNum)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":分析新增记录  进度：" & Format((NowCount / TotalInt), "P"), CategoryNum)
             Next
-            Mform.Invoke(New LogCallback(AddressOf ReportStatus10), TimeOfDay.TimeOfDay.ToString & ":准备上传数据")
+            Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":准备上传数据")
             Dim ReTureV As Boolean = m_Website.UploadRecords(InterfaceLS, AcqR.Records, m_treeid) '传输数据据
             ' Tags are sent only after the record upload reports success.
             If ReTureV Then
@@ -141,12 +141,12 @@ Partial Public Module Runing
                         SQL &= Join(Tagls1.ToArray, "|")
                         TagLs.Add(SQL)
                     Next
-                    Mform.Invoke(New LogCallback(AddressOf ReportStatus11), TimeOfDay.TimeOfDay.ToString & ":上传标签数据")
+                    Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":上传标签数据")
                     m_Website.UploadTags(Join(TagLs.ToArray, "|"), m_treeid)
                 End If
             End If
             ' The duplicate count is reported whether or not the upload succeeded.
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportStatus12), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线上架结果： 重复:" & AcqR.ErrRecords.Count & "条,主要有：产品页重复，采集地址重复，标题重复，图片重复，发布失败等等")
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线上架结果： 重复:" & AcqR.ErrRecords.Count & "条,主要有：产品页重复，采集地址重复，标题重复，图片重复，发布失败等等")
         Catch ex As Exception
             ForwardMessage("上传信息时出错，错误信息：" & ex.Message & vbCrLf & "当前行是：" & icont)
         End Try

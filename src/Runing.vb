@@ -84,11 +84,10 @@ Partial Public Module Runing
         Mform.小黑屋Button.Visible = True
         Mform.任务计划Button.Visible = True
         开始采集Button = Mform.开始采集Button
-        开始采集Button = _collector.开始采集Button
-        _logBox = _collector.LogRichTextBox
+        _logBox = _collector.GetLogTextBox()
         ' Setting Parent moves the control into the tree's Controls and out of its previous
         ' container.
-        _collector.分类选择Panel.Parent = _collector.GetRuleTree
+        _collector.GetThreadLabel().Parent = _collector.GetRuleTree
         _collector.GetProgressLabel.Parent = _collector.GetSiteTree
         WithOutChars = New List(Of Char)
         ' The file is optional. Each character in it, including line breaks, becomes one entry,
@@ -136,7 +135,7 @@ Partial Public Module Runing
         Else
             If 开始采集Button.Text = "等待开始" Then
                 If MessageBox.Show("任务处于等待开始时间中，确定停止此任务吗？", "等待开始", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Yes Then
-                    _collector.定时工具ToolStripMenuItem.Checked = False
+                    _collector.GetDepthCheckBox().Checked = False
                     StopTimeing()
                 Else
                     Exit Sub
@@ -152,7 +151,7 @@ Partial Public Module Runing
     End Sub
 
     Public Sub StopTimeing()
-        _collector.定时器.Stop()
+        _collector.GetTimer().Stop()
         ' The button returns to start mode only if no task is still 采集中. One running task keeps it
         ' in stop mode.
         For Each aTask As KeyValuePair(Of String, AcquisitionTask) In Missions
@@ -204,7 +203,7 @@ Partial Public Module Runing
                     aTask.Value.StateErrInfo = "没有存储数据库"
                     ' BeginInvoke queues the log line on the form's thread and returns at once.
                     ' When called from the UI thread, the line appears after this method finishes.
-                    Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage01), TimeOfDay.TimeOfDay.ToString & vbTab & aTask.Value.GetCaption() & "没有设置存储数据库，不允许运行此任务。")
+                    Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & vbTab & aTask.Value.GetCaption() & "没有设置存储数据库，不允许运行此任务。")
                     Continue For
                 End If
                 Dim ign As New List(Of String)
@@ -218,14 +217,14 @@ Partial Public Module Runing
                     If CInt(公共.RunningXiaoErCode) > 0 Then
                         aTask.Value.SetState(MissionState.忽略)
                         aTask.Value.StateErrInfo = "有任务正在等待小二验证，不允许开始任何京东采集任务。"
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage02), TimeOfDay.TimeOfDay.ToString & vbTab & aTask.Value.GetCaption() & "没有设置存储数据库，不允许运行此任务。")
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & vbTab & aTask.Value.GetCaption() & "没有设置存储数据库，不允许运行此任务。")
                         Continue For
                     End If
                 Else
                     If Not ign.Contains(CurrentSite) Then
                         aTask.Value.SetState(MissionState.忽略)
                         aTask.Value.StateErrInfo = "没有存储数据库"
-                        Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage03), TimeOfDay.TimeOfDay.ToString & vbTab & aTask.Value.GetCaption() & "没有设置存储数据库，不允许运行此任务。")
+                        Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & vbTab & aTask.Value.GetCaption() & "没有设置存储数据库，不允许运行此任务。")
                         Continue For
                     End If
                 End If
@@ -390,13 +389,13 @@ Partial Public Module Runing
             ' through ProcessRecords, and all other sites go through RunAcquisition.
             If Result IsNot Nothing AndAlso Result.Records.Count > 0 Then
                 If Task.GetWebsite() = "小二" Then
-                    Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage04), TimeOfDay.TimeOfDay.ToString & vbTab & Task.Line & "：开始将数据保存到数据库。")
+                    Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & vbTab & Task.Line & "：开始将数据保存到数据库。")
                     ProcessRecords(Result)
                 Else
                     RunAcquisition(Result)
                 End If
             Else
-                Mform.BeginInvoke(New LogCallback(AddressOf ReportMessage05), TimeOfDay.TimeOfDay.ToString & vbTab & Task.Line & "：本页未获取到任何数据，停止任务。")
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & vbTab & Task.Line & "：本页未获取到任何数据，停止任务。")
                 Task.FinishRun()
 
             End If

@@ -20,10 +20,10 @@ Partial Public Class 采集
                     Dim parsedUri As New Uri(RS)
                     If parsedUri.HostNameType = UriHostNameType.Unknown Then Continue For
                     ' Exact string match, so each address is added once.
-                    If Runing.商城链接.Items.Contains(RS) = False Then
-                        Runing.商城链接.Items.Add(RS)
+                    If GetKeywordListBox().Items.Contains(RS) = False Then
+                        GetKeywordListBox().Items.Add(RS)
                     End If
-                    Me.结束页码NumericUpDown.Value = Runing.商城链接.Items.Count
+                    Me.结束页码NumericUpDown.Value = GetKeywordListBox().Items.Count
                     ' The link setting is marked only when UserEdit is False, and EditValue
                     ' stays sorted without duplicates.
                     If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("商城链接") = False Then
@@ -39,7 +39,7 @@ Partial Public Class 采集
             Dim added As Boolean
             For Each file As String In files
                 If Path.GetExtension(file).ToLower <> ".txt" Then Continue For
-                Dim lines = getText(file).Split(vbCrLf)
+                Dim lines = 公共.ReadFileContent(file).Split(vbCrLf)
                 For Each line As String In lines
                     If line.Trim.Length = 0 Then Continue For
                     Dim RS As String = line.Trim
@@ -47,8 +47,8 @@ Partial Public Class 采集
                     Try
                         Dim parsedUri As New Uri(RS)
                         If parsedUri.HostNameType = UriHostNameType.Unknown Then Continue For
-                        If Runing.商城链接.Items.Contains(RS) = False Then
-                            Runing.商城链接.Items.Add(RS)
+                        If GetKeywordListBox().Items.Contains(RS) = False Then
+                            GetKeywordListBox().Items.Add(RS)
                             added = True
                         End If
                     Catch ex As Exception
@@ -57,7 +57,7 @@ Partial Public Class 采集
                 Next
             Next
             If added Then
-                Me.结束页码NumericUpDown.Value = Runing.商城链接.Items.Count
+                Me.结束页码NumericUpDown.Value = GetKeywordListBox().Items.Count
                 If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("商城链接") = False Then
                     Runing.EditValue.Add("商城链接")
                     Runing.EditValue.Sort()

@@ -62,7 +62,7 @@ Partial Public NotInheritable Class TristateCheckBox
     Private Sub Handle_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
 
         ' The 16x16 icon sits at (1,1), so the caption starts at x=17.
-        e.Graphics.DrawImage(Switch(GetCheckState() = BoxState.Norma, LocalizedResources.LoadBitmap17(), GetCheckState() = BoxState.Checked, LocalizedResources.LoadBitmap15(), GetCheckState() = BoxState.Uncertain, LocalizedResources.LoadBitmap16()), New Rectangle(New System.Drawing.Point(1, 1), New System.Drawing.Size(16, 16)), New Rectangle(0, 0, 16, 16), GraphicsUnit.Pixel)
+        e.Graphics.DrawImage(Interaction.Switch(GetCheckState() = BoxState.Norma, LocalizedResources.LoadBitmap17(), GetCheckState() = BoxState.Checked, LocalizedResources.LoadBitmap15(), GetCheckState() = BoxState.Uncertain, LocalizedResources.LoadBitmap16()), New Rectangle(New System.Drawing.Point(1, 1), New System.Drawing.Size(16, 16)), New Rectangle(0, 0, 16, 16), GraphicsUnit.Pixel)
         ' Disabling only grays the caption; the icon is unchanged.
         If Enabled = True Then
             e.Graphics.DrawString(GetCaption(), Font, Brushes.Black, New System.Drawing.Point(17, 2))
@@ -78,6 +78,7 @@ Partial Public NotInheritable Class TristateCheckBox
         Norma = 0
         Checked = 1
         Uncertain = 2
+        Unchecked = Norma
     End Enum
 
 #End Region

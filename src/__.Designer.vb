@@ -54,11 +54,11 @@ Partial Class 采集
     Friend WithEvents 删除所选任务RToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 提交任务ToolStripButton As System.Windows.Forms.ToolStripButton
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents 下载图片CheckBox As cyrivel.OptionCheckBox
-    Friend WithEvents 伪原创CheckBox As cyrivel.OptionCheckBox
-    Friend WithEvents 添加标签CheckBox As cyrivel.OptionCheckBox
-    Friend WithEvents 伪静态图片CheckBox As cyrivel.OptionCheckBox
-    Friend WithEvents 缩略图MyCheckBox As cyrivel.OptionCheckBox
+    Friend WithEvents 下载图片CheckBox As cyrivel.TristateCheckBox
+    Friend WithEvents 伪原创CheckBox As cyrivel.TristateCheckBox
+    Friend WithEvents 添加标签CheckBox As cyrivel.TristateCheckBox
+    Friend WithEvents 伪静态图片CheckBox As cyrivel.TristateCheckBox
+    Friend WithEvents 缩略图MyCheckBox As cyrivel.TristateCheckBox
     Friend WithEvents Splitter1 As System.Windows.Forms.Splitter
     Friend WithEvents 网站列表TreeView As System.Windows.Forms.TreeView
     Friend WithEvents 任务名称TextBox As System.Windows.Forms.TextBox
@@ -114,6 +114,8 @@ Partial Class 采集
     Friend WithEvents ContextMenuStrip3 As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents 重新获取RToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents 日志列表DataGridView As System.Windows.Forms.DataGridView
+    Public WithEvents 结束页码NumericUpDown As System.Windows.Forms.NumericUpDown
+    Public WithEvents 采集网站ComboBox As System.Windows.Forms.ComboBox
 
     Private _endPage As Integer
 End Class

@@ -20,33 +20,33 @@ Partial Public Class 采集
         ' empty entry, not an empty list.
         NowData.AddRange(公共.Databases.Split(CChar(",")))
         Dim aaaa As String
-        aaaa = 目标数据库TreeView.SelectedNode.Text
+        aaaa = 我的网站TreeView.SelectedNode.Text
         If aaaa = "新建仓库任务" AndAlso CInt(公共.DataBasesCount) > 0 Then
-            If MessageBox.Show("你确定要删除仓库「" & 目标数据库TreeView.SelectedNode.Text & "」吗？", "重要询问", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
-                Runing.AppInfo.DataBases.Remove(目标数据库TreeView.SelectedNode.Text)
+            If MessageBox.Show("你确定要删除仓库「" & 我的网站TreeView.SelectedNode.Text & "」吗？", "重要询问", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
+                Runing.AppInfo.DataBases.Remove(我的网站TreeView.SelectedNode.Text)
                 Runing.AppInfo.Save()
-                目标数据库TreeView.Nodes.Remove(目标数据库TreeView.SelectedNode)
+                我的网站TreeView.Nodes.Remove(我的网站TreeView.SelectedNode)
             End If
-            目标数据库TreeView.SelectedNode = Nothing
+            我的网站TreeView.SelectedNode = Nothing
         Else
             If aaaa <> "新建仓库任务" Then
                 If NowData.Contains(aaaa) = False Then
-                    If MessageBox.Show("你确定要删除仓库「" & 目标数据库TreeView.SelectedNode.Text & "」吗？", "重要询问", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
-                        Runing.AppInfo.DataBases.Remove(目标数据库TreeView.SelectedNode.Text)
+                    If MessageBox.Show("你确定要删除仓库「" & 我的网站TreeView.SelectedNode.Text & "」吗？", "重要询问", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
+                        Runing.AppInfo.DataBases.Remove(我的网站TreeView.SelectedNode.Text)
                         Runing.AppInfo.Save()
-                        目标数据库TreeView.Nodes.Remove(目标数据库TreeView.SelectedNode)
+                        我的网站TreeView.Nodes.Remove(我的网站TreeView.SelectedNode)
                     End If
 
-                    目标数据库TreeView.SelectedNode = Nothing
+                    我的网站TreeView.SelectedNode = Nothing
                     Exit Sub
 
                 End If
             End If
-            DataBasesLabel.Visible = True
+            GetThreadLabel().Visible = True
             ' FetchCategories runs off the UI thread and receives the node text as an Object,
             ' captured now, before the selection can change.
             Dim p As New Thread(AddressOf FetchCategories)
-            p.Start(目标数据库TreeView.SelectedNode.Text)
+            p.Start(我的网站TreeView.SelectedNode.Text)
         End If
     End Sub
 
@@ -54,8 +54,12 @@ Partial Public Class 采集
     ''' HandleCollectClick reads SelectedNode.Text without a null check, so this item is enabled
     ''' only while a storage node is selected.
     ''' </summary>
+    Private Shared Sub FetchCategories(ByVal 参数 As Object)
+        Runing.获取网站分类(CStr(参数))
+    End Sub
+
     Private Sub UpdateRetryMenuEnabled(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip3.Opening
-        重新获取RToolStripMenuItem.Enabled = 目标数据库TreeView.SelectedNode Is Nothing = False
+        重新获取RToolStripMenuItem.Enabled = 我的网站TreeView.SelectedNode Is Nothing = False
     End Sub
 
     Private Sub OnSiteNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
@@ -99,8 +103,8 @@ Partial Public Class 采集
     End Sub
 
     Private Sub ShowSelectedPath(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
-        目标数据库TextBox.Text = GetRuleTree().SelectedNode.FullPath
-        目标数据库TextBox.Tag = GetRuleTree().SelectedNode.Tag
+        入库栏目TextBox.Text = GetRuleTree().SelectedNode.FullPath
+        入库栏目TextBox.Tag = GetRuleTree().SelectedNode.Tag
 
         If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("目标数据库") = False Then
             Runing.EditValue.Add("目标数据库")
@@ -187,21 +191,20 @@ Partial Public Class 采集
     End Sub
 
     Private Sub InvalidateRowNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowStateChangedEventArgs)
-        ' Only rows carrying a task are handled, and only while the "任务工作区" node is selected,
+        ' Only rows carrying a task are handled, and only while the "任务列表" node is selected,
         ' since only then does the tree show per-rule markers.
-        If e.Row.Tag Is Nothing OrElse 任务TreeView.SelectedNode Is Nothing OrElse 任务TreeView.SelectedNode.Name <> "任务工作区" Then Exit Sub
-        ' Top-level task tree nodes must be keyed by the upload rule's Name for this lookup to
-        ' find them.
-        Dim node = 任务TreeView.Nodes(DirectCast(e.Row.Tag, Runing.AcquisitionTask).GetUploadRules().Name)
+        If e.Row.Tag Is Nothing OrElse 网站列表TreeView.SelectedNode Is Nothing OrElse 网站列表TreeView.SelectedNode.Name <> "任务列表" Then Exit Sub
+        ' Top-level task tree nodes are keyed by the upload rule's Database, the target site.
+        Dim node = 网站列表TreeView.Nodes(DirectCast(e.Row.Tag, Runing.AcquisitionTask).GetUploadRules().Database())
         ' The full-width strip of that one node is repainted. Update paints it at once, so the
         ' marker follows the row selection.
-        Dim re1 As New Rectangle(0, node.Bounds.Y, 任务TreeView.Width, node.Bounds.Height)
-        任务TreeView.Invalidate(re1)
-        任务TreeView.Update()
+        Dim re1 As New Rectangle(0, node.Bounds.Y, 网站列表TreeView.Width, node.Bounds.Height)
+        网站列表TreeView.Invalidate(re1)
+        网站列表TreeView.Update()
     End Sub
 
     Private Sub RefreshTree(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
-        任务TreeView.Invalidate()
+        网站列表TreeView.Invalidate()
     End Sub
 
     Private Sub OpenDropDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -210,9 +213,9 @@ Partial Public Class 采集
 
     Private Sub ResetEditState(ByVal sender As Object, ByVal e As System.EventArgs)
         GetExportSplitButton().Text = "停止采集"
-        GetExportSplitButton().Image = 采集电子工作表ToolStripButton.Image
+        GetExportSplitButton().Image = GetOpenMenuItem().Image
         GetExportSplitButton().Tag = Nothing
-        采集电子工作表ToolStripButton.Visible = False
+        GetOpenMenuItem().Visible = False
         GetSaveMenuItem().Visible = True
 
         ' Leaving edit mode drops the chosen tasks and recorded changes and unticks every row, so
@@ -222,7 +225,7 @@ Partial Public Class 采集
         If 任务列表DataGridView.CurrentRow IsNot Nothing Then
             任务列表DataGridView.CurrentRow.Cells(1).Selected = True
         End If
-        任务属性GroupBox.Enabled = True
+        GetListPanel().Enabled = True
         GetConfigTextBox().Enabled = True
         For i As Integer = 0 To 任务列表DataGridView.Rows.Count - 1
             任务列表DataGridView.Rows(i).Cells("任务是否选择").Value = False
@@ -241,7 +244,7 @@ Partial Public Class 采集
         ' Tag 0 here and Nothing in ResetEditState are the two values this control gives the
         ' export button when entering and leaving task editing.
         GetExportSplitButton().Tag = 0
-        采集电子工作表ToolStripButton.Visible = True
+        GetOpenMenuItem().Visible = True
         GetSaveMenuItem().Visible = False
 
         ' The change list is emptied before editing starts, so only settings changed during this

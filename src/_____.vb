@@ -92,7 +92,7 @@ Partial Public Class 采集
         ' Setting the other count to zero keeps only one of the two counts above zero. That change
         ' raises the other handler, but a zero value stops the exchange there.
         If GetRetryUpDown().Value > 0 Then
-            GetAlternateUpDown().Value = 0
+            GetDelayUpDown().Value = 0
         End If
 
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858311)) Then
@@ -103,7 +103,7 @@ Partial Public Class 采集
     End Sub
 
     Private Sub OnSecondaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs)
-        If GetAlternateUpDown().Value > 0 Then
+        If GetDelayUpDown().Value > 0 Then
             GetRetryUpDown().Value = 0
         End If
 
@@ -141,29 +141,29 @@ Partial Public Class 采集
 
     Private Sub ToggleLogPanel(ByVal sender As Object, ByVal e As System.EventArgs)
         '设置和空闲标签
-        GetSettingsTabControl().Visible = Not GetSettingsTabControl().Visible
+        GetLogListBox().Visible = Not GetLogListBox().Visible
         ' The general tab is usable only while the settings tabs are shown.
-        GetGeneralTabPage().Enabled = GetSettingsTabControl().Visible
+        GetLogSplitter().Enabled = GetLogListBox().Visible
 
-        If GetSettingsTabControl().Visible Then
-            GetSettingsButton().Image = LocalizedResources.LoadBitmap22()
+        If GetLogListBox().Visible Then
+            GetLogDividerLabel().Image = LocalizedResources.LoadBitmap22()
         Else
             ' Hiding the tabs resets them to the first page, so they open there next time. Focus
             ' goes back to the log.
-            GetSettingsTabControl().SelectedIndex = 0
-            GetSettingsButton().Image = LocalizedResources.LoadBitmap38()
+            GetLogListBox().SelectedIndex = 0
+            GetLogDividerLabel().Image = LocalizedResources.LoadBitmap38()
             GetLogTextBox().Focus()
 
         End If
     End Sub
     Private Sub UpdateLogIconOn(ByVal sender As Object, ByVal e As System.EventArgs)
         '鼠标放上面
-        GetSettingsButton().Image = IIf(GetSettingsTabControl().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
+        GetLogDividerLabel().Image = IIf(GetLogListBox().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
 
     End Sub
     Private Sub UpdateLogIconOff(ByVal sender As Object, ByVal e As System.EventArgs)
         '鼠标离开
-        GetSettingsButton().Image = IIf(GetSettingsTabControl().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
+        GetLogDividerLabel().Image = IIf(GetLogListBox().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
     End Sub
 
 #End Region
@@ -172,9 +172,9 @@ Partial Public Class 采集
 
 
     Private Sub RemoveSelectedUrl(ByVal sender As Object, ByVal e As System.EventArgs)
-        If GetUrlListBox().SelectedItem IsNot Nothing Then
+        If GetKeywordListBox().SelectedItem IsNot Nothing Then
 
-            GetUrlListBox().Items.Remove(GetUrlListBox().SelectedItem)
+            GetKeywordListBox().Items.Remove(GetKeywordListBox().SelectedItem)
 
             If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("采集任务") Then
                 '记录用户编辑信息
@@ -182,11 +182,11 @@ Partial Public Class 采集
                 Runing.EditValue.Sort()
             End If
 
-            GetUrlTextBox().ResetText()
+            GetKeywordEntryTextBox().ResetText()
 
         End If
 
-        结束页码NumericUpDown.Value = IIf(GetUrlListBox().Items.Count = 0, 1, GetUrlListBox().Items.Count)
+        结束页码NumericUpDown.Value = IIf(GetKeywordListBox().Items.Count = 0, 1, GetKeywordListBox().Items.Count)
 
 
     End Sub
@@ -195,7 +195,7 @@ Partial Public Class 采集
 
         If MessageBox.Show("确认要清空所有任务地址", "警告", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.OK Then
 
-            GetUrlListBox().Items.Clear()
+            GetKeywordListBox().Items.Clear()
 
 
             If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("采集任务") Then
@@ -205,7 +205,7 @@ Partial Public Class 采集
             End If
 
 
-            GetUrlTextBox().ResetText()
+            GetKeywordEntryTextBox().ResetText()
 
             结束页码NumericUpDown.Value = 1
 
@@ -234,7 +234,7 @@ Partial Public Class 采集
 
     Private Sub UpdateAddButtonState(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Add is enabled only for text that is not blank.
-        GetAddButton().Enabled = GetUrlTextBox().Text.Trim.Length > 0
+        GetAddKeywordButton().Enabled = GetKeywordEntryTextBox().Text.Trim.Length > 0
     End Sub
 
     Private Sub AddUrlFromInput(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -243,8 +243,8 @@ Partial Public Class 采集
         Dim 检测任务地址 As String
         Dim 任务地址 As Uri
 
-        If GetUrlTextBox().Text.Trim.Length > 0 Then
-            检测任务地址 = GetUrlTextBox().Text.Trim
+        If GetKeywordEntryTextBox().Text.Trim.Length > 0 Then
+            检测任务地址 = GetKeywordEntryTextBox().Text.Trim
 
             If (检测任务地址.Length < 7 OrElse (检测任务地址.Length >= 7 AndAlso 检测任务地址.Substring(0, 7) <> "http://")) AndAlso Not 检测任务地址.StartsWith("https://", StringComparison.Ordinal) Then
                 检测任务地址 = "http://" & 检测任务地址
@@ -261,14 +261,14 @@ Partial Public Class 采集
                 End If
 
 
-                If Not GetUrlListBox().Items.Contains(检测任务地址) Then
-                    GetUrlListBox().Items.Add(检测任务地址)
+                If Not GetKeywordListBox().Items.Contains(检测任务地址) Then
+                    GetKeywordListBox().Items.Add(检测任务地址)
                 End If
 
 
-                GetUrlTextBox().ResetText()
+                GetKeywordEntryTextBox().ResetText()
 
-                结束页码NumericUpDown.Value = GetUrlListBox().Items.Count
+                结束页码NumericUpDown.Value = GetKeywordListBox().Items.Count
 
 
                 If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("采集任务") Then
@@ -284,7 +284,7 @@ Partial Public Class 采集
 
         Else
             MessageBox.Show("你没有输入采集的地址", "错误", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            GetUrlTextBox().Focus()
+            GetKeywordEntryTextBox().Focus()
         End If
 
 
@@ -295,32 +295,32 @@ Partial Public Class 采集
 #Region "显示更多设置"
 
     Private Sub ToggleSettingsPanel(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetExtraOptionsPanel().Visible = Not GetExtraOptionsPanel().Visible
+        GetFilterGroup().Visible = Not GetFilterGroup().Visible
 
         ' Exactly one of the extra options panel and the layout panel is visible at a time.
-        GetLayoutPanel().Visible = Not GetExtraOptionsPanel().Visible
-        If GetExtraOptionsPanel().Visible Then
-            GetMoreOptionsLink().Text = "收起"
+        GetLayoutPanel().Visible = Not GetFilterGroup().Visible
+        If GetFilterGroup().Visible Then
+            GetRecollectButton().Text = "收起"
         Else
-            GetMoreOptionsLink().Text = "更多设置"
+            GetRecollectButton().Text = "更多设置"
         End If
 
     End Sub
 
     Private Sub ToggleSecondaryPanel(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetSchedulePanel().Visible = Not GetSchedulePanel().Visible
+        GetDepthPanel().Visible = Not GetDepthPanel().Visible
 
     End Sub
 
     '设置鼠标经过的效果
 
     Private Sub UpdateSecondaryIconOn(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetScheduleButton().Image = IIf(GetSchedulePanel().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
+        GetDividerLabel().Image = IIf(GetDepthPanel().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
 
     End Sub
 
     Private Sub UpdateSecondaryIconOff(ByVal sender As Object, ByVal e As System.EventArgs)
-        GetScheduleButton().Image = IIf(GetSchedulePanel().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
+        GetDividerLabel().Image = IIf(GetDepthPanel().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
 
     End Sub
 #End Region
@@ -331,43 +331,43 @@ Partial Public Class 采集
     Private Sub OnIntervalModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Hours range from 1 to 24 and minutes from 30 to 999. Both minimums keep the divisor in
         ' GenerateTimeSlots above zero.
-        If GetHourRadio().Checked Then
-            GetIntervalUpDown().Maximum = 24
-            GetIntervalUpDown().Minimum = 1
+        If GetUpperRadioButton().Checked Then
+            GetDepthUpDown().Maximum = 24
+            GetDepthUpDown().Minimum = 1
         Else
-            GetIntervalUpDown().Maximum = 999
-            GetIntervalUpDown().Minimum = 30
+            GetDepthUpDown().Maximum = 999
+            GetDepthUpDown().Minimum = 30
         End If
 
     End Sub
 
     Private Sub GenerateTimeSlots(ByVal sender As Object, ByVal e As System.EventArgs)
 
-        If GetMinuteRadio().Checked Then
-            Dim ss As Integer = Convert.ToInt32(GetIntervalUpDown().Value)
+        If GetLowerRadioButton().Checked Then
+            Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
             ' With 30 to 999 minutes the divisor is never zero. "/" divides as a Double and the
             ' Integer takes the rounded result, so 100 minutes gives round(14.4) = 14, cc = 13,
             ' and 14 slots from 00:00 to 21:40. The last slot is always before 24:00.
             Dim cc As Integer = 1440 / ss - 1
             Dim cv As DateTime = Date.Parse("00:00")
 
-            GetTimeListBox().Items.Clear()
+            GetDepthListBox().Items.Clear()
             For id As Integer = 0 To cc
-                GetTimeListBox().Items.Add(Format(cv, "HH:mm"))
+                GetDepthListBox().Items.Add(Format(cv, "HH:mm"))
                 cv = cv.AddMinutes(ss)
 
             Next
 
-        ElseIf GetHourRadio().Checked Then
-            Dim ss As Integer = Convert.ToInt32(GetIntervalUpDown().Value)
+        ElseIf GetUpperRadioButton().Checked Then
+            Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
             ' Same rounding in hours, with 1 to 24 hours. For example, 5 gives round(4.8) = 5, cc
             ' = 4, and slots 00:00, 05:00, 10:00, 15:00, 20:00. 24 gives a single slot at 00:00.
             Dim cc As Integer = 24 / ss - 1
             Dim cv As DateTime = Date.Parse("00:00")
 
-            GetTimeListBox().Items.Clear()
+            GetDepthListBox().Items.Clear()
             For id As Integer = 0 To cc
-                GetTimeListBox().Items.Add(Format(cv, "HH:mm"))
+                GetDepthListBox().Items.Add(Format(cv, "HH:mm"))
                 cv = cv.AddHours(ss)
 
             Next
@@ -383,7 +383,7 @@ Partial Public Class 采集
         e.DrawBackground()
         If e.Index >= 0 Then
 
-            If GetTimeListBox().Tag IsNot Nothing AndAlso e.Index = GetTimeListBox().Tag Then
+            If GetDepthListBox().Tag IsNot Nothing AndAlso e.Index = GetDepthListBox().Tag Then
                 ' The selected icon is used only for these exact state combinations. Any other
                 ' state gets the normal icon.
                 Dim image As Bitmap = IIf(e.State = (System.Windows.Forms.DrawItemState.Focus Or System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect) Or e.State = (System.Windows.Forms.DrawItemState.Focus Or System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected) Or e.State = (System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected), LocalizedResources.LoadBitmap68(), LocalizedResources.LoadBitmap67())
@@ -393,7 +393,7 @@ Partial Public Class 采集
 
             ' Text starts 18 px in to leave room for the slot icon. It is white only in the two
             ' selected states.
-            e.Graphics.DrawString(GetTimeListBox().Items(e.Index), GetTimeListBox().Font, New SolidBrush(IIf(e.State = (System.Windows.Forms.DrawItemState.Focus Or System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected) Or e.State = (System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected), Color.White, GetTimeListBox().ForeColor)), New PointF(e.Bounds.X + 18, e.Bounds.Y + 2))
+            e.Graphics.DrawString(GetDepthListBox().Items(e.Index), GetDepthListBox().Font, New SolidBrush(IIf(e.State = (System.Windows.Forms.DrawItemState.Focus Or System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected) Or e.State = (System.Windows.Forms.DrawItemState.NoAccelerator Or System.Windows.Forms.DrawItemState.NoFocusRect Or System.Windows.Forms.DrawItemState.Selected), Color.White, GetDepthListBox().ForeColor)), New PointF(e.Bounds.X + 18, e.Bounds.Y + 2))
 
         End If
     End Sub
@@ -401,48 +401,48 @@ Partial Public Class 采集
     Private Sub RefreshSchedule(ByVal sender As Object, ByVal e As System.EventArgs)
         ' When the box is checked and there are no missions, the box is unchecked and no timer is
         ' set. OrElse stops before Count is read when Missions is Nothing.
-        If (GetTimerCheckBox().Checked AndAlso Runing.Missions Is Nothing) OrElse (GetTimerCheckBox().Checked AndAlso Runing.Missions.Count = 0) Then
+        If (GetDepthCheckBox().Checked AndAlso Runing.Missions Is Nothing) OrElse (GetDepthCheckBox().Checked AndAlso Runing.Missions.Count = 0) Then
             MessageBox.Show("你的采集任务为空", "错误", MessageBoxButtons.OK, MessageBoxIcon.Error)
-            GetTimerCheckBox().Checked = False
+            GetDepthCheckBox().Checked = False
 
-        ElseIf (GetTimerCheckBox().Checked = False AndAlso Runing.Missions Is Nothing) OrElse (GetTimerCheckBox().Checked = False AndAlso Runing.Missions.Count = 0) Then
+        ElseIf (GetDepthCheckBox().Checked = False AndAlso Runing.Missions Is Nothing) OrElse (GetDepthCheckBox().Checked = False AndAlso Runing.Missions.Count = 0) Then
 
-        ElseIf GetTimerCheckBox().Checked Then
+        ElseIf GetDepthCheckBox().Checked Then
             ' Tag holds the index of the highlighted next slot. It is cleared before redrawing, so
             ' the old row is painted without its icon before a new slot is marked.
-            If GetTimeListBox().Tag IsNot Nothing Then
-                Dim ii As Integer = GetTimeListBox().Tag
-                GetTimeListBox().Tag = Nothing
-                If GetTimeListBox().Items.Count > 0 Then
-                    DrawUrlItem(GetTimeListBox(), New DrawItemEventArgs(GetTimeListBox().CreateGraphics, GetTimeListBox().Font, GetTimeListBox().GetItemRectangle(ii), ii, DrawItemState.None))
+            If GetDepthListBox().Tag IsNot Nothing Then
+                Dim ii As Integer = GetDepthListBox().Tag
+                GetDepthListBox().Tag = Nothing
+                If GetDepthListBox().Items.Count > 0 Then
+                    DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ii), ii, DrawItemState.None))
                 End If
             End If
 
 
-            Dim items As Integer = GetTimeListBox().Items.Count - 1
+            Dim items As Integer = GetDepthListBox().Items.Count - 1
             For ios As Integer = 0 To items
                 ' This takes the first slot later than now plus one second, so the list must stay
                 ' in ascending time order, as GenerateTimeSlots builds it.
-                If CDate(GetTimeListBox().Items(ios)).TimeOfDay > Now.AddSeconds(1).TimeOfDay Then
-                    GetTimeListBox().Tag = ios
-                    DrawUrlItem(GetTimeListBox(), New DrawItemEventArgs(GetTimeListBox().CreateGraphics, GetTimeListBox().Font, GetTimeListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+                If CDate(GetDepthListBox().Items(ios)).TimeOfDay > Now.AddSeconds(1).TimeOfDay Then
+                    GetDepthListBox().Tag = ios
+                    DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
 
 
                     Dim currTime As DateTime = Now
-                    Dim updateTime As DateTime = currTime.Add(CDate(GetTimeListBox().Items(ios)).TimeOfDay - currTime.TimeOfDay)
+                    Dim updateTime As DateTime = currTime.Add(CDate(GetDepthListBox().Items(ios)).TimeOfDay - currTime.TimeOfDay)
 
                     ' The timer fires one second after the slot. For example, if it is now
                     ' 13:59:30 and the slot is 14:00, that is 31 s, so 31000 ms. On the next
                     ' refresh the slot just reached is then no longer later than now + 1 s, and
                     ' the following slot is chosen.
                     Dim ddcr As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
-                    GetScheduleTimer().Stop()
-                    GetScheduleTimer().Interval = ddcr
-                    GetScheduleTimer().Start()
+                    GetTimer().Stop()
+                    GetTimer().Interval = ddcr
+                    GetTimer().Start()
 
                     Runing.Mform.GetTaskStatusLabel().Image = LocalizedResources.LoadBitmap31()
                     Runing.Mform.GetTaskStatusLabel().Text = "已開啟定時"
-                    Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetTimeListBox().Items(ios)
+                    Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetDepthListBox().Items(ios)
 
                     Runing.Mform.GetTaskStatusMenuItem().Text = "已開啟定時"
                     Exit Sub
@@ -452,23 +452,23 @@ Partial Public Class 采集
 
             ' No slot is left today, so the first slot of tomorrow is used. A full day is about
             ' 86,401,000 ms, which fits the Integer interval.
-            If GetTimeListBox().Items.Count > 0 Then
-                GetTimeListBox().Tag = 0
+            If GetDepthListBox().Items.Count > 0 Then
+                GetDepthListBox().Tag = 0
 
-                DrawUrlItem(GetTimeListBox(), New DrawItemEventArgs(GetTimeListBox().CreateGraphics, GetTimeListBox().Font, GetTimeListBox().GetItemRectangle(0), 0, DrawItemState.None))
+                DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(0), 0, DrawItemState.None))
 
 
                 Dim currTime As DateTime = Now
-                Dim updateTime As DateTime = CDate(currTime.AddDays(1).Date & " " & GetTimeListBox().Items(0))
+                Dim updateTime As DateTime = CDate(currTime.AddDays(1).Date & " " & GetDepthListBox().Items(0))
 
                 Dim ddcr As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
-                GetScheduleTimer().Stop()
-                GetScheduleTimer().Interval = ddcr
-                GetScheduleTimer().Start()
+                GetTimer().Stop()
+                GetTimer().Interval = ddcr
+                GetTimer().Start()
 
                 Runing.Mform.GetTaskStatusLabel().Image = LocalizedResources.LoadBitmap31()
                 Runing.Mform.GetTaskStatusLabel().Text = "已開啟定時"
-                Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetTimeListBox().Items(0)
+                Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetDepthListBox().Items(0)
 
 
                 Runing.Mform.GetTaskStatusMenuItem().Text = "已開啟定時"
@@ -481,12 +481,12 @@ Partial Public Class 采集
             ' GetItemRectangle throws for an index no longer in the list, for example after rows
             ' were removed. A failed redraw here is ignored.
             Runing.StopTimeing()
-            If GetTimeListBox().Tag IsNot Nothing Then
-                Dim ios As Integer = GetTimeListBox().Tag
-                GetTimeListBox().Tag = Nothing
-                If GetTimeListBox().Items.Count > 0 Then
+            If GetDepthListBox().Tag IsNot Nothing Then
+                Dim ios As Integer = GetDepthListBox().Tag
+                GetDepthListBox().Tag = Nothing
+                If GetDepthListBox().Items.Count > 0 Then
                     Try
-                        DrawUrlItem(GetTimeListBox(), New DrawItemEventArgs(GetTimeListBox().CreateGraphics, GetTimeListBox().Font, GetTimeListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+                        DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
 
                     Catch ex As Exception
 
@@ -503,7 +503,7 @@ Partial Public Class 采集
 #End Region
 
     Private Sub UpdateClearButtonState(ByVal sender As Object, ByVal e As System.EventArgs)
-        清除RToolStripMenuItem.Enabled = GetTimeListBox().SelectedIndex >= 0
+        清除RToolStripMenuItem.Enabled = GetDepthListBox().SelectedIndex >= 0
     End Sub
 
     ''' <summary>
@@ -512,7 +512,7 @@ Partial Public Class 采集
     ''' </summary>
     Private Sub OnTimerElapsed(ByVal sender As Object, ByVal e As System.EventArgs)
         Runing.RunTasks()
-        GetScheduleTimer().Stop()
+        GetTimer().Stop()
 
         RefreshSchedule(Nothing, Nothing)
     End Sub
@@ -521,8 +521,8 @@ Partial Public Class 采集
 
         ' Each removal shifts the remaining indices down, so the first selected index is removed
         ' until none is selected.
-        While GetTimeListBox().SelectedIndices.Count <> 0
-            GetTimeListBox().Items.RemoveAt(GetTimeListBox().SelectedIndices(0))
+        While GetDepthListBox().SelectedIndices.Count <> 0
+            GetDepthListBox().Items.RemoveAt(GetDepthListBox().SelectedIndices(0))
         End While
 
     End Sub

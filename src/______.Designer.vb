@@ -6,11 +6,9 @@ Partial Class 采集
     Friend WithEvents _taskListDataGridView As System.Windows.Forms.DataGridView
     Friend WithEvents _taskLogGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents _addTaskGroupBox As System.Windows.Forms.GroupBox
-    Public WithEvents 结束页码NumericUpDown As System.Windows.Forms.NumericUpDown
     Friend WithEvents _label1 As System.Windows.Forms.Label
     Friend WithEvents _collectColumnGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents _getColumnButton As System.Windows.Forms.Button
-    Public WithEvents 采集网站ComboBox As System.Windows.Forms.ComboBox
     Friend WithEvents _addWebButton As System.Windows.Forms.Button
     Friend WithEvents _keywordTextBox As System.Windows.Forms.TextBox
     Friend WithEvents _label4 As System.Windows.Forms.Label
