@@ -39,6 +39,11 @@ Public Class Form1
         Runing.Mform.StateText.Text = Text_
     End Sub
 
+    ''' <summary>Shows the collector's task editor in place of the task list, or the list again.</summary>
+    Private Sub 任务计划Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 任务计划Button.Click
+        采集C.GetPagingGroup().Visible = Not 采集C.GetPagingGroup().Visible
+    End Sub
+
     Private Sub 参数设置ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles 参数设置ToolStripMenuItem.Click
         Using dialog As New Setting
             dialog.ShowDialog(Me)

@@ -118,11 +118,11 @@ Partial Public Module Runing
                     .KeyLinkName(String.Empty)
                     .TagName(IIf(CBool(_collector.GetTertiarySource().GetCheckState()), StringTable.GetString(-1793859497), String.Empty))
                     .BodyName(StringTable.GetString(-1793914819))
-                    ' This stores the range as "min~max". For example, 10 and 500 give "10~500".
+                    ' This stores the range as "min-max". For example, 10 and 500 give "10-500".
                     ' Click uses the same format.
-                    .LikeNum(_collector.喜欢数下限NumericUpDown.Value & "~" & _collector.喜欢数上限NumericUpDown.Value)
+                    .LikeNum(_collector.喜欢数下限NumericUpDown.Value & "-" & _collector.喜欢数上限NumericUpDown.Value)
                     .Source(String.Empty)
-                    .Click(_collector.点击数下限NumericUpDown.Value & "~" & _collector.点击数上限NumericUpDown.Value)
+                    .Click(_collector.点击数下限NumericUpDown.Value & "-" & _collector.点击数上限NumericUpDown.Value)
                     sd = 11
                     .Arcrank(CStr(0))
                     .Typeid(url)

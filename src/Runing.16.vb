@@ -53,7 +53,7 @@ Partial Public Module Runing
                 For A As Integer = 0 To EditValue.Count - 1
                     Select Case EditValue(A)
 
-                        Case "URLAcquisition"
+                        Case "仓库名称"
                             If _collector.采集网站ComboBox.SelectedItem = "其他网址" Then
                                 ob.SetWebsite("其他网址")
                                 ob.URLAcquisition = New List(Of String)
@@ -70,12 +70,12 @@ Partial Public Module Runing
                                 ob.SetUrl(_collector.GetFilterTextBox().Tag)
                             End If
 
-                        Case "PlateDate"
+                        Case "目标数据库"
                             ob.GetUploadRules().Database(_collector.GetChapterTree().SelectedNode.Text)
                             ob.GetUploadRules().Typeid(_collector.GetKeywordTextBox().Tag)
                             ob.GetUploadRules().TypeName(_collector.GetKeywordTextBox().Text)
 
-                        Case "URLDefinition"
+                        Case "结束页码"
                             If CInt(公共.VersionLevel) = 0 Then
                                 ' The Point holds the page range as (start, end), and the grid
                                 ' shows Y as the end page. Version level 0 is limited to page 1.
@@ -87,24 +87,24 @@ Partial Public Module Runing
                         Case "StartingURL"
                             ob.SetKeyword(_collector.GetUrlTextBox().Text)
 
-                        Case "SavePage"
+                        Case StringTable.GetString(-1793858268)
                             ob.SetPicLocation(IIf(_collector.GetPrimarySource().GetCheckState(), Application.StartupPath + "\采集\页面", String.Empty))
 
-                        Case "IsDownload"
+                        Case StringTable.GetString(-1793858298)
 
                             ob.GetUploadRules().TagName(IIf(_collector.GetTertiarySource().GetCheckState(), "下载图片", String.Empty))
 
-                        Case "SaveWay"
+                        Case StringTable.GetString(-1793858251)
                             ob.GetUploadRules().PseBody(_collector.GetSecondarySource().GetCheckState())
                             ob.GetUploadRules().PseTitle(_collector.GetSecondarySource().GetCheckState())
-                        Case "PoolItem"
+                        Case StringTable.GetString(-1793858283)
 
 
                             ob.GetUploadRules().PseudoStaticImageLink(_collector.GetQuaternarySource().GetCheckState())
 
                         Case "AutoIncrement"
                             ob.SetRatePage(Convert.ToInt32(_collector.GetPageSizeUpDown().Value))
-                        Case "ThumbnailMode"
+                        Case StringTable.GetString(-1793858311)
                             If _collector.GetFifthSource().GetCheckState() = TristateCheckBox.BoxState.Checked Then
                                 Dim name As String = String.Empty
                                 ' Width wins when both values are set. A case is named like
@@ -129,7 +129,7 @@ Partial Public Module Runing
                                 ob.GetUploadRules().LitPicName(String.Empty)
                             End If
 
-                        Case "AddtionalRules"
+                        Case "采集任务"
 
                             If _collector.采集网站ComboBox.SelectedItem = "其他网址" Then
                                 ob.SetWebsite("其他网址")
@@ -141,11 +141,11 @@ Partial Public Module Runing
                                 ob.SetUrl(String.Empty)
                             End If
 
-                        Case "ClickDay"
-                            ' Stored as the text "min - max", for example "10 - 500".
-                            ob.GetUploadRules().Click(CStr(_collector.点击数下限NumericUpDown.Value) & " - " & CStr(_collector.点击数上限NumericUpDown.Value))
-                        Case "LikeDay"
-                            ob.GetUploadRules().LikeNum(CStr(_collector.喜欢数下限NumericUpDown.Value) & " - " & CStr(_collector.喜欢数上限NumericUpDown.Value))
+                        Case StringTable.GetString(-1793858343)
+                            ' Stored as the text "min-max", for example "10-500".
+                            ob.GetUploadRules().Click(CStr(_collector.点击数下限NumericUpDown.Value) & "-" & CStr(_collector.点击数上限NumericUpDown.Value))
+                        Case StringTable.GetString(-1793858392)
+                            ob.GetUploadRules().LikeNum(CStr(_collector.喜欢数下限NumericUpDown.Value) & "-" & CStr(_collector.喜欢数上限NumericUpDown.Value))
 
                     End Select
 
@@ -227,10 +227,9 @@ Partial Public Module Runing
         End Try
     End Sub
     Public Sub LoadAcquisitionTask()
-        ' This path is relative, so it resolves against the current working directory, not
-        ' Application.StartupPath.
-        If IO.Directory.Exists("采集\任务\") Then
-            Dim filebox() As String = IO.Directory.GetFiles("采集\任务\", "*.任务")
+        ' Reads the task files where SaveConfig writes them, StartupPath\Task\<Caption>.XML.
+        If IO.Directory.Exists(IO.Path.Combine(Application.StartupPath, "Task")) Then
+            Dim filebox() As String = IO.Directory.GetFiles(IO.Path.Combine(Application.StartupPath, "Task"), "*.XML")
             ' Missions is created only once. A repeated load adds to the existing entries, and a
             ' caption that is already present makes Missions.Add throw.
             If Missions Is Nothing Then Missions = New Dictionary(Of String, AcquisitionTask)
@@ -316,26 +315,26 @@ js:
             Dim Mission As AcquisitionTask = ob.Value
             Dim i As Integer = _collector.GetPageGrid().Rows.Add
             Dim row As DataGridViewRow = _collector.GetPageGrid().Rows(i)
-            row.Cells("任务类型").Value = Mission.GetExecute()
+            row.Cells(_collector.GetSeqColumn().Name).Value = Mission.GetExecute()
 
 
-            row.Cells("ID").Value = Mission.GetCaption()
-            row.Cells("任务名称").Value = Mission.GetCaseName()
+            row.Cells(_collector.GetKeywordColumn().Name).Value = Mission.GetCaption()
+            row.Cells(_collector.GetAdWordColumn().Name).Value = Mission.GetCaseName()
             If Mission.GetState() <> MissionState.就绪 Then
                 Dim idc As New DataGridViewImageCell
                 ' Choose is 1-based: states 1 to 4 map to the four bitmaps, and any other value
                 ' gives Nothing.
                 idc.Value = Choose(Mission.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())
-                row.Cells("状态小图标") = idc
+                row.Cells(_collector.GetCardColumn().Name) = idc
                 ' Tooltips carry StateErrInfo only for the 忽略 state.
                 If Mission.GetState() = MissionState.忽略 Then
-                    row.Cells("状态小图标").ToolTipText = Mission.StateErrInfo
-                    row.Cells("状态").ToolTipText = Mission.StateErrInfo
+                    row.Cells(_collector.GetCardColumn().Name).ToolTipText = Mission.StateErrInfo
+                    row.Cells(_collector.GetProgressColumn().Name).ToolTipText = Mission.StateErrInfo
                 End If
             End If
-            row.Cells("已采集数").Value = Mission.GetUploadRules().TypeName()
+            row.Cells(_collector.GetOriginalTitleColumn().Name).Value = Mission.GetUploadRules().TypeName()
             row.Cells(StringTable.GetString(-1793857709)).Value = Mission.GetPage().Y
-            row.Cells("状态").Value = Mission.GetState().ToString()
+            row.Cells(_collector.GetProgressColumn().Name).Value = Mission.GetState().ToString()
 
             Mission.SetListRow(_collector.GetPageGrid().Rows(i))
             _collector.GetPageGrid().Rows(i).Tag = Mission
@@ -348,26 +347,26 @@ js:
             Dim Mission As AcquisitionTask = Mis(a)
             i = _collector.GetPageGrid().Rows.Add
             Dim row As DataGridViewRow = _collector.GetPageGrid().Rows(i)
-            row.Cells("任务类型").Value = Mission.GetExecute()
+            row.Cells(_collector.GetSeqColumn().Name).Value = Mission.GetExecute()
 
-            row.Cells("ID").Value = Mission.GetCaption()
-            row.Cells("任务名称").Value = Mission.GetCaseName()
-            If TypeOf row.Cells("状态小图标") Is DataGridViewImageCell Then
-                row.Cells("状态小图标").Value = Choose(Mission.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())
+            row.Cells(_collector.GetKeywordColumn().Name).Value = Mission.GetCaption()
+            row.Cells(_collector.GetAdWordColumn().Name).Value = Mission.GetCaseName()
+            If TypeOf row.Cells(_collector.GetCardColumn().Name) Is DataGridViewImageCell Then
+                row.Cells(_collector.GetCardColumn().Name).Value = Choose(Mission.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())
             End If
             If Mission.GetState() <> MissionState.就绪 Then
                 ' A new image cell replaces whatever cell the row had, so the bitmap can show even
                 ' where the cell held text.
-                row.Cells("状态小图标") = New DataGridViewImageCell
-                row.Cells("状态小图标").Value = Choose(Mission.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())
+                row.Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell
+                row.Cells(_collector.GetCardColumn().Name).Value = Choose(Mission.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())
                 If Mission.GetState() = MissionState.忽略 Then
-                    row.Cells("状态小图标").ToolTipText = Mission.StateErrInfo
-                    row.Cells("状态").ToolTipText = Mission.StateErrInfo
+                    row.Cells(_collector.GetCardColumn().Name).ToolTipText = Mission.StateErrInfo
+                    row.Cells(_collector.GetProgressColumn().Name).ToolTipText = Mission.StateErrInfo
                 End If
             End If
-            row.Cells("已采集数").Value = Mission.GetUploadRules().TypeName()
+            row.Cells(_collector.GetOriginalTitleColumn().Name).Value = Mission.GetUploadRules().TypeName()
             row.Cells(StringTable.GetString(-1793857709)).Value = Mission.GetPage().Y
-            row.Cells("状态").Value = Mission.GetState().ToString()
+            row.Cells(_collector.GetProgressColumn().Name).Value = Mission.GetState().ToString()
 
             _collector.GetPageGrid().Rows(i).Tag = Mission
         Next

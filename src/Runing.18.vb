@@ -13,7 +13,7 @@ Partial Public Module Runing
             _menuWired = Not _menuWired
             _collector.GetPageGrid().CurrentRow.Cells(1).Selected = True
             For i As Integer = 0 To _collector.GetPageGrid().Rows.Count - 1
-                _collector.GetPageGrid().Rows(i).Cells("col_C网站").Value = _menuWired
+                _collector.GetPageGrid().Rows(i).Cells(_collector.GetSeqColumn().Name).Value = _menuWired
                 DirectCast(_collector.GetPageGrid().Rows(i).Tag, AcquisitionTask).SetExecute(_menuWired)
             Next
         ElseIf as_.ColumnIndex = 7 AndAlso as_.RowIndex < 0 Then
@@ -28,7 +28,7 @@ Partial Public Module Runing
             EditChooseMissions.Clear()
             EditValue.Clear()
             For i As Integer = 0 To _collector.GetPageGrid().Rows.Count - 1
-                _collector.GetPageGrid().Rows(i).Cells("col_批量编辑").Value = _chooseAllChecked
+                _collector.GetPageGrid().Rows(i).Cells(_collector.GetStopColumn().Name).Value = _chooseAllChecked
                 ' Every row's Tag must hold an AcquisitionTask.
                 If _chooseAllChecked Then EditChooseMissions.Add(_collector.GetPageGrid().Rows(i).Tag)
             Next
@@ -39,7 +39,7 @@ Partial Public Module Runing
         If as_.ColumnIndex = 0 AndAlso as_.RowIndex >= 0 Then
             ' EditedFormattedValue is read because the click arrives before the checkbox edit is
             ' committed, so Value would still hold the old state.
-            Dim b As Boolean = _collector.GetPageGrid().Rows(as_.RowIndex).Cells("col_C网站").EditedFormattedValue
+            Dim b As Boolean = _collector.GetPageGrid().Rows(as_.RowIndex).Cells(_collector.GetSeqColumn().Name).EditedFormattedValue
             DirectCast(_collector.GetPageGrid().Rows(as_.RowIndex).Tag, AcquisitionTask).SetExecute(b)
         ElseIf as_.ColumnIndex = 7 AndAlso as_.RowIndex >= 0 Then
             If EditChooseMissions Is Nothing Then EditChooseMissions = New List(Of AcquisitionTask)
@@ -48,7 +48,7 @@ Partial Public Module Runing
             For i As Integer = 0 To _collector.GetPageGrid().Rows.Count - 1
                 ' Uses the pending edited state for the same reason. The clicked row's new tick is
                 ' only visible through EditedFormattedValue.
-                If _collector.GetPageGrid().Rows(i).Cells("col_批量编辑").EditedFormattedValue Then
+                If _collector.GetPageGrid().Rows(i).Cells(_collector.GetStopColumn().Name).EditedFormattedValue Then
                     EditChooseMissions.Add(_collector.GetPageGrid().Rows(i).Tag)
                 End If
             Next

@@ -541,8 +541,8 @@ Partial Public Module Runing
         Public Sub SetCaption(ByVal Value As String)
             _Caption = Value
             ' The task file is renamed only when a file name is already set. It stays in the same
-            ' directory, and its name becomes the caption plus the table suffix.
-            If Not GetTaskFileName() Is Nothing Then Me.SetTaskFileName(IO.Path.GetDirectoryName(GetTaskFileName()) & StringTable.io(-1793888212) & GetCaption() & StringTable.io(-1793912158))
+            ' directory with the same extension, and its name becomes the caption.
+            If Not GetTaskFileName() Is Nothing Then Me.SetTaskFileName(IO.Path.Combine(IO.Path.GetDirectoryName(GetTaskFileName()), GetCaption() & IO.Path.GetExtension(GetTaskFileName())))
         End Sub
         Public Function GetWebsite() As String
             Return _Website

@@ -193,7 +193,7 @@ Partial Public Module Runing
             SetPage(IIf(PageStart = 0 AndAlso PageEnd = 0, Point.Empty, New Point(PageStart, PageEnd)))
             SetPicLocation(ProcSetXML("Set")("PicLocation").InnerText)
             SetPriceRange(IIf(PriceMin = 0 AndAlso PriceMax = 0, PointF.Empty, New PointF(PriceMin, PriceMax)))
-            SetUploadRules(New UpRules(ProcSetXML("Set")("UpRules")))
+            SetUploadRules(New UpRules(ProcSetXML("Set")(StringTable.io(-1793912766))))
             SetEveryDay(CBool(ProcSetXML("Set")("EveryDay").InnerText))
             If ProcSetXML("Set")("API") IsNot Nothing Then
                 Me.ApiAcquisition = New Dictionary(Of String, String)()
@@ -279,7 +279,7 @@ Partial Public Module Runing
                     IO.Directory.CreateDirectory(TaskPath)
                 End If
                 CurrentFilename = GetCaption() & ".XML"
-                SetTaskFileName(TaskPath & "\" & CurrentFilename)
+                SetTaskFileName(IO.Path.Combine(TaskPath, CurrentFilename))
             Else
                 CurrentFilename = IO.Path.GetFileName(GetTaskFileName())
             End If

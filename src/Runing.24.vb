@@ -14,58 +14,58 @@ Partial Public Module Runing
             xmlDec = mXmlDom.CreateXmlDeclaration("1.0", String.Empty, String.Empty)
             xmlDec.Encoding = "UTF-8"
 
-            rootNode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "AcquisitionTask", String.Empty) '创建一个根节点（一级）
+            rootNode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "Set", String.Empty) '创建一个根节点（一级）
 
-            mXmlelem = mXmlDom.CreateElement("Mission") '创建二级节点
+            mXmlelem = mXmlDom.CreateElement("Website") '创建二级节点
             mXmlelem.InnerText = GetWebsite()
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("CreatTime")
+            mXmlelem = mXmlDom.CreateElement("CaseName")
             mXmlelem.InnerText = GetCaseName()
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("API")
+            mXmlelem = mXmlDom.CreateElement("Url")
             mXmlelem.InnerText = GetUrl()
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("淘宝Session")
+            mXmlelem = mXmlDom.CreateElement("Keyword")
             mXmlelem.InnerText = GetKeyword()
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("淘宝Pid")
+            mXmlelem = mXmlDom.CreateElement("PicLocation")
             mXmlelem.InnerText = GetPicLocation()
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("Cookie")
+            mXmlelem = mXmlDom.CreateElement("DataLocation")
             mXmlelem.InnerText = GetDataLocation()
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("CleanRepeat")
+            mXmlelem = mXmlDom.CreateElement("OnlyShopping")
             ' VB converts True to -1 and False to 0, so a Boolean flag is stored as "-1" or "0",
             ' not "1" or "0". The same applies to the other CStr(CInt(...)) flags below.
             mXmlelem.InnerText = CStr(CInt(GetOnlyShopping()))
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("CleanMore")
+            mXmlelem = mXmlDom.CreateElement("OnlyInfomation")
             mXmlelem.InnerText = CStr(CInt(GetOnlyInfomation()))
             rootNode.AppendChild(mXmlelem)
             mXmlelem = mXmlDom.CreateElement("多余价格为整数")
             mXmlelem.InnerText = CStr(CInt(GetExecute()))
             rootNode.AppendChild(mXmlelem)
-            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "Resolution", String.Empty)
-            mXmlelem = mXmlDom.CreateElement("Width")
+            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "Page", String.Empty)
+            mXmlelem = mXmlDom.CreateElement("Min")
             ' Negative coordinates are clamped to 0, e.g. X = -5 is written as "0". IIf evaluates
             ' both branches, so GetPage() runs more than once per value.
             mXmlelem.InnerText = IIf(GetPage().X > 0, GetPage().X, 0)
             mXmlnode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("Height")
+            mXmlelem = mXmlDom.CreateElement("Max")
             mXmlelem.InnerText = IIf(GetPage().Y > 0, GetPage().Y, 0)
             mXmlnode.AppendChild(mXmlelem)
             rootNode.AppendChild(mXmlnode)
-            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "Position", String.Empty)
-            mXmlelem = mXmlDom.CreateElement("Width")
+            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "Price", String.Empty)
+            mXmlelem = mXmlDom.CreateElement("Min")
             mXmlelem.InnerText = IIf(GetPriceRange().X > 0, GetPriceRange().X, 0)
             mXmlnode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("Height")
+            mXmlelem = mXmlDom.CreateElement("Max")
             mXmlelem.InnerText = IIf(GetPriceRange().Y > 0, GetPriceRange().Y, 0)
             mXmlnode.AppendChild(mXmlelem)
             rootNode.AppendChild(mXmlnode)
             If Not ApiAcquisition Is Nothing Then
                 Dim mXmlNode1 As Xml.XmlNode
-                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "ApiAcquisition", String.Empty)
+                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "API", String.Empty)
                 For Each pair As KeyValuePair(Of String, String) In ApiAcquisition
                     ' XmlDocument.CreateElement throws XmlException when a key is not a valid XML
                     ' name, e.g. a key with a space or one starting with a digit. Because
@@ -78,7 +78,7 @@ Partial Public Module Runing
             End If
             If Not PidAcquisition Is Nothing Then
                 Dim mXmlNode1 As Xml.XmlNode
-                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "PidAcquisition", String.Empty)
+                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "PID", String.Empty)
                 For Each pair As KeyValuePair(Of String, String) In PidAcquisition
                     ' The "mmp_" part of each key becomes "mKey" in the element name. A reader has
                     ' to map it back to get the original dictionary key.
@@ -90,7 +90,7 @@ Partial Public Module Runing
             End If
             If Not ApiShopAcquisition Is Nothing Then
                 Dim mXmlNode1 As Xml.XmlNode
-                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "ApiShopAcquisition", String.Empty)
+                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "ShopInfo", String.Empty)
                 For Each pair As KeyValuePair(Of String, String) In ApiShopAcquisition
                     mXmlelem = mXmlDom.CreateElement(pair.Key)
                     mXmlelem.InnerText = pair.Value
@@ -100,7 +100,7 @@ Partial Public Module Runing
             End If
             If Not URLAcquisition Is Nothing Then
                 Dim mXmlNode1 As Xml.XmlNode
-                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "URLAcquisition", String.Empty)
+                mXmlNode1 = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "CollectionURL", String.Empty)
                 For Index As Integer = 0 To URLAcquisition.Count - 1
                     ' Every URL goes into its own "API" element under URLAcquisition, in list
                     ' order. This is separate from the top-level "API" element.
@@ -110,7 +110,7 @@ Partial Public Module Runing
                 Next
                 rootNode.AppendChild(mXmlNode1)
             End If
-            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "ActivationTime", String.Empty)
+            mXmlnode = mXmlDom.CreateNode(Xml.XmlNodeType.Element, "NextTimeList", String.Empty)
             For i As Integer = 0 To GetAcqTime().Count - 1
                 mXmlelem = mXmlDom.CreateElement("Time")
                 ' Only the time of day is kept and the date part is dropped. For example, an entry
@@ -119,16 +119,16 @@ Partial Public Module Runing
                 mXmlnode.AppendChild(mXmlelem)
             Next
             rootNode.AppendChild(mXmlnode)
-            mXmlelem = mXmlDom.CreateElement("IsScript")
+            mXmlelem = mXmlDom.CreateElement("EveryDay")
             mXmlelem.InnerText = CStr(CInt(GetEveryDay()))
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("ThumadVolume")
+            mXmlelem = mXmlDom.CreateElement("Line")
             mXmlelem.InnerText = CStr(GetRatePage())
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("PicAcquisition")
+            mXmlelem = mXmlDom.CreateElement("IsBand")
             mXmlelem.InnerText = CStr(CInt(GetRateRnd()))
             rootNode.AppendChild(mXmlelem)
-            mXmlelem = mXmlDom.CreateElement("IntervalTime")
+            mXmlelem = mXmlDom.CreateElement("RunAtStartup")
             mXmlelem.InnerText = CStr(CInt(GetAcqShop()))
             rootNode.AppendChild(mXmlelem)
             ' The rules node must be created from mXmlDom. AppendChild throws if the node belongs

@@ -445,91 +445,91 @@ Partial Public Module Runing
         ''' SpecialVersionNum, Tags, and the element checked before FtpAddress.
         ''' </summary>
         Public Sub New(ByVal Node As XmlElement)
-            Me.Caption(Node("Caption").InnerText)
-            Me.Database(Node("Database").InnerText)
-            If Node("SystemType") IsNot Nothing Then
+            Me.Caption(Node(StringTable.io(-1793911178)).InnerText)
+            Me.Database(Node(StringTable.io(-1793910631)).InnerText)
+            If Node(StringTable.io(-1793910680)) IsNot Nothing Then
                 ' Parsed as Integer, then narrowed to Byte, so a value outside 0 to 255 throws
                 ' OverflowException.
-                Me.SystemType(CByte(CInt(Node("SystemType").InnerText)))
+                Me.SystemType(CByte(CInt(Node(StringTable.io(-1793910680)).InnerText)))
             End If
-            Me.Appkey(Node("Appkey").InnerText)
-            Me.AppSecret(Node("AppSecret").InnerText)
-            If Node("Pid") IsNot Nothing Then Me.Pid(Node("Pid").InnerText)
-            Me.LitPicName(Node("LitPicName").InnerText)
-            Me.KeyLinkName(Node("KeyLinkName").InnerText)
-            Me.TagName(Node("TagName").InnerText)
-            Me.PicZoomName(Node("PicZoomName").InnerText)
-            Me.WaterMarkName(Node("WaterMarkName").InnerText)
-            Me.LikeNum(Node("LikeNum").InnerText)
+            Me.Appkey(Node(StringTable.io(-1793910663)).InnerText)
+            Me.AppSecret(Node(StringTable.io(-1793910706)).InnerText)
+            If Node(StringTable.io(-1793910690)) IsNot Nothing Then Me.Pid(Node(StringTable.io(-1793910690)).InnerText)
+            Me.LitPicName(Node(StringTable.io(-1793910704)).InnerText)
+            Me.KeyLinkName(Node(StringTable.io(-1793910751)).InnerText)
+            Me.TagName(Node(StringTable.io(-1793910733)).InnerText)
+            Me.PicZoomName(Node(StringTable.io(-1793910783)).InnerText)
+            Me.WaterMarkName(Node(StringTable.io(-1793910765)).InnerText)
+            Me.LikeNum(Node(StringTable.io(-1793909761)).InnerText)
             ' CBool accepts "True"/"False" and numeric text, where 0 is False and any other number
             ' is True. Other text throws.
-            Me.PseTitle(CBool(Node("PseTitle").InnerText))
-            Me.PseBody(CBool(Node("PseBody").InnerText))
-            If Node("PseudoStaticImageLink") IsNot Nothing Then Me.PseudoStaticImageLink(CBool(Node("PseudoStaticImageLink").InnerText))
+            Me.PseTitle(CBool(Node(StringTable.io(-1793909811)).InnerText))
+            Me.PseBody(CBool(Node(StringTable.io(-1793909796)).InnerText))
+            If Node(StringTable.io(-1793909806)) IsNot Nothing Then Me.PseudoStaticImageLink(CBool(Node(StringTable.io(-1793909806)).InnerText))
 
 
-            Me.BodyName(Node("BodyName").InnerText)
-            Me.Click(Node("Click").InnerText)
-            Me.Source(Node("Source").InnerText)
-            Me.Arcrank(Node("Arcrank").InnerText)
-            Me.MediasDir(Node("MediasDir").InnerText)
-            Me.AddonSavetype(Node("AddonSavetype").InnerText)
+            Me.BodyName(Node(StringTable.io(-1793909834)).InnerText)
+            Me.Click(Node(StringTable.io(-1793909883)).InnerText)
+            Me.Source(Node(StringTable.io(-1793909863)).InnerText)
+            Me.Arcrank(Node(StringTable.io(-1793909906)).InnerText)
+            Me.MediasDir(Node(StringTable.io(-1793909892)).InnerText)
+            Me.AddonSavetype(Node(StringTable.io(-1793909940)).InnerText)
             ' Typeid is parsed as an Integer and stored back as a string, so " 07" is saved as "7"
             ' and text that is not a number throws.
-            Me.Typeid(CInt(Node("Typeid").InnerText))
+            Me.Typeid(CInt(Node(StringTable.io(-1793909928)).InnerText))
 
-            If Node("TypeName") IsNot Nothing Then
-                Me.TypeName(Node("TypeName").InnerText)
+            If Node(StringTable.io(-1793909971)) IsNot Nothing Then
+                Me.TypeName(Node(StringTable.io(-1793909971)).InnerText)
             Else
                 ' Without a TypeName element, the display name falls back to the normalised Typeid
                 ' string.
                 Me.TypeName(Me.Typeid)
 
             End If
-            If Node("TypeName2") IsNot Nothing Then
-                Me.TypeName2(Node("TypeName2").InnerText)
+            If Node(StringTable.io(-1793909956)) IsNot Nothing Then
+                Me.TypeName2(Node(StringTable.io(-1793909956)).InnerText)
             End If
-            If Node("Typeid2") IsNot Nothing Then
-                Me.Typeid2(Node("Typeid2").InnerText)
-            End If
-
-
-            If Node("ChannelTypeid") IsNot Nothing Then
-                Me.ChannelTypeid(Node("ChannelTypeid").InnerText)
+            If Node(StringTable.io(-1793910004)) IsNot Nothing Then
+                Me.Typeid2(Node(StringTable.io(-1793910004)).InnerText)
             End If
 
-            If Node("ChannelTypeid2") IsNot Nothing Then
-                Me.ChannelTypeid2(Node("ChannelTypeid2").InnerText)
+
+            If Node(StringTable.io(-1793910014)) IsNot Nothing Then
+                Me.ChannelTypeid(Node(StringTable.io(-1793910014)).InnerText)
             End If
 
-            If Node("AddTable") IsNot Nothing Then
-                Me.AddTable(Node("AddTable").InnerText)
+            If Node(StringTable.io(-1793910034)) IsNot Nothing Then
+                Me.ChannelTypeid2(Node(StringTable.io(-1793910034)).InnerText)
             End If
 
-            If Node("AddTable2") IsNot Nothing Then
-                Me.AddTable2(Node("AddTable2").InnerText)
+            If Node(StringTable.io(-1793910021)) IsNot Nothing Then
+                Me.AddTable(Node(StringTable.io(-1793910021)).InnerText)
             End If
 
-            Me.UpToFtp(CBool(Node("UpToFtp").InnerText))
-            Me.FtpServer(Node("FtpServer").InnerText)
+            If Node(StringTable.io(-1793910070)) IsNot Nothing Then
+                Me.AddTable2(Node(StringTable.io(-1793910070)).InnerText)
+            End If
+
+            Me.UpToFtp(CBool(Node(StringTable.io(-1793910054)).InnerText))
+            Me.FtpServer(Node(StringTable.io(-1793910104)).InnerText)
             Me.FtpUser(Node(StringTable.GetString(-1793910311)).InnerText)
-            Me.FtpPwd(Node("FtpPwd").InnerText)
-            Me.FtpPoint(Node("FtpPoint").InnerText)
+            Me.FtpPwd(Node(StringTable.io(-1793910088)).InnerText)
+            Me.FtpPoint(Node(StringTable.io(-1793910131)).InnerText)
 
             If Node(StringTable.GetString(-1793910278)) IsNot Nothing Then
                 Me.FtpAddress(Node(StringTable.GetString(-1793910278)).InnerText)
             End If
-            If Node("SpecialVersionNum") IsNot Nothing Then
-                Me.SpecialVersionNum(CInt(Node("SpecialVersionNum").InnerText))
+            If Node(StringTable.io(-1793910116)) IsNot Nothing Then
+                Me.SpecialVersionNum(CInt(Node(StringTable.io(-1793910116)).InnerText))
             End If
 
             ' Tags stays Nothing when the element is missing or has no children. Callers must
             ' check for Nothing before reading it.
-            If Node("Tags") IsNot Nothing AndAlso Node("Tags").ChildNodes.Count > 0 Then
+            If Node(StringTable.io(-1793914864)) IsNot Nothing AndAlso Node(StringTable.io(-1793914864)).ChildNodes.Count > 0 Then
                 Me.Tags = New Dictionary(Of String, String)
                 ' Every child must be an element. A comment or text node fails the cast to
                 ' XmlElement.
-                For Each xn As XmlElement In Node("Tags").ChildNodes
+                For Each xn As XmlElement In Node(StringTable.io(-1793914864)).ChildNodes
                     ' Keys are element names, so two children with the same name make Add throw
                     ' ArgumentException.
                     Me.Tags.Add(xn.Name, xn.InnerText)

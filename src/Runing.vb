@@ -99,6 +99,9 @@ Partial Public Module Runing
 
         End If
         _categories = New Categorys
+        ' The source category trees cached in config.bin come back with it.
+        GuangClassify = _categories.GuangClassify
+        AitaobaoClassify = _categories.AitaobaoClassify
         LoadInfo()
         UpDomainNameInfo()
         LoadEvent()
@@ -265,17 +268,17 @@ Partial Public Module Runing
         Dim Ar As AcquisitionTask
         For n As Integer = 0 To 任务列表DataGridView.Rows.Count - 1
             Ar = 任务列表DataGridView.Rows(n).Tag
-            任务列表DataGridView.Rows(n).Cells("状态").Value = Ar.GetState().ToString()
+            任务列表DataGridView.Rows(n).Cells(_collector.GetProgressColumn().Name).Value = Ar.GetState().ToString()
             ' Choose is 1-based. A state whose value is 1 picks the first bitmap and 4 picks the
             ' fourth, and any value outside 1 to 4 yields Nothing. 就绪 is handled here with an
             ' empty text cell instead.
             If Ar.GetState() = MissionState.就绪 Then
-                任务列表DataGridView.Rows(n).Cells("运行") = New DataGridViewTextBoxCell With {.Value = String.Empty}
+                任务列表DataGridView.Rows(n).Cells(_collector.GetCardColumn().Name) = New DataGridViewTextBoxCell With {.Value = String.Empty}
             Else
-                任务列表DataGridView.Rows(n).Cells("运行") = New DataGridViewImageCell With {.Value = Choose(Ar.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
+                任务列表DataGridView.Rows(n).Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell With {.Value = Choose(Ar.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
                 If Ar.GetState() = MissionState.忽略 Then
-                    任务列表DataGridView.Rows(n).Cells("运行").ToolTipText = Ar.StateErrInfo
-                    任务列表DataGridView.Rows(n).Cells("状态").ToolTipText = Ar.StateErrInfo
+                    任务列表DataGridView.Rows(n).Cells(_collector.GetCardColumn().Name).ToolTipText = Ar.StateErrInfo
+                    任务列表DataGridView.Rows(n).Cells(_collector.GetProgressColumn().Name).ToolTipText = Ar.StateErrInfo
                 End If
             End If
         Next
@@ -292,15 +295,15 @@ Partial Public Module Runing
             If Task.GetListRow().Index = -1 Then
                 Exit Sub
             End If
-            Task.GetListRow().Cells("状态").Value = Task.GetState().ToString()
+            Task.GetListRow().Cells(_collector.GetProgressColumn().Name).Value = Task.GetState().ToString()
             If Task.GetState() = MissionState.就绪 Then
-                Task.GetListRow().Cells("运行") = New DataGridViewTextBoxCell With {.Value = String.Empty}
+                Task.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewTextBoxCell With {.Value = String.Empty}
             Else
                 ' Same 1-based Choose mapping as in the parameterless overload.
-                Task.GetListRow().Cells("运行") = New DataGridViewImageCell With {.Value = Choose(Task.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
+                Task.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell With {.Value = Choose(Task.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
                 If Task.GetState() = MissionState.忽略 Then
-                    Task.GetListRow().Cells("运行").ToolTipText = Task.StateErrInfo
-                    Task.GetListRow().Cells("状态").ToolTipText = Task.StateErrInfo
+                    Task.GetListRow().Cells(_collector.GetCardColumn().Name).ToolTipText = Task.StateErrInfo
+                    Task.GetListRow().Cells(_collector.GetProgressColumn().Name).ToolTipText = Task.StateErrInfo
                 End If
             End If
         End If
@@ -317,14 +320,14 @@ Partial Public Module Runing
                 If aki.GetListRow().Index = -1 Then
                     Continue For
                 End If
-                aki.GetListRow().Cells("状态").Value = aki.GetState().ToString()
+                aki.GetListRow().Cells(_collector.GetProgressColumn().Name).Value = aki.GetState().ToString()
                 If aki.GetState() = MissionState.就绪 Then
-                    aki.GetListRow().Cells("运行") = New DataGridViewTextBoxCell With {.Value = String.Empty}
+                    aki.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewTextBoxCell With {.Value = String.Empty}
                 Else
-                    aki.GetListRow().Cells("运行") = New DataGridViewImageCell With {.Value = Choose(aki.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
+                    aki.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell With {.Value = Choose(aki.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
                     If aki.GetState() = MissionState.忽略 Then
-                        aki.GetListRow().Cells("运行").ToolTipText = aki.StateErrInfo
-                        aki.GetListRow().Cells("状态").ToolTipText = aki.StateErrInfo
+                        aki.GetListRow().Cells(_collector.GetCardColumn().Name).ToolTipText = aki.StateErrInfo
+                        aki.GetListRow().Cells(_collector.GetProgressColumn().Name).ToolTipText = aki.StateErrInfo
                     End If
                 End If
             Next
@@ -341,15 +344,15 @@ Partial Public Module Runing
                 If aki.Value.GetListRow().Index = -1 Then
                     Continue For
                 End If
-                aki.Value.GetListRow().Cells("状态").Value = aki.Value.GetState().ToString()
+                aki.Value.GetListRow().Cells(_collector.GetProgressColumn().Name).Value = aki.Value.GetState().ToString()
                 If aki.Value.GetState() = MissionState.就绪 Then
-                    aki.Value.GetListRow().Cells("运行") = New DataGridViewTextBoxCell With {.Value = String.Empty}
+                    aki.Value.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewTextBoxCell With {.Value = String.Empty}
                 Else
                     ' Same 1-based Choose mapping as in the parameterless overload.
-                    aki.Value.GetListRow().Cells("运行") = New DataGridViewImageCell With {.Value = Choose(aki.Value.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
+                    aki.Value.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell With {.Value = Choose(aki.Value.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
                     If aki.Value.GetState() = MissionState.忽略 Then
-                        aki.Value.GetListRow().Cells("运行").ToolTipText = aki.Value.StateErrInfo
-                        aki.Value.GetListRow().Cells("状态").ToolTipText = aki.Value.StateErrInfo
+                        aki.Value.GetListRow().Cells(_collector.GetCardColumn().Name).ToolTipText = aki.Value.StateErrInfo
+                        aki.Value.GetListRow().Cells(_collector.GetProgressColumn().Name).ToolTipText = aki.Value.StateErrInfo
                     End If
                 End If
             Next

@@ -4,7 +4,7 @@ Partial Public Class 采集
     Inherits UserControl
 
 #Region "已更改事件"
-    Private Sub HandleDragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
+    Private Sub HandleDragDrop(ByVal sender As Object, ByVal e As DragEventArgs) Handles 通用采集表ListBox.DragDrop
         If e.Data.GetDataPresent(DataFormats.Text) Then
             Dim value As String = e.Data.GetData(DataFormats.Text).ToString
             ' Passing vbCrLf here splits on the carriage return only, so each line keeps its
@@ -26,8 +26,8 @@ Partial Public Class 采集
                     Me.结束页码NumericUpDown.Value = GetKeywordListBox().Items.Count
                     ' The link setting is marked only when UserEdit is False, and EditValue
                     ' stays sorted without duplicates.
-                    If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("商城链接") = False Then
-                        Runing.EditValue.Add("商城链接")
+                    If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("采集任务") = False Then
+                        Runing.EditValue.Add("采集任务")
                         Runing.EditValue.Sort()
                     End If
                 Catch ex As Exception
@@ -58,15 +58,15 @@ Partial Public Class 采集
             Next
             If added Then
                 Me.结束页码NumericUpDown.Value = GetKeywordListBox().Items.Count
-                If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("商城链接") = False Then
-                    Runing.EditValue.Add("商城链接")
+                If Runing.UserEdit = False AndAlso Runing.EditValue.Contains("采集任务") = False Then
+                    Runing.EditValue.Add("采集任务")
                     Runing.EditValue.Sort()
                 End If
             End If
         End If
     End Sub
 
-    Private Sub HandleDragEnter(ByVal sender As Object, ByVal e As DragEventArgs)
+    Private Sub HandleDragEnter(ByVal sender As Object, ByVal e As DragEventArgs) Handles 通用采集表ListBox.DragEnter
         If e.Data.GetDataPresent(DataFormats.Text) Then
             e.Effect = DragDropEffects.Copy
         ElseIf e.Data.GetDataPresent(DataFormats.FileDrop) Then

@@ -62,7 +62,7 @@ Partial Public Class 采集
         重新获取RToolStripMenuItem.Enabled = 我的网站TreeView.SelectedNode Is Nothing = False
     End Sub
 
-    Private Sub OnSiteNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub OnSiteNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles 采集栏目TreeView.AfterSelect
         '修改仓库
         Dim ccddd As Boolean
         ' With site index 2, root nodes act only as groups: selecting one expands it and clears
@@ -102,7 +102,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub ShowSelectedPath(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs)
+    Private Sub ShowSelectedPath(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles 入库栏目TreeView.AfterSelect
         入库栏目TextBox.Text = GetRuleTree().SelectedNode.FullPath
         入库栏目TextBox.Tag = GetRuleTree().SelectedNode.Tag
 
@@ -112,7 +112,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub DrawTreeNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs)
+    Private Sub DrawTreeNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles 采集栏目TreeView.DrawNode, 入库栏目TreeView.DrawNode, 我的网站TreeView.DrawNode
 
         ' Skipping nodes with empty bounds avoids painting a node that has no area on screen.
         If Not e.Bounds = Nothing Then
@@ -153,7 +153,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub DrawSelectedTreeNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs)
+    Private Sub DrawSelectedTreeNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles 网站列表TreeView.DrawNode
 
         If Not e.Bounds = Nothing Then
             Dim offset As Integer = (e.Node.Level * 19)
@@ -190,7 +190,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub InvalidateRowNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowStateChangedEventArgs)
+    Private Sub InvalidateRowNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowStateChangedEventArgs) Handles 任务列表DataGridView.RowStateChanged
         ' Only rows carrying a task are handled, and only while the "任务列表" node is selected,
         ' since only then does the tree show per-rule markers.
         If e.Row.Tag Is Nothing OrElse 网站列表TreeView.SelectedNode Is Nothing OrElse 网站列表TreeView.SelectedNode.Name <> "任务列表" Then Exit Sub
@@ -203,15 +203,15 @@ Partial Public Class 采集
         网站列表TreeView.Update()
     End Sub
 
-    Private Sub RefreshTree(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs)
+    Private Sub RefreshTree(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles 网站列表TreeView.BeforeExpand
         网站列表TreeView.Invalidate()
     End Sub
 
-    Private Sub OpenDropDown(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OpenDropDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripSplitButton1.ButtonClick
         GetExportSplitButton().ShowDropDown()
     End Sub
 
-    Private Sub ResetEditState(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ResetEditState(ByVal sender As Object, ByVal e As System.EventArgs) Handles 添加新任务AToolStripMenuItem.Click
         GetExportSplitButton().Text = "停止采集"
         GetExportSplitButton().Image = GetOpenMenuItem().Image
         GetExportSplitButton().Tag = Nothing
@@ -228,10 +228,10 @@ Partial Public Class 采集
         GetListPanel().Enabled = True
         GetConfigTextBox().Enabled = True
         For i As Integer = 0 To 任务列表DataGridView.Rows.Count - 1
-            任务列表DataGridView.Rows(i).Cells("任务是否选择").Value = False
+            任务列表DataGridView.Rows(i).Cells(GetStopColumn().Name).Value = False
         Next
     End Sub
-    Private Sub StartEditMissions(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub StartEditMissions(ByVal sender As Object, ByVal e As System.EventArgs) Handles 修改所选任务EToolStripMenuItem.Click
 
         ' Editing needs at least one task. With none, the user is warned and nothing changes.
         If Runing.Missions.Count = 0 Then

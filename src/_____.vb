@@ -11,9 +11,9 @@ Partial Public Class 采集
 
         ' Nothing is recorded while Runing.UserEdit is True. Each key is added once, and the list
         ' is kept sorted for ShowEditValues.
-        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("結尾頁") Then
+        If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains("结束页码") Then
             '记录用户编辑信息
-            Runing.EditValue.Add("結尾頁")
+            Runing.EditValue.Add("结束页码")
             Runing.EditValue.Sort()
         End If
     End Sub
@@ -42,7 +42,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub UpdateNormalModeState(ByVal sender As Object)
+    Private Sub UpdateNormalModeState(ByVal sender As Object) Handles 下载图片CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858268)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858268))
@@ -53,7 +53,7 @@ Partial Public Class 采集
         GetQuaternarySource().Enabled = GetPrimarySource().GetCheckState() = TristateCheckBox.BoxState.Norma
     End Sub
 
-    Private Sub OnGridLoad(ByVal sender As Object)
+    Private Sub OnGridLoad(ByVal sender As Object) Handles 伪原创CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858251)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858251))
@@ -61,7 +61,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnCloseRequested(ByVal sender As Object)
+    Private Sub OnCloseRequested(ByVal sender As Object) Handles 添加标签CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858298)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858298))
@@ -69,7 +69,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnPrintRequested(ByVal sender As Object)
+    Private Sub OnPrintRequested(ByVal sender As Object) Handles 伪静态图片CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858283)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858283))
@@ -77,7 +77,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub UpdateCheckedModeState(ByVal sender As Object)
+    Private Sub UpdateCheckedModeState(ByVal sender As Object) Handles 缩略图MyCheckBox.CheckStateChanged
         ' The thread panel is usable only while the fifth source is Checked.
         GetThreadPanel().Enabled = GetFifthSource().GetCheckState() = TristateCheckBox.BoxState.Checked
 
@@ -88,7 +88,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnPrimaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnPrimaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图宽NumericUpDown.ValueChanged
         ' Setting the other count to zero keeps only one of the two counts above zero. That change
         ' raises the other handler, but a zero value stops the exchange there.
         If GetRetryUpDown().Value > 0 Then
@@ -102,7 +102,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnSecondaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnSecondaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图高NumericUpDown.ValueChanged
         If GetDelayUpDown().Value > 0 Then
             GetRetryUpDown().Value = 0
         End If
@@ -139,7 +139,7 @@ Partial Public Class 采集
 
 #Region "程序设置常规设置标签栏 "
 
-    Private Sub ToggleLogPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleLogPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label9.Click
         '设置和空闲标签
         GetLogListBox().Visible = Not GetLogListBox().Visible
         ' The general tab is usable only while the settings tabs are shown.
@@ -156,12 +156,12 @@ Partial Public Class 采集
 
         End If
     End Sub
-    Private Sub UpdateLogIconOn(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateLogIconOn(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label9.MouseEnter
         '鼠标放上面
         GetLogDividerLabel().Image = IIf(GetLogListBox().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
 
     End Sub
-    Private Sub UpdateLogIconOff(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateLogIconOff(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label9.MouseLeave
         '鼠标离开
         GetLogDividerLabel().Image = IIf(GetLogListBox().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
     End Sub
@@ -171,7 +171,7 @@ Partial Public Class 采集
 #Region "增加新任务地址LinkLabel"
 
 
-    Private Sub RemoveSelectedUrl(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RemoveSelectedUrl(ByVal sender As Object, ByVal e As System.EventArgs) Handles 移除RToolStripMenuItem.Click
         If GetKeywordListBox().SelectedItem IsNot Nothing Then
 
             GetKeywordListBox().Items.Remove(GetKeywordListBox().SelectedItem)
@@ -191,7 +191,7 @@ Partial Public Class 采集
 
     End Sub
 
-    Private Sub ClearUrlList(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ClearUrlList(ByVal sender As Object, ByVal e As System.EventArgs) Handles 移除全部AToolStripMenuItem.Click
 
         If MessageBox.Show("确认要清空所有任务地址", "警告", MessageBoxButtons.OKCancel, MessageBoxIcon.Warning) = DialogResult.OK Then
 
@@ -232,12 +232,12 @@ Partial Public Class 采集
 
 #Region "增加新任务LinkLabel操作"
 
-    Private Sub UpdateAddButtonState(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateAddButtonState(ByVal sender As Object, ByVal e As System.EventArgs) Handles 通用采集URLTextBox.TextChanged
         ' Add is enabled only for text that is not blank.
         GetAddKeywordButton().Enabled = GetKeywordEntryTextBox().Text.Trim.Length > 0
     End Sub
 
-    Private Sub AddUrlFromInput(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub AddUrlFromInput(ByVal sender As Object, ByVal e As System.EventArgs) Handles 添加通用URLButton.Click
 
         '初始化并清理字符串
         Dim 检测任务地址 As String
@@ -294,7 +294,7 @@ Partial Public Class 采集
 
 #Region "显示更多设置"
 
-    Private Sub ToggleSettingsPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleSettingsPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles 更多设置Button.Click
         GetFilterGroup().Visible = Not GetFilterGroup().Visible
 
         ' Exactly one of the extra options panel and the layout panel is visible at a time.
@@ -307,19 +307,19 @@ Partial Public Class 采集
 
     End Sub
 
-    Private Sub ToggleSecondaryPanel(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleSecondaryPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.Click
         GetDepthPanel().Visible = Not GetDepthPanel().Visible
 
     End Sub
 
     '设置鼠标经过的效果
 
-    Private Sub UpdateSecondaryIconOn(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateSecondaryIconOn(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseEnter
         GetDividerLabel().Image = IIf(GetDepthPanel().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
 
     End Sub
 
-    Private Sub UpdateSecondaryIconOff(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateSecondaryIconOff(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseLeave
         GetDividerLabel().Image = IIf(GetDepthPanel().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
 
     End Sub
@@ -328,7 +328,7 @@ Partial Public Class 采集
 #Region "显示采集定时"
 
 
-    Private Sub OnIntervalModeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnIntervalModeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
         ' Hours range from 1 to 24 and minutes from 30 to 999. Both minimums keep the divisor in
         ' GenerateTimeSlots above zero.
         If GetUpperRadioButton().Checked Then
@@ -341,7 +341,7 @@ Partial Public Class 采集
 
     End Sub
 
-    Private Sub GenerateTimeSlots(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GenerateTimeSlots(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         If GetLowerRadioButton().Checked Then
             Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
@@ -378,7 +378,7 @@ Partial Public Class 采集
         RefreshSchedule(Nothing, Nothing)
     End Sub
 
-    Private Sub DrawUrlItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs)
+    Private Sub DrawUrlItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles 时间表ListBox.DrawItem
 
         e.DrawBackground()
         If e.Index >= 0 Then
@@ -398,7 +398,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub RefreshSchedule(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub RefreshSchedule(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
         ' When the box is checked and there are no missions, the box is unchecked and no timer is
         ' set. OrElse stops before Count is read when Missions is Nothing.
         If (GetDepthCheckBox().Checked AndAlso Runing.Missions Is Nothing) OrElse (GetDepthCheckBox().Checked AndAlso Runing.Missions.Count = 0) Then
@@ -502,7 +502,7 @@ Partial Public Class 采集
 
 #End Region
 
-    Private Sub UpdateClearButtonState(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub UpdateClearButtonState(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除ContextMenuStrip.Opening
         清除RToolStripMenuItem.Enabled = GetDepthListBox().SelectedIndex >= 0
     End Sub
 
@@ -510,7 +510,7 @@ Partial Public Class 采集
     ''' RunTasks runs before the next interval is computed. RefreshSchedule then measures from the
     ''' time the tasks were started.
     ''' </summary>
-    Private Sub OnTimerElapsed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnTimerElapsed(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimeRun.Tick
         Runing.RunTasks()
         GetTimer().Stop()
 

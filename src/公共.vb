@@ -439,8 +439,8 @@ Public Module 公共
         Public Sub OpenPage(ByVal path As String, ByRef result As String)
             result = DownloadWebCode(_url.TrimEnd("/"c) & "/" & path.TrimStart("/"c), String.Empty)
         End Sub
-        Public Sub SendCommand(ByVal path As String, ByRef err As String)
-            DownloadWebCode(_url.TrimEnd("/"c) & "/" & path.TrimStart("/"c), err)
+        Public Sub SendCommand(ByVal path As String, ByRef result As String)
+            OpenPage(path, result)
         End Sub
 
         ''' <summary>The site's FTP account: its database host, user and password.</summary>
