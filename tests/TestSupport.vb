@@ -1,21 +1,75 @@
-' Helpers of the tests: a data.xml beside the program, and the program started on a Form1.
+' Helpers of the tests: files beside the program, the program started on a Form1, and message
+' boxes answered as a user would.
+Imports System.Reflection
+
 Public Module TestSupport
 
     Public Function StartupPath() As String
         Return Application.StartupPath
     End Function
 
+    Public Function SiteEntry(ByVal site As String, Optional ByVal database As String = "cms_dede", Optional ByVal prefix As String = "dede") As String
+        Return "<DataBase><Caption>" & site & "</Caption><Server>127.0.0.1</Server><CodeName>UTF-8</CodeName><UserName>cms</UserName><Password>cms</Password><DataBase>" & database & "</DataBase><TableName>" & prefix & "</TableName><Type>0</Type></DataBase>"
+    End Function
+
     Public Sub WriteDataXml(ParamArray sites As String())
-        Dim entries = String.Join("", Array.ConvertAll(sites, Function(s) "<DataBase><Caption>" & s & "</Caption><Server>127.0.0.1</Server><CodeName>UTF-8</CodeName><UserName>cms</UserName><Password>cms</Password><DataBase>cms</DataBase><TableName>dede</TableName><Type>0</Type></DataBase>"))
-        File.WriteAllText(Path.Combine(StartupPath, "data.xml"), "<Runing><DataBases>" & entries & "</DataBases><DomainNames /><WaterMarkCases /><PicZoomCases /><ThumbnailCases /><BodyCodes /></Runing>")
+        File.WriteAllText(Path.Combine(StartupPath, "data.xml"), "<Runing><DataBases>" & String.Join("", Array.ConvertAll(sites, Function(s) If(s.StartsWith("<"), s, SiteEntry(s)))) & "</DataBases><DomainNames /><WaterMarkCases /><PicZoomCases /><ThumbnailCases /><BodyCodes /></Runing>")
     End Sub
 
+    ''' <summary>A fresh start: no saved tasks, no category cache, the given sites.</summary>
+    Public Function FreshStart(ParamArray sites As String()) As Form1
+        Dim taskDir = Path.Combine(StartupPath, "Task")
+        If Directory.Exists(taskDir) Then Directory.Delete(taskDir, True)
+        File.Delete(Path.Combine(StartupPath, "config.bin"))
+        WriteDataXml(sites)
+        Return StartProgram()
+    End Function
+
+    ''' <summary>Starts the program as My.Application does: a shown Form1 whose Load runs Runing.Main.</summary>
     Public Function StartProgram() As Form1
-        Dim form As New Form1
-        form.CreateControl()
-        Runing.Mform = form
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+            f.Dispose()
+        Next
         Runing.Missions = Nothing
-        Runing.Main(form)
+        Runing.EditValue.Clear()
+        Dim form As New Form1
+        form.Show()
+        Application.DoEvents()
         Return form
     End Function
+
+    ''' <summary>
+    ''' Runs action and answers every message box it shows with answer; returns their texts.
+    ''' </summary>
+    Public Function Answering(ByVal action As Action, Optional ByVal answer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim texts As New List(Of String)
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                                       If f.GetType.Name = "MessageBoxForm" AndAlso f.Visible Then
+                                           texts.Add(CStr(f.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                           f.DialogResult = answer
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Try
+            action()
+            Application.DoEvents()
+        Finally
+            timer.Stop()
+        End Try
+        Return texts
+    End Function
+
+    ''' <summary>Raises a protected On... event method of a control, as Windows would.</summary>
+    Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
+        Dim m As MethodInfo = Nothing
+        Dim t = target.GetType
+        While m Is Nothing
+            m = t.GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.DeclaredOnly)
+            t = t.BaseType
+        End While
+        m.Invoke(target, New Object() {e})
+    End Sub
 End Module

@@ -2,6 +2,8 @@
 ' A small HTTP/1.1 server on 127.0.0.1 that the program uses as its HTTP proxy
 ' (http_proxy=http://127.0.0.1:8118). It answers by host and path, computing every reply
 ' from the request and the catalogue in data\ (see Catalog.vb).
+' The CMS sites listed in data\sites.txt get their own endpoints (category lists, image
+' helper) answered from their MariaDB databases (see CmsSite.vb).
 
 Public Class Reply
     Public Status As Integer = 200
@@ -46,6 +48,7 @@ Public Module Program
         Dim dataDir = Environment.GetEnvironmentVariable("WEBSTUB_DATA")
         If String.IsNullOrEmpty(dataDir) Then dataDir = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
         Catalog.Load(dataDir)
+        CmsSite.Load(dataDir)
         Dim listener As New TcpListener(IPAddress.Loopback, port)
         listener.Start()
         Console.WriteLine("WebStub: {0} products, listening on 127.0.0.1:{1}", Products.Count, port)
@@ -144,7 +147,7 @@ Public Module Program
         End Try
     End Function
 
-    Private Function Parse(u As Uri) As Req
+    Friend Function Parse(u As Uri) As Req
         Dim r As New Req With {.Host = u.Host.ToLowerInvariant}
         Dim pq = u.GetComponents(UriComponents.PathAndQuery, UriFormat.UriEscaped)
         Dim q = pq.IndexOf("?"c)
@@ -162,8 +165,13 @@ Public Module Program
 #End Region
 
 #Region "Routing"
-    Private Function Route(r As Req) As Reply
+    Friend Function Route(r As Req) As Reply
         If Regex.IsMatch(r.Path, "\.(jpe?g|png|gif)\b", RegexOptions.IgnoreCase) Then Return Image(r)
+        ' A registered CMS site (data\sites.txt): its category lists and image helper (CmsSite.vb).
+        If CmsSite.IsSite(r.Host) Then
+            Dim site = CmsSite.Answer(r)
+            If site IsNot Nothing Then Return site
+        End If
         Select Case r.Host
             Case "www.google.com" : If r.Path = "/complete/search" Then Return Suggest(r.Arg("q"))
             Case "users.mjzj.com" : Return Mjzj(r)
