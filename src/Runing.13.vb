@@ -288,53 +288,53 @@ Partial Module Runing
         _collector.GetRuleTree().Nodes.Clear()
         Dim ArraLst1 As New Generic.List(Of String)
         ArraLst1.AddRange(公共.网站默认分类.Split(","c))
-        Dim NodeText$ = _collector.GetSiteTree().SelectedNode.Text
+        Dim NodeText$ = _collector.GetChapterTree().SelectedNode.Text
 
         ' The placeholder node can only be deleted when 上次激活时间_天 is above zero.
         If NodeText = "Empty License Expired ~" AndAlso CInt(公共.上次激活时间_天) > 0 Then
-            If System.Windows.Forms.MessageBox.Show("确认删除" & _collector.GetSiteTree().SelectedNode.Text & StringTable.io(-1793860178), "确认", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Yes Then
-                AppInfo.DataBases.Remove(_collector.GetSiteTree().SelectedNode.Text)
+            If System.Windows.Forms.MessageBox.Show("确认删除" & _collector.GetChapterTree().SelectedNode.Text & StringTable.io(-1793860178), "确认", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Yes Then
+                AppInfo.DataBases.Remove(_collector.GetChapterTree().SelectedNode.Text)
                 AppInfo.Save()
-                _collector.GetSiteTree().Nodes.Remove(_collector.GetSiteTree().SelectedNode)
+                _collector.GetChapterTree().Nodes.Remove(_collector.GetChapterTree().SelectedNode)
             End If
-            _collector.GetSiteTree().SelectedNode = Nothing
+            _collector.GetChapterTree().SelectedNode = Nothing
         Else
             If NodeText <> "Empty License Expired ~" Then
                 ' Any node not in the default category list only gets the delete prompt and then
                 ' returns. Only listed nodes go on to load categories.
                 If Not ArraLst1.Contains(NodeText) Then
-                    If System.Windows.Forms.MessageBox.Show("确认删除" & _collector.GetSiteTree().SelectedNode.Text & StringTable.io(-1793860178), "确认", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Yes Then
-                        AppInfo.DataBases.Remove(_collector.GetSiteTree().SelectedNode.Text)
+                    If System.Windows.Forms.MessageBox.Show("确认删除" & _collector.GetChapterTree().SelectedNode.Text & StringTable.io(-1793860178), "确认", System.Windows.Forms.MessageBoxButtons.YesNo, System.Windows.Forms.MessageBoxIcon.Exclamation) = System.Windows.Forms.DialogResult.Yes Then
+                        AppInfo.DataBases.Remove(_collector.GetChapterTree().SelectedNode.Text)
                         AppInfo.Save()
-                        _collector.GetSiteTree().Nodes.Remove(_collector.GetSiteTree().SelectedNode)
+                        _collector.GetChapterTree().Nodes.Remove(_collector.GetChapterTree().SelectedNode)
                     End If
-                    _collector.GetSiteTree().SelectedNode = Nothing
+                    _collector.GetChapterTree().SelectedNode = Nothing
                     Exit Sub
                 End If
             End If
             ' While the export button carries a Tag, only cached or registered categories are
             ' shown and nothing is fetched.
             If _collector.GetExportSplitButton().Tag IsNot Nothing Then
-                If _categoryCache IsNot Nothing AndAlso _categoryCache.ContainsKey(_collector.GetSiteTree().SelectedNode.Text) Then
-                    加载网站分类(_categoryCache(_collector.GetSiteTree().SelectedNode.Text).Table, _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site, String.Empty)
-                    _collector.GetRecollectButton().Visible = _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site.aki = 公共.Website.SystemType.DedeCMS
+                If _categoryCache IsNot Nothing AndAlso _categoryCache.ContainsKey(_collector.GetChapterTree().SelectedNode.Text) Then
+                    加载网站分类(_categoryCache(_collector.GetChapterTree().SelectedNode.Text).Table, _categoryCache(_collector.GetChapterTree().SelectedNode.Text).Site, String.Empty)
+                    _collector.GetRecollectButton().Visible = _categoryCache(_collector.GetChapterTree().SelectedNode.Text).Site.aki = 公共.Website.SystemType.DedeCMS
                 Else
-                    If _categories.MyDomainCategory.ContainsKey(_collector.GetSiteTree().SelectedNode.Text) Then
-                        BuildCategoryTree(_categories.MyDomainCategory(_collector.GetSiteTree().SelectedNode.Text))
-                        _collector.GetRecollectButton().Visible = _categories.MyDomainCategory(_collector.GetSiteTree().SelectedNode.Text).Type = 1
+                    If _categories.MyDomainCategory.ContainsKey(_collector.GetChapterTree().SelectedNode.Text) Then
+                        BuildCategoryTree(_categories.MyDomainCategory(_collector.GetChapterTree().SelectedNode.Text))
+                        _collector.GetRecollectButton().Visible = _categories.MyDomainCategory(_collector.GetChapterTree().SelectedNode.Text).Type = 1
                     End If
                 End If
             Else
                 If _categoryCache Is Nothing Then _categoryCache = New Dictionary(Of String, CategoryCache)
-                If _categoryCache.ContainsKey(_collector.GetSiteTree().SelectedNode.Text) Then
-                    加载网站分类(_categoryCache(_collector.GetSiteTree().SelectedNode.Text).Table, _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site, String.Empty)
-                    _collector.GetRecollectButton().Visible = _categoryCache(_collector.GetSiteTree().SelectedNode.Text).Site.aki = 公共.Website.SystemType.DedeCMS
+                If _categoryCache.ContainsKey(_collector.GetChapterTree().SelectedNode.Text) Then
+                    加载网站分类(_categoryCache(_collector.GetChapterTree().SelectedNode.Text).Table, _categoryCache(_collector.GetChapterTree().SelectedNode.Text).Site, String.Empty)
+                    _collector.GetRecollectButton().Visible = _categoryCache(_collector.GetChapterTree().SelectedNode.Text).Site.aki = 公共.Website.SystemType.DedeCMS
                 Else
                     ' The panel is shown before the worker starts. The fetch runs off the UI
                     ' thread and hands its result back through Invoke.
                     _collector.GetThreadLabel().Visible = True
                     Dim Ml As New System.Threading.Thread(New System.Threading.ParameterizedThreadStart(AddressOf 获取网站分类))
-                    Ml.Start(_collector.GetSiteTree().SelectedNode.Text)
+                    Ml.Start(_collector.GetChapterTree().SelectedNode.Text)
                 End If
             End If
         End If

@@ -381,7 +381,13 @@ js:
             ' The argument is passed by reference. If the callee writes it back, the new value
             ' replaces the node's Tag.
             Dim copyBack As Boolean() = {True}
-            NewLateBinding.LateCall(Nothing, GetType(Runing), StringTable.GetString(-1793857742), showArgs, Nothing, Nothing, copyBack, True)
+            ' The member's name is a hidden string; when no member answers to it, the grid
+            ' Showssion filled stays as it is.
+            Try
+                NewLateBinding.LateCall(Nothing, GetType(Runing), StringTable.GetString(-1793857742), showArgs, Nothing, Nothing, copyBack, True)
+            Catch ex As MissingMemberException
+                copyBack(0) = False
+            End Try
             If copyBack(0) Then
                 e.Node.Tag = showArgs(0)
             End If

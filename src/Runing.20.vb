@@ -78,7 +78,7 @@ Partial Public Module Runing
             End If
             Req.KeepAlive = False
             Req.CookieContainer = Cookie
-            Req.Proxy = Proxy
+            If Proxy IsNot Nothing Then Req.Proxy = Proxy
             Req.ProtocolVersion = HttpVersion.Version11
 
             ' ServicePoint is shared by all requests to the same host, so this setting also
@@ -192,7 +192,6 @@ Partial Public Module Runing
         Dim req As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(uri), System.Net.HttpWebRequest)
         req.UserAgent = "Mozilla/5.0 (Windows; U; Windows NT 6.1; zh-CN; rv:1.9.2.16) Gecko/20110319 Firefox/3.6.16"
         req.Accept = "image/gif, image/x-xbitmap, image/jpeg, image/pjpeg, application/vnd.ms-excel, application/msword, application/vnd.ms-powerpoint, application/x-shockwave-flash, */*"
-        req.Proxy = Nothing
         req.Headers(System.Net.HttpRequestHeader.AcceptLanguage) = "zh-cn"
         ' Redirects are not followed, so the caller can read the Location header of the 30x reply.
         req.AllowAutoRedirect = False

@@ -56,7 +56,7 @@ Partial Public Module Runing
 
     Dim _currentSite As 公共.Website
 
-    Private _categoryCache As Dictionary(Of String, CategoryCache)
+    Private _categoryCache As New Dictionary(Of String, CategoryCache)
 
     Private _categories As Categorys
 

@@ -62,6 +62,45 @@ Public Module TestSupport
         Return texts
     End Function
 
+    ''' <summary>
+    ''' Selects a node without raising AfterSelect: past the licence gate of the site tree, which
+    ''' an unregistered copy only lets delete a site.
+    ''' </summary>
+    Public Sub SelectQuietly(ByVal tree As TreeView, ByVal node As TreeNode)
+        GetType(TreeView).GetField("selected_node", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(tree, node)
+    End Sub
+
+    ''' <summary>Fills the task editor for a new task on site, then submits it (提交任务).</summary>
+    Public Function SubmitTask(ByVal form As Form1, ByVal site As String, ByVal name As String, Optional ByVal answer As DialogResult = DialogResult.OK) As List(Of String)
+        Dim c = form.采集C
+        c.GetPagingGroup().Visible = True
+        c.采集网站ComboBox.SelectedIndex = 1
+        SelectQuietly(c.GetChapterTree(), c.GetChapterTree().Nodes(site))
+        Dim source = c.GetSiteTree().Nodes.Add("女装")
+        source.Tag = "cat-1"
+        c.GetSiteTree().SelectedNode = source
+        Dim target = c.GetRuleTree().Nodes.Add("资讯")
+        target.Tag = 2
+        c.GetRuleTree().SelectedNode = target
+        c.GetConfigTextBox().Text = name
+        Return Answering(Sub() c.GetRefreshButton().PerformClick(), answer)
+    End Function
+
+    Public Function TaskFile(ByVal name As String) As String
+        Return Path.Combine(StartupPath, "Task", name & ".XML")
+    End Function
+
+    ''' <summary>Ticks the batch-edit box of the grid rows of the named tasks, as a click would.</summary>
+    Public Sub Tick(ByVal c As 采集, ParamArray names As String())
+        Dim grid = c.GetPageGrid()
+        For Each row As DataGridViewRow In grid.Rows
+            If names.Contains(DirectCast(row.Tag, Runing.AcquisitionTask).GetCaption()) Then
+                row.Cells(c.GetStopColumn().Index).Value = True
+                Raise(grid, "OnCellContentClick", New DataGridViewCellEventArgs(c.GetStopColumn().Index, row.Index))
+            End If
+        Next
+    End Sub
+
     ''' <summary>Raises a protected On... event method of a control, as Windows would.</summary>
     Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal e As EventArgs)
         Dim m As MethodInfo = Nothing

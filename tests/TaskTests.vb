@@ -1,0 +1,133 @@
+' Tasks and sites are saved and come back (J5, J6, J7, J8): MariaDB on 127.0.0.1 holds the
+' registered site's database (stubs/cms.sql).
+<Collection("program")>
+Public Class TaskTests
+    Const Dede As String = "http://dede.cms.test/"
+
+    <Fact>
+    Public Sub AddTaskRefusesMissingSiteCategoryAndName()
+        Dim form = FreshStart(Dede)
+        Dim c = form.采集C
+        c.GetPagingGroup().Visible = True
+        Assert.Equal({"请在左边选择要要采集的网站！"}, Answering(Sub() c.GetRefreshButton().PerformClick()))
+        SelectQuietly(c.GetChapterTree(), c.GetChapterTree().Nodes(Dede))
+        Assert.Equal({"还没有指定采集地址的源码！"}, Answering(Sub() c.GetRefreshButton().PerformClick()))
+        Assert.Equal({"您尚未输入采集类型标识"}, SubmitTask(form, Dede, ""))
+        Assert.False(Directory.Exists(Path.Combine(StartupPath, "Task")))
+    End Sub
+
+    <Fact>
+    Public Sub AddedTaskIsSavedShownAndListedAgainAfterARestart()
+        Dim form = FreshStart(Dede)
+        Assert.Equal({"任务添加成功,正在运行！"}, SubmitTask(form, Dede, "女装任务"))
+        Assert.True(File.Exists(TaskFile("女装任务")))
+        form = StartProgram()
+        Dim task = Runing.Missions("女装任务")
+        Assert.Equal(Dede, task.GetUploadRules().Database)
+        Assert.Equal("女装", task.GetCaseName())
+        Assert.Equal("2", task.GetUploadRules().Typeid)
+        Assert.Equal(New Point(1, 1), task.GetPage())
+        Dim grid = form.采集C.GetPageGrid()
+        Assert.Equal(1, grid.Rows.Count)
+        Assert.Equal("女装任务", grid.Rows(0).Cells(form.采集C.GetKeywordColumn().Index).Value)
+        Assert.Equal({"总采集任务1套", Dede & "方案1套"}, form.采集C.GetConfigTree().Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub AnUnregisteredCopyKeepsAtMostThreeTasks()
+        Dim form = FreshStart(Dede)
+        For Each name In {"一", "二", "三"}
+            SubmitTask(form, Dede, name)
+        Next
+        Dim shown = SubmitTask(form, Dede, "四", DialogResult.No)
+        Assert.StartsWith("对不起，亲，您使用的是非正式版本", shown.Single)
+        Assert.Equal(3, Runing.Missions.Count)
+        Assert.False(File.Exists(TaskFile("四")))
+    End Sub
+
+    <Fact>
+    Public Sub TaskTreeNodesFillTheGridBySite()
+        Dim form = FreshStart(Dede, "http://phpcms.cms.test/")
+        SubmitTask(form, Dede, "甲")
+        Assert.Equal({"任务添加成功,正在运行！"}, SubmitTask(form, "http://phpcms.cms.test/", "乙"))
+        Application.DoEvents()
+        Dim c = form.采集C
+        Dim siteNode = c.GetConfigTree().Nodes.Cast(Of TreeNode).Single(Function(n) n.Text.StartsWith("http://phpcms"))
+        c.GetConfigTree().SelectedNode = siteNode
+        Assert.Equal({"乙"}, c.GetPageGrid().Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(c.GetKeywordColumn().Index).Value).ToArray)
+        c.GetConfigTree().SelectedNode = c.GetConfigTree().Nodes("任务列表")
+        Assert.Equal(2, c.GetPageGrid().Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub BatchEditAppliesAChangeToEveryTickedTaskAndARenameMovesTheFile()
+        Dim form = FreshStart(Dede)
+        SubmitTask(form, Dede, "甲")
+        SubmitTask(form, Dede, "乙")
+        Application.DoEvents()
+        Dim c = form.采集C
+        Tick(c, "甲", "乙")
+        Answering(Sub() c.GetSaveMenuItem().PerformClick())
+        c.GetFifthSource().SetCheckState(TristateCheckBox.BoxState.Checked)
+        c.GetRetryUpDown().Value = 200
+        Dim applied = Answering(Sub() c.GetRefreshButton().PerformClick())
+        Assert.Equal({StringTable.GetString(-1793858411)}, applied)
+        Answering(Sub() c.GetOpenMenuItem().PerformClick())
+        Tick(c, "乙")
+        Answering(Sub() c.GetSaveMenuItem().PerformClick())
+        c.GetConfigTextBox().Text = "丙"
+        c.GetRetryUpDown().Value = 300
+        Answering(Sub() c.GetRefreshButton().PerformClick())
+        form = StartProgram()
+        Assert.Equal({"丙", "甲"}, Runing.Missions.Keys.OrderBy(Function(k) k).ToArray)
+        Assert.Equal("宽度200", Runing.Missions("甲").GetUploadRules().LitPicName)
+        Assert.Equal("宽度300", Runing.Missions("丙").GetUploadRules().LitPicName)
+        Assert.False(File.Exists(TaskFile("乙")))
+        Assert.True(File.Exists(TaskFile("丙")))
+    End Sub
+
+    <Fact>
+    Public Sub DeletedTasksLoseTheirFilesAndStayGone()
+        Dim form = FreshStart(Dede)
+        SubmitTask(form, Dede, "甲")
+        SubmitTask(form, Dede, "乙")
+        Application.DoEvents()
+        Tick(form.采集C, "甲")
+        Assert.Equal({"你正在删除 1 个任务" & vbCrLf & "是否继续操作！"}, Answering(Sub() form.采集C.GetExitMenuItem().PerformClick()))
+        Assert.False(File.Exists(TaskFile("甲")))
+        Assert.Equal(1, form.采集C.GetPageGrid().Rows.Count)
+        StartProgram()
+        Assert.Equal({"乙"}, Runing.Missions.Keys.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub RegisteredAndDeletedSitesFollowDataXml()
+        Dim form = FreshStart(Dede)
+        form.采集C.GetPagingGroup().Visible = True
+        Dim dialog As AddWeb = Nothing
+        Dim shown = Answering(Sub()
+                                  Dim t As New Timer With {.Interval = 100}
+                                  AddHandler t.Tick, Sub()
+                                                         dialog = Application.OpenForms.OfType(Of AddWeb).FirstOrDefault
+                                                         If dialog Is Nothing Then Exit Sub
+                                                         t.Stop()
+                                                         dialog.网址TextBox.Text = "http://phpcms.cms.test"
+                                                         dialog.数据库TextBox.Text = "cms_phpcms"
+                                                         dialog.用户名TextBox.Text = "cms"
+                                                         dialog.密码TextBox.Text = "cms"
+                                                         dialog.表前缀TextBox.Text = "v9"
+                                                         dialog.OkButton.PerformClick()
+                                                     End Sub
+                                  t.Start()
+                                  form.采集C.GetStopButton().PerformClick()
+                              End Sub)
+        Assert.Empty(shown)
+        Dim c = StartProgram().采集C
+        c.GetPagingGroup().Visible = True
+        Assert.Equal({Dede, "http://phpcms.cms.test/"}, c.GetChapterTree().Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToArray)
+        SelectQuietly(c.GetChapterTree(), c.GetChapterTree().Nodes(Dede))
+        Answering(Sub() c.GetBrowseButton().PerformClick())
+        Assert.Equal({"http://phpcms.cms.test/"}, c.GetChapterTree().Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToArray)
+        Assert.Equal({"http://phpcms.cms.test/"}, StartProgram().采集C.GetChapterTree().Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToArray)
+    End Sub
+End Class
