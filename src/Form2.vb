@@ -416,6 +416,8 @@ Public Partial Class Form2
             ' net is assigned nowhere else in this form. Until this runs, 创建栏目 shows its error and
             ' returns.
             Dim info As DataTable = Runing.GetCategory(db, net, String.Empty)
+            ' A site that gives no table leaves the tree empty.
+            If info IsNot Nothing Then
             Select Case net.生成系统类型
                 Case 公共.Website.SystemType.DedeCMS
                     Runing.SetDEDEArcType(info, TreeView1.Nodes, 0)
@@ -432,6 +434,7 @@ Public Partial Class Form2
                 Case 公共.Website.SystemType.PHPCMS
                     Runing.SetPhpCMSArcType(info, TreeView1.Nodes, 0)
             End Select
+            End If
         End If
         全选LinkLabel.Enabled = TreeView1.Nodes.Count > 0
         全不选LinkLabel.Enabled = TreeView1.Nodes.Count > 0
@@ -456,6 +459,8 @@ Public Partial Class Form2
     Private Sub 站点名称ComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 站点名称ComboBox.SelectedIndexChanged
         If 站点名称ComboBox.SelectedItem IsNot Nothing Then
             upct = 站点名称ComboBox.SelectedItem
+            ' The next 获取栏目 reaches the newly chosen site.
+            net = Nothing
         End If
     End Sub
 
