@@ -131,3 +131,33 @@ Public Class TaskTests
         Assert.Equal({"http://phpcms.cms.test/"}, StartProgram().采集C.GetChapterTree().Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToArray)
     End Sub
 End Class
+
+<Collection("program")>
+Public Class SiteCategoryTests
+    Const Dede As String = "http://dede.cms.test/"
+
+    <Fact>
+    Public Sub SiteCategoriesFillTheTargetTreeAndComeBackFromConfigBin()
+        Dim c = FreshStart(Dede).采集C
+        c.GetPagingGroup().Visible = True
+        SelectQuietly(c.GetChapterTree(), c.GetChapterTree().Nodes(Dede))
+        Runing.获取网站分类(Dede)
+        Dim roots = c.GetRuleTree().Nodes.Cast(Of TreeNode).ToList
+        Assert.NotEmpty(roots)
+        Dim leaf = roots.First(Function(n) n.Nodes.Count > 0).Nodes(0)
+        c.GetRuleTree().SelectedNode = leaf
+        Assert.Equal(leaf.FullPath, c.GetKeywordTextBox().Text)
+        Assert.IsType(Of Integer)(c.GetKeywordTextBox().Tag)
+        c = StartProgram().采集C
+        Dim cached = New Runing.Categorys().MyDomainCategory(Dede)
+        Assert.Equal(CByte(公共.Website.SystemType.DedeCMS), cached.Type)
+        Assert.Equal(roots.Count, cached.Dtb.Select("favo_id=0").Length)
+    End Sub
+
+    <Fact>
+    Public Sub AnUnreachableSiteGivesNoCategories()
+        FreshStart(SiteEntry("http://gone.cms.test/", "no_such_db"))
+        Dim err As String = String.Empty
+        Assert.Null(Runing.GetCategory("http://gone.cms.test/", Nothing, err))
+    End Sub
+End Class
