@@ -178,12 +178,12 @@ Partial Public Module Runing
         str1 = Regex.Match(str, "<div class=""cm-classification fn-clear"">.*?</div>\s+?</div>\s+?</div>").Groups(0).Value
         If str1 IsNot Nothing Then
             ' Headings and lists are paired by position: the i-th heading link goes with the i-th
-            ' list, and i advances once per heading.
-            matchs = Regex.Matches(str1, "<h2><a.*?href=""(.*?)"">.*?</a></h2>")
+            ' list, and i advances once per heading. The heading's text keys the category.
+            matchs = Regex.Matches(str1, "<h2><a.*?href=""(.*?)"">(.*?)</a></h2>")
             matchs2 = Regex.Matches(str1, "<ul>.*?</ul>")
             i = 0
             For Each tmps In matchs
-                st = matchs2(i).Groups(1).Value
+                st = tmps.Groups(2).Value
                 Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "已读取商品类别:" & st, False, -1, -1)
                 hb = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String)))
                 lvi = tmps.Groups(1).Value
