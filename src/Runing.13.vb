@@ -142,8 +142,8 @@ Partial Module Runing
                     Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片提交申请上传失败，将尝试本地上传")
                     RtryNumber = -1
                     '首先创建临时图片文件夹位置
-                    If Not System.IO.Directory.Exists(Application.StartupPath & "Mytemp\") Then
-                        System.IO.Directory.CreateDirectory(Application.StartupPath & "Mytemp\")
+                    If Not System.IO.Directory.Exists(Application.StartupPath & "\Mytemp\") Then
+                        System.IO.Directory.CreateDirectory(Application.StartupPath & "\Mytemp\")
                     End If
                     Dim TmpImgUrl$ 'Http地址
                     Dim tmpRemoteUrl$ '上传后的远程地址
@@ -219,7 +219,7 @@ Partial Module Runing
                     Next
                 End If
             Next
-            公共.清空临时文件夹(System.Windows.Forms.Application.StartupPath & "Mytemp\")
+            公共.清空临时文件夹(System.Windows.Forms.Application.StartupPath & "\Mytemp\")
             Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片回调完毕，共处理完 " & CommandPerPost & " 条缩略图片命令。")
         End If
     End Sub

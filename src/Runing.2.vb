@@ -104,6 +104,7 @@ Partial Public Module Runing
             RunAcquisition(e)
         Catch ex As Exception
             ForwardMessage("组合淘客链接出错：" & ex.Message)
+            e.Task.FinishRun()
         End Try
     End Sub
 
@@ -124,12 +125,12 @@ Partial Public Module Runing
             If pss.Count = 0 Then
             Else
                 If poesjk.Task.WebInterface Is Nothing Then poesjk.Task.WebInterface = New 公共.Website(poesjk.UploadRule.Database, "")
-                ' With no usable node, all records are cleared and the method returns without
-                ' SaveResult or FinishRun.
+                ' With no usable node, all records are cleared and the run ends without SaveResult.
                 If poesjk.Task.WebInterface.IsAvailable = False Then
                     Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "一个可用的ＤＺ结点都没有")
                     poesjk.Records.Clear()
                     poesjk.ErrRecords.Clear()
+                    poesjk.Task.FinishRun()
                     Exit Sub
                 End If
 
@@ -284,10 +285,11 @@ Partial Public Module Runing
             poesjk.Task.FinishRun()
             mx = String.Empty
         Catch ex As Exception
-            ' On failure FinishRun is not called.
+            ' On failure the run still ends, so the queue moves on.
             Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——上传记录出错~！请重试~ _(:з」∠)_~~")
 
             ForwardMessage("上上传失败原因：" & ex.Message & "——>" & sublog)
+            CType(e, AcquisitionResult).Task.FinishRun()
 
         End Try
     End Sub

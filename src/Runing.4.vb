@@ -59,7 +59,7 @@ Partial Public Module Runing
                     If AllData.Count = 0 Then Exit Do
                     For M = 0 To AllData.Count - 1
                         Try
-                            htmlstr = ReadUrl("" & DirectCast(AllData(M), Hashtable)("c").Replace("", ""), Nothing, Nothing, System.Text.Encoding.UTF8, False, False, Nothing)
+                            htmlstr = ReadUrl("" & DirectCast(AllData(M), Hashtable)("c"), Nothing, Nothing, System.Text.Encoding.UTF8, False, False, Nothing)
 
                             ' If the page has no GOODS_ACTIVITY_INFO assignment, json is empty
                             ' and the item is skipped at the next check.
@@ -87,7 +87,7 @@ Partial Public Module Runing
                                 End If
 Rty1:
 
-                                Dim QuantumValue As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_price").Replace("", "")
+                                Dim QuantumValue As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_price")
                                 If Not IsNumeric(QuantumValue) Then
                                     QuantumValue = 0
                                     ' Without GetOnlyShopping, an item whose price is not

@@ -403,9 +403,9 @@ Partial Public Module Runing
 
             End If
         Catch ex As Exception
-            ' Only the message text is reported. FinishRun is not called on this path, so the
-            ' task's state is left as it was.
+            ' Only the message text is reported. The run still ends, so the queue moves on.
             ForwardMessage("任务开始时异常：" & ex.Message)
+            If TypeOf At Is AcquisitionTask Then CType(At, AcquisitionTask).FinishRun()
 
         End Try
 

@@ -177,11 +177,12 @@ Public Module 公共
             Dz = Discuz
         End Enum
 
+        ''' <summary>The publisher each system type uploads through; values are those of SystemType.</summary>
         Public Enum CMSTYPE
-            帝国
-            DZ
-            PHPCMS
-            wordpress
+            帝国 = SystemType.DedeCMS
+            wordpress = SystemType.WordPress
+            DZ = SystemType.Discuz
+            PHPCMS = SystemType.PHPCMS
         End Enum
 
         ''' <summary>A table name ending of each system, found in the site's database.</summary>

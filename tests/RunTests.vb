@@ -1,0 +1,106 @@
+' Running tasks (J10) through the web stand-in, MariaDB and FTP: each source RunTask dispatches to,
+' started past RunTasks' licence gate (an unregistered copy has no site list to run on).
+<Collection("program")>
+Public Class RunTests
+    Const Dede As String = "http://dede.cms.test/"
+
+    ''' <summary>A task made with the collector's editor, then pointed at a source.</summary>
+    Private Shared Function MakeTask(ByVal form As Form1, ByVal website As String, ByVal url As String, Optional ByVal site As String = Dede) As Runing.AcquisitionTask
+        SubmitTask(form, site, website)
+        Dim task = Runing.Missions(website)
+        task.SetWebsite(website)
+        task.SetUrl(url)
+        Return task
+    End Function
+
+    ''' <summary>Runs the task as its timer would (queued, then RunTask on a worker) and waits for the end.</summary>
+    Private Shared Function Run(ByVal form As Form1, ByVal task As Runing.AcquisitionTask) As String
+        Answering(Sub()
+                      task.ResumeQueued()
+                      task.SetState(Runing.MissionState.排队中)
+                      task.ResumeQueued()
+                      Dim until = Now.AddSeconds(60)
+                      While task.GetState() = Runing.MissionState.采集中 AndAlso Now < until
+                          Application.DoEvents()
+                          Threading.Thread.Sleep(20)
+                      End While
+                      Application.DoEvents()
+                  End Sub)
+        Return form.采集C.GetLogTextBox().Text
+    End Function
+
+    <Fact>
+    Public Sub MeilishuoRecordsAreCollectedFilteredByKeywordAndTheRunEnds()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "美丽说", "http://www.meilishuo.com/?www.meilishuo.com/aj/goods&cat=1")
+        task.SetKeyword("连衣裙")
+        Dim result = Runing.GetData_Meilishuo(task)
+        Assert.NotEmpty(result.Records)
+        Assert.All(result.Records, Sub(r) Assert.Contains("连衣裙", r.GetTitle()))
+        Assert.All(result.Records, Sub(r) Assert.True(r.GetPrice() > 0))
+        ' The ids taken are remembered; forgetting them lets the run take the same items again.
+        task.GetCompleteResultId().Clear()
+        Dim log = Run(form, task)
+        Assert.Contains("生成淘客链接完成", log)
+        Assert.Contains("上传完毕", log)
+        Assert.Equal(Runing.MissionState.未开始, task.GetState())
+        Assert.Empty(Runing.RuningMission)
+    End Sub
+
+    <Fact>
+    Public Sub S8RecordsComeWithItemInfoAndReviews()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "蘑菇街", "cat=1&q=")
+        task.PidAcquisition = New Dictionary(Of String, String) From {{"num", "1"}}
+        task.SetRatePage(1)
+        Dim result = Runing.GetData_S8(task)
+        Assert.NotEmpty(result.Records)
+        task.GetCompleteResultId().Clear()
+        Dim log = Run(form, task)
+        Assert.Contains("采集到评论", log)
+        Assert.Equal(Runing.MissionState.未开始, task.GetState())
+    End Sub
+
+    <Fact>
+    Public Sub ImagesAreFetchedByTheSitesImageHelper()
+        ' A PHPCMS site: DedeCMS names its image folders with a hidden date format.
+        Dim form = FreshStart(SiteEntry("http://phpcms.cms.test/", "cms_phpcms", "v9"))
+        Dim task = MakeTask(form, "蘑菇街", "cat=1&q=", "http://phpcms.cms.test/")
+        task.PidAcquisition = New Dictionary(Of String, String) From {{"num", "1"}}
+        Dim result = Runing.GetData_S8(task)
+        task.SetPicLocation(Path.Combine(Path.GetTempPath, "cyrivel-pics"))
+        Answering(Sub() Runing.DownLoadFile(result))
+        Assert.NotEmpty(result.Records)
+        Assert.All(result.Records, Sub(r) Assert.True(CInt(r.PicFileSize) > 0))
+        Assert.All(result.Records, Sub(r) Assert.True(CInt(r.PicWidth) > 0))
+    End Sub
+
+    <Fact>
+    Public Sub AitaobaoPagesBecomeRecords()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "艾淘宝", "")
+        task.URLAcquisition = New List(Of String) From {"http://www.qiying666.com/category/1"}
+        Dim result = Runing.Getdata_All(task)
+        Assert.NotEmpty(result.Records)
+        Assert.All(result.Records, Sub(r) Assert.NotEqual("", r.GetTitle()))
+    End Sub
+
+    <Fact>
+    Public Sub AFailingOrEmptyRunDoesNotBlockTheQueue()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "小二", "http://xiaoer.test/list")
+        Dim log = Run(form, task)
+        Assert.Contains("本页未获取到任何数据", log)
+        Assert.Equal(Runing.MissionState.未开始, task.GetState())
+        Assert.Empty(Runing.RuningMission)
+    End Sub
+
+    <Fact>
+    Public Sub StopReturnsEveryTaskToReady()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "美丽说", "http://www.meilishuo.com/?www.meilishuo.com/aj/goods&cat=1")
+        task.SetState(Runing.MissionState.排队中)
+        Runing.StopRunTasks()
+        Assert.Equal(Runing.MissionState.就绪, task.GetState())
+    End Sub
+End Class
