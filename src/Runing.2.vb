@@ -10,18 +10,18 @@ Partial Public Module Runing
         If Mform.InvokeRequired Then
             Mform.BeginInvoke(New ChangeStateTaskHandler(AddressOf UpdateTaskStatus), e)
         Else
-            If Not _missionChangeHandlers Is Nothing Then _missionChangeHandlers.Invoke(False, e)
+            RaiseEvent MissionChange(False, e)
             Dim abcd As Boolean = False
             For Each kv As KeyValuePair(Of String, AcquisitionTask) In Missions
                 ' Collecting, queued and scheduled count as active. Any other state lets the
-                ' button go back to "开始检测".
+                ' button go back to "开始采集", the text OnStartClick reads as idle.
                 If kv.Value.GetState() = MissionState.采集中 OrElse kv.Value.GetState() = MissionState.排队中 OrElse kv.Value.GetState() = MissionState.定时执行 Then
                     abcd = True
                     Exit For
                 End If
             Next
             If abcd = False Then
-                开始采集Button.Text = "开始检测"
+                开始采集Button.Text = "开始采集"
                 开始采集Button.Image = LocalizedResources.LoadBitmap29()
                 Mform.StartCheckToolStripMenuItem.Text = "开始检测"
 

@@ -150,7 +150,7 @@ Partial Public Class 采集
         Else
             ' Hiding the tabs resets them to the first page, so they open there next time. Focus
             ' goes back to the log.
-            GetLogListBox().SelectedIndex = 0
+            If GetLogListBox().Items.Count > 0 Then GetLogListBox().SelectedIndex = 0
             GetLogDividerLabel().Image = LocalizedResources.LoadBitmap38()
             GetLogTextBox().Focus()
 
@@ -445,6 +445,7 @@ Partial Public Class 采集
                     Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetDepthListBox().Items(ios)
 
                     Runing.Mform.GetTaskStatusMenuItem().Text = "已開啟定時"
+                    Runing.Mform.开始采集Button.Text = "等待开始"
                     Exit Sub
                 End If
 
@@ -472,7 +473,7 @@ Partial Public Class 采集
 
 
                 Runing.Mform.GetTaskStatusMenuItem().Text = "已開啟定時"
-
+                Runing.Mform.开始采集Button.Text = "等待开始"
 
             End If
 
