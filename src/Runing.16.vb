@@ -325,7 +325,7 @@ js:
                 ' Choose is 1-based: states 1 to 4 map to the four bitmaps, and any other value
                 ' gives Nothing.
                 idc.Value = Choose(Mission.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())
-                row.Cells(_collector.GetCardColumn().Name) = idc
+                SetCardCell(row, idc)
                 ' Tooltips carry StateErrInfo only for the 忽略 state.
                 If Mission.GetState() = MissionState.忽略 Then
                     row.Cells(_collector.GetCardColumn().Name).ToolTipText = Mission.StateErrInfo
@@ -357,7 +357,7 @@ js:
             If Mission.GetState() <> MissionState.就绪 Then
                 ' A new image cell replaces whatever cell the row had, so the bitmap can show even
                 ' where the cell held text.
-                row.Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell
+                SetCardCell(row, New DataGridViewImageCell)
                 row.Cells(_collector.GetCardColumn().Name).Value = Choose(Mission.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())
                 If Mission.GetState() = MissionState.忽略 Then
                     row.Cells(_collector.GetCardColumn().Name).ToolTipText = Mission.StateErrInfo

@@ -29,6 +29,16 @@ Partial Module Runing
         AddHandler MissionChange, AddressOf SaveLogSession
     End Sub
 
+    ''' <summary>
+    ''' Puts cell in the row's state-icon column. Mono's cell collection inserts where .NET
+    ''' replaces, so the old cell pushed one place on is taken out.
+    ''' </summary>
+    Private Sub SetCardCell(ByVal row As DataGridViewRow, ByVal cell As DataGridViewCell)
+        Dim i As Integer = _collector.GetCardColumn().Index
+        row.Cells(i) = cell
+        If row.Cells.Count > row.DataGridView.ColumnCount Then row.Cells.RemoveAt(i + 1)
+    End Sub
+
     ''' <summary>The log callbacks: each line goes to the task log (through Form1.添加任务).</summary>
     Private Sub ReportLine(ByVal Text_ As String)
         Form1.添加任务(Text_)

@@ -273,9 +273,9 @@ Partial Public Module Runing
             ' fourth, and any value outside 1 to 4 yields Nothing. 就绪 is handled here with an
             ' empty text cell instead.
             If Ar.GetState() = MissionState.就绪 Then
-                任务列表DataGridView.Rows(n).Cells(_collector.GetCardColumn().Name) = New DataGridViewTextBoxCell With {.Value = String.Empty}
+                SetCardCell(任务列表DataGridView.Rows(n), New DataGridViewTextBoxCell With {.Value = String.Empty})
             Else
-                任务列表DataGridView.Rows(n).Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell With {.Value = Choose(Ar.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
+                SetCardCell(任务列表DataGridView.Rows(n), New DataGridViewImageCell With {.Value = Choose(Ar.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())})
                 If Ar.GetState() = MissionState.忽略 Then
                     任务列表DataGridView.Rows(n).Cells(_collector.GetCardColumn().Name).ToolTipText = Ar.StateErrInfo
                     任务列表DataGridView.Rows(n).Cells(_collector.GetProgressColumn().Name).ToolTipText = Ar.StateErrInfo
@@ -297,10 +297,10 @@ Partial Public Module Runing
             End If
             Task.GetListRow().Cells(_collector.GetProgressColumn().Name).Value = Task.GetState().ToString()
             If Task.GetState() = MissionState.就绪 Then
-                Task.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewTextBoxCell With {.Value = String.Empty}
+                SetCardCell(Task.GetListRow(), New DataGridViewTextBoxCell With {.Value = String.Empty})
             Else
                 ' Same 1-based Choose mapping as in the parameterless overload.
-                Task.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell With {.Value = Choose(Task.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
+                SetCardCell(Task.GetListRow(), New DataGridViewImageCell With {.Value = Choose(Task.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())})
                 If Task.GetState() = MissionState.忽略 Then
                     Task.GetListRow().Cells(_collector.GetCardColumn().Name).ToolTipText = Task.StateErrInfo
                     Task.GetListRow().Cells(_collector.GetProgressColumn().Name).ToolTipText = Task.StateErrInfo
@@ -322,9 +322,9 @@ Partial Public Module Runing
                 End If
                 aki.GetListRow().Cells(_collector.GetProgressColumn().Name).Value = aki.GetState().ToString()
                 If aki.GetState() = MissionState.就绪 Then
-                    aki.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewTextBoxCell With {.Value = String.Empty}
+                    SetCardCell(aki.GetListRow(), New DataGridViewTextBoxCell With {.Value = String.Empty})
                 Else
-                    aki.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell With {.Value = Choose(aki.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
+                    SetCardCell(aki.GetListRow(), New DataGridViewImageCell With {.Value = Choose(aki.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())})
                     If aki.GetState() = MissionState.忽略 Then
                         aki.GetListRow().Cells(_collector.GetCardColumn().Name).ToolTipText = aki.StateErrInfo
                         aki.GetListRow().Cells(_collector.GetProgressColumn().Name).ToolTipText = aki.StateErrInfo
@@ -346,10 +346,10 @@ Partial Public Module Runing
                 End If
                 aki.Value.GetListRow().Cells(_collector.GetProgressColumn().Name).Value = aki.Value.GetState().ToString()
                 If aki.Value.GetState() = MissionState.就绪 Then
-                    aki.Value.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewTextBoxCell With {.Value = String.Empty}
+                    SetCardCell(aki.Value.GetListRow(), New DataGridViewTextBoxCell With {.Value = String.Empty})
                 Else
                     ' Same 1-based Choose mapping as in the parameterless overload.
-                    aki.Value.GetListRow().Cells(_collector.GetCardColumn().Name) = New DataGridViewImageCell With {.Value = Choose(aki.Value.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())}
+                    SetCardCell(aki.Value.GetListRow(), New DataGridViewImageCell With {.Value = Choose(aki.Value.GetState(), LocalizedResources.LoadBitmap43(), LocalizedResources.LoadBitmap70(), LocalizedResources.LoadBitmap67(), LocalizedResources.LoadBitmap20())})
                     If aki.Value.GetState() = MissionState.忽略 Then
                         aki.Value.GetListRow().Cells(_collector.GetCardColumn().Name).ToolTipText = aki.Value.StateErrInfo
                         aki.Value.GetListRow().Cells(_collector.GetProgressColumn().Name).ToolTipText = aki.Value.StateErrInfo

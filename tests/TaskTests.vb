@@ -130,6 +130,39 @@ Public Class TaskTests
         Assert.Equal({"http://phpcms.cms.test/"}, c.GetChapterTree().Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToArray)
         Assert.Equal({"http://phpcms.cms.test/"}, StartProgram().采集C.GetChapterTree().Nodes.Cast(Of TreeNode).Select(Function(n) n.Name).ToArray)
     End Sub
+
+    <Fact>
+    Public Sub EditModeShowsTheTickedTaskAndLeavesCleanly()
+        Dim form = FreshStart(Dede)
+        SubmitTask(form, Dede, "甲")
+        Application.DoEvents()
+        Dim c = form.采集C
+        Tick(c, "甲")
+        Answering(Sub() c.GetSaveMenuItem().PerformClick())
+        Assert.Equal(0, c.GetExportSplitButton().Tag)
+        Assert.Equal("甲", c.GetConfigTextBox().Text)
+        Assert.False(c.GetSaveMenuItem().Visible)
+        Answering(Sub() c.GetOpenMenuItem().PerformClick())
+        Assert.Null(c.GetExportSplitButton().Tag)
+        Assert.Empty(Runing.EditChooseMissions)
+        Assert.False(CBool(c.GetPageGrid().Rows(0).Cells(c.GetStopColumn().Index).Value))
+    End Sub
+
+    <Fact>
+    Public Sub TaskStatesShowInTheGrid()
+        Dim form = FreshStart(Dede)
+        SubmitTask(form, Dede, "甲")
+        Application.DoEvents()
+        Dim c = form.采集C
+        Runing.Missions("甲").SetState(Runing.MissionState.采集中)
+        Runing.ChangeState()
+        Dim row = c.GetPageGrid().Rows(0)
+        Assert.Equal("采集中", row.Cells(c.GetProgressColumn().Index).Value)
+        Assert.IsType(Of DataGridViewImageCell)(row.Cells(c.GetCardColumn().Index))
+        Runing.Missions("甲").SetState(Runing.MissionState.就绪)
+        Runing.ChangeState()
+        Assert.IsType(Of DataGridViewTextBoxCell)(c.GetPageGrid().Rows(0).Cells(c.GetCardColumn().Index))
+    End Sub
 End Class
 
 <Collection("program")>
