@@ -34,6 +34,7 @@ Partial Class AddWeb
         'FieldsTableLayoutPanel
         '
         Me.FieldsTableLayoutPanel.ColumnCount = 2
+        Me.FieldsTableLayoutPanel.RowCount = 7
         Me.FieldsTableLayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 90.0!))
         Me.FieldsTableLayoutPanel.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
         Me.FieldsTableLayoutPanel.Location = New System.Drawing.Point(12, 12)

@@ -26,6 +26,8 @@ Public Class RunTests
                       End While
                       Application.DoEvents()
                   End Sub)
+        ' The finished run's lines were archived as the newest log session.
+        form.采集C.GetLogListBox().SelectedIndex = 1
         Return form.采集C.GetLogTextBox().Text
     End Function
 

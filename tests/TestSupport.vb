@@ -32,6 +32,8 @@ Public Module TestSupport
         Next
         Runing.Missions = Nothing
         Runing.EditValue.Clear()
+        ' A new start attaches Runing's handlers again; those of the start before go.
+        GetType(Runing).GetField("MissionChangeEvent", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         Dim form As New Form1
         form.Show()
         Application.DoEvents()
