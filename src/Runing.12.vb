@@ -207,7 +207,7 @@ Partial Module Runing
 
                         Dim TempLocalImage As String = String.Empty
                         If Path.GetFileName(TempFileAddress(h)(j)(2)).Substring(0, 2) = My.Resources.flhs Then
-                            Dim TempLocalImagePath As String = Application.StartupPath & "\TempImage\" & Path.GetFileName(TempFileAddress(h)(j)(2)).Substring(2) '原始本地图片的URL
+                            Dim TempLocalImagePath As String = Path.Combine(Application.StartupPath, "TempImage", Path.GetFileName(TempFileAddress(h)(j)(2)).Substring(2)) '原始本地图片的URL
                             Dim img As System.Drawing.Bitmap = Nothing
                             Try
                                 If IO.File.Exists(TempLocalImagePath) Then
@@ -255,7 +255,7 @@ Partial Module Runing
                             Dim Ns As New System.Drawing.Bitmap(img, newSize.X, newSize.Y)
                             ' The thumbnail keeps its prefixed name, so it never overwrites the
                             ' original in TempImage.
-                            TempLocalImage = Application.StartupPath & "\TempImage\" & Path.GetFileName(TempFileAddress(h)(j)(2))
+                            TempLocalImage = Path.Combine(Application.StartupPath, "TempImage", Path.GetFileName(TempFileAddress(h)(j)(2)))
 
                             Ns.Save(TempLocalImage)
                             Ns.Dispose()
@@ -267,7 +267,7 @@ Partial Module Runing
                                 ' thumbnail entry can reuse it. Its file size and dimensions come
                                 ' from this local copy.
                                 k = New System.Drawing.Bitmap(System.Net.WebRequest.Create(TempFileAddress(h)(j)(1)).GetResponse.GetResponseStream)
-                                TempLocalImage = Application.StartupPath & "\TempImage\" & Path.GetFileName(TempFileAddress(h)(j)(2))
+                                TempLocalImage = Path.Combine(Application.StartupPath, "TempImage", Path.GetFileName(TempFileAddress(h)(j)(2)))
                                 k.Save(TempLocalImage)
                                 With AcqR.Records(CInt(TempFileAddress(h)(j)(0)))
                                     .PicFileSize = New System.IO.FileInfo(TempLocalImage).Length
