@@ -317,7 +317,7 @@ Public Module 公共
         Public Function akm(ByVal sql As String, ByRef err As String, ByVal keep As Boolean) As DataTable
             Try
                 If sql.StartsWith("/") Then
-                    Dim reply As String = DownloadWebCode(_url.TrimEnd("/"c) & sql, err)
+                    Dim reply As String = DownloadWebCode(PageUrl(sql), err)
                     Dim ds As New DataSet
                     ds.ReadXml(New StringReader(reply))
                     Return If(ds.Tables.Count > 0, ds.Tables(0), New DataTable)
@@ -436,9 +436,13 @@ Public Module 公共
         Public Function akm(ByVal url As String) As String
             Return DownloadWebCode(url, String.Empty)
         End Function
+        ''' <summary>The address of a page of the site.</summary>
+        Private Function PageUrl(ByVal path As String) As String
+            Return _url.TrimEnd("/"c) & "/" & path.TrimStart("/"c)
+        End Function
         ''' <summary>Sends a command path to the site; its reply comes back through result.</summary>
         Public Sub OpenPage(ByVal path As String, ByRef result As String)
-            result = DownloadWebCode(_url.TrimEnd("/"c) & "/" & path.TrimStart("/"c), String.Empty)
+            result = DownloadWebCode(PageUrl(path), String.Empty)
         End Sub
         Public Sub SendCommand(ByVal path As String, ByRef result As String)
             OpenPage(path, result)

@@ -16,7 +16,6 @@ Public Class RunTests
     ''' <summary>Runs the task as its timer would (queued, then RunTask on a worker) and waits for the end.</summary>
     Private Shared Function Run(ByVal form As Form1, ByVal task As Runing.AcquisitionTask) As String
         Answering(Sub()
-                      task.ResumeQueued()
                       task.SetState(Runing.MissionState.排队中)
                       task.ResumeQueued()
                       Dim until = Now.AddSeconds(60)
