@@ -570,7 +570,8 @@ Public Partial Class Form2
                 End Select
             End With
         Else
-            MessageBox.Show("采集规则有误,请重新设置采集规则再添加入任务", "提示信息", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            ' Shown from the UI thread: Mono's WinForms crashes on a box opened by this worker.
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("采集规则有误,请重新设置采集规则再添加入任务", "提示信息", MessageBoxButtons.OK, MessageBoxIcon.Warning)))
             Exit Sub
         End If
         If Runing.Missions Is Nothing Then
