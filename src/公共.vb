@@ -186,9 +186,9 @@ Public Module 公共
         End Enum
 
         ''' <summary>A table name ending of each system, found in the site's database.</summary>
-        Private Shared ReadOnly TableMarks As String()() = {
-            New String() {"arctype", "1"}, New String() {"terms", "2"}, New String() {"fanwe_deal_cate", "3"},
-            New String() {"forum_forum", "4"}, New String() {"forums", "5"}, New String() {"enewsclass", "6"}, New String() {"category", "7"}}
+        Private Shared ReadOnly TableMarks As Tuple(Of String, SystemType)() = {
+            Tuple.Create("arctype", SystemType.DedeCMS), Tuple.Create("terms", SystemType.WordPress), Tuple.Create("fanwe_deal_cate", SystemType.Fangwei),
+            Tuple.Create("forum_forum", SystemType.Discuz), Tuple.Create("forums", SystemType.PHPWind), Tuple.Create("enewsclass", SystemType.DiGuo), Tuple.Create("category", SystemType.PHPCMS)}
 
         Private ReadOnly _url As String
         Private ReadOnly _config As Runing.ApplicationData.DataBaseConfig
@@ -235,7 +235,7 @@ Public Module 公共
                                 End While
                             End Using
                             For Each mark In TableMarks
-                                If tables.Exists(Function(t) t.EndsWith(mark(0))) Then _type = CInt(mark(1)) : Exit For
+                                If tables.Exists(Function(t) t.EndsWith(mark.Item1)) Then _type = mark.Item2 : Exit For
                             Next
                         End Using
                         _available = True
