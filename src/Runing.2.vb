@@ -14,14 +14,15 @@ Partial Public Module Runing
             Dim abcd As Boolean = False
             For Each kv As KeyValuePair(Of String, AcquisitionTask) In Missions
                 ' Collecting, queued and scheduled count as active. Any other state lets the
-                ' button go back to "开始采集", the text OnStartClick reads as idle.
+                ' button go back to "开始采集", the text OnStartClick reads as idle, or to
+                ' "等待开始" while the schedule's timer is armed.
                 If kv.Value.GetState() = MissionState.采集中 OrElse kv.Value.GetState() = MissionState.排队中 OrElse kv.Value.GetState() = MissionState.定时执行 Then
                     abcd = True
                     Exit For
                 End If
             Next
             If abcd = False Then
-                开始采集Button.Text = "开始采集"
+                开始采集Button.Text = If(_collector.GetTimer().Enabled, "等待开始", "开始采集")
                 开始采集Button.Image = LocalizedResources.LoadBitmap29()
                 Mform.StartCheckToolStripMenuItem.Text = "开始检测"
 
@@ -102,6 +103,7 @@ Partial Public Module Runing
             Dim asd As System.Diagnostics.Process = (System.Diagnostics.Process.GetCurrentProcess())
             asd.MinWorkingSet = New IntPtr(5)
             RunAcquisition(e)
+        Catch ex As Threading.ThreadAbortException
         Catch ex As Exception
             ForwardMessage("组合淘客链接出错：" & ex.Message)
             e.Task.FinishRun()
@@ -284,6 +286,8 @@ Partial Public Module Runing
             Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "上传完毕,进入下一轮的采集~ _(:з」∠)_~~")
             poesjk.Task.FinishRun()
             mx = String.Empty
+        Catch ex As Threading.ThreadAbortException
+            ' A run ended by StopRunTasks does not go through FinishRun.
         Catch ex As Exception
             ' On failure the run still ends, so the queue moves on.
             Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——上传记录出错~！请重试~ _(:з」∠)_~~")

@@ -120,12 +120,11 @@ Rty1:
 
                                 Dim u As String = Regex.Match(htmlstr, """daogou_url"":""(http.+?)""").Groups(1).Value
                                 ' u is checked against ids seeded from GetCompleteResultId
-                                ' plus ids added this run. The unprefixed u is what gets
-                                ' stored and later passed to SetAcqTime.
+                                ' plus ids added this run; it is the link and the id stored.
                                 If 网址信息.Contains(u) Then
                                     Continue For
                                 Else
-                                    PicSource = "http://item.meilishuo.com" & u
+                                    PicSource = u
                                 End If
                                 '-----------------------------------------------------------------
 

@@ -135,20 +135,20 @@ Partial Public Module Runing
 			ElseIf html IsNot Nothing Then
 				' A "fixed" node selects the first layout. Otherwise the title comes from the
 				' data-property text.
-				Dim is1688 As Boolean = html.SelectSingleNode("fixed") IsNot Nothing
+				Dim is1688 As Boolean = html.SelectSingleNode("//fixed") IsNot Nothing
 				Dim nd As New AcquisitionResult.Record
 				With nd
 					If is1688 Then
-						Dim Node As Xml.XmlNode = html.SelectSingleNode("fixed")
+						Dim Node As Xml.XmlNode = html.SelectSingleNode("//fixed")
 						If Node IsNot Nothing Then .SetTitle(Node.Attributes("offer_id").Value.Trim)
 						' A record without a title is dropped. The caller reports it as possibly
 						' delisted.
 						If .GetTitle().Length = 0 Then Return Nothing
-						Node = html.SelectSingleNode("fixed")
+						Node = html.SelectSingleNode("//fixed")
 						If Node IsNot Nothing Then .SetNick(Node.Attributes("offer_id").Value.Trim)
 						.SetSendDate(Now.ToShortDateString)
 						.SetLink(url)
-						Node = html.SelectSingleNode("item-sku-image")
+						Node = html.SelectSingleNode("//item-sku-image")
 						If Node IsNot Nothing Then
 							.SetPicUrl(Node.Attributes("fullpath-image").Value.Trim)
 							' The picture URL is cut just after its first ".jpg". For example,
@@ -160,7 +160,7 @@ Partial Public Module Runing
 							.SetPicUrl(.GetPicUrl().Substring(0, endIndex + 4))
 						End If
 						.SetSynopsis(.GetTitle())
-						Node = html.SelectSingleNode("sku-price")
+						Node = html.SelectSingleNode("//sku-price")
 						If Node IsNot Nothing Then
 							' The price is taken whole if numeric, else the part before "-", else
 							' the part before "~". So "12.50-30.00" gives "12.50" and "8~15" gives
@@ -180,20 +180,20 @@ Partial Public Module Runing
 								End If
 							End If
 						End If
-						Node = html.SelectSingleNode("fixed-categoryid")
+						Node = html.SelectSingleNode("//fixed-categoryid")
 						If Node IsNot Nothing Then
 							.SetShopLink(Node.Attributes("categoryid").Value.Trim)
 							.SetShopTitle(Node.InnerText.Trim)
 						End If
 						.SetShopNick(.GetNick())
 					Else
-						Dim Node As Xml.XmlNode = html.SelectSingleNode("item-sku-image")
+						Dim Node As Xml.XmlNode = html.SelectSingleNode("//item-sku-image")
 						If Node IsNot Nothing Then .SetTitle(Regex.Match(Node.Attributes("data-property").Value, "产品名称:(.*?);").Groups(1).Value.Trim)
 						If .GetTitle().Length = 0 Then Stop : Return Nothing
 						.SetNick(Regex.Match(html.InnerXml, "calculatedPrice"":""(.+?), ""calculatedSign").Groups(1).Value.Trim)
 						.SetSendDate(Now.ToShortDateString)
 						.SetLink(url)
-						Node = html.SelectSingleNode("history-price")
+						Node = html.SelectSingleNode("//history-price")
 						If Node IsNot Nothing Then
 							.SetPicUrl(Node.Attributes("data-imgs").Value.Trim)
 							Dim endIndex = .GetPicUrl().IndexOf(".jpg")
@@ -202,7 +202,7 @@ Partial Public Module Runing
 							.SetPicUrl(.GetPicUrl().Substring(0, endIndex + 4))
 						End If
 						.SetSynopsis(.GetTitle())
-						Node = html.SelectSingleNode("sku-price")
+						Node = html.SelectSingleNode("//sku-price")
 						If Node IsNot Nothing Then
 							Dim newprice As String = Node.InnerText.Trim
 							If IsNumeric(newprice) Then
@@ -219,7 +219,7 @@ Partial Public Module Runing
 								End If
 							End If
 						End If
-						Node = html.SelectSingleNode("Fixed_Category_ID")
+						Node = html.SelectSingleNode("//Fixed_Category_ID")
 						If Node IsNot Nothing Then
 							.SetShopLink(Node.Attributes("categoryid").Value.Trim)
 							.SetShopTitle(Node.FirstChild.InnerText.Trim)

@@ -155,6 +155,11 @@ Partial Public Module Runing
 
     Public Sub StopTimeing()
         _collector.GetTimer().Stop()
+        ' The status reads as at the start again, as before RefreshSchedule armed the timer.
+        Mform.GetTaskStatusLabel().Image = Nothing
+        Mform.GetTaskStatusLabel().Text = "未開啟定時"
+        Mform.GetTaskStatusLabel().ToolTipText = String.Empty
+        Mform.GetTaskStatusMenuItem().Text = "未開啟定時"
         ' The button returns to start mode only if no task is still 采集中. One running task keeps it
         ' in stop mode.
         For Each aTask As KeyValuePair(Of String, AcquisitionTask) In Missions
@@ -402,6 +407,8 @@ Partial Public Module Runing
                 Task.FinishRun()
 
             End If
+        Catch ex As ThreadAbortException
+            ' Stopped by StopRunTasks: the task stays 就绪 and no queued task is started.
         Catch ex As Exception
             ' Only the message text is reported. The run still ends, so the queue moves on.
             ForwardMessage("任务开始时异常：" & ex.Message)

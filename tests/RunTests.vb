@@ -5,9 +5,9 @@ Public Class RunTests
     Const Dede As String = "http://dede.cms.test/"
 
     ''' <summary>A task made with the collector's editor, then pointed at a source.</summary>
-    Private Shared Function MakeTask(ByVal form As Form1, ByVal website As String, ByVal url As String, Optional ByVal site As String = Dede) As Runing.AcquisitionTask
-        SubmitTask(form, site, website)
-        Dim task = Runing.Missions(website)
+    Private Shared Function MakeTask(ByVal form As Form1, ByVal website As String, ByVal url As String, Optional ByVal site As String = Dede, Optional ByVal name As String = Nothing) As Runing.AcquisitionTask
+        SubmitTask(form, site, If(name, website))
+        Dim task = Runing.Missions(If(name, website))
         task.SetWebsite(website)
         task.SetUrl(url)
         Return task
@@ -39,6 +39,7 @@ Public Class RunTests
         Assert.NotEmpty(result.Records)
         Assert.All(result.Records, Sub(r) Assert.Contains("连衣裙", r.GetTitle()))
         Assert.All(result.Records, Sub(r) Assert.True(r.GetPrice() > 0))
+        Assert.All(result.Records, Sub(r) Assert.StartsWith("http://item.taobao.com/item/", r.GetLink()))
         ' The ids taken are remembered; forgetting them lets the run take the same items again.
         task.GetCompleteResultId().Clear()
         Dim log = Run(form, task)
@@ -84,6 +85,10 @@ Public Class RunTests
         Dim result = Runing.Getdata_All(task)
         Assert.NotEmpty(result.Records)
         Assert.All(result.Records, Sub(r) Assert.NotEqual("", r.GetTitle()))
+        ' Each field is found wherever the item page holds it.
+        Assert.All(result.Records, Sub(r) Assert.True(r.GetPrice() > 0))
+        Assert.All(result.Records, Sub(r) Assert.EndsWith(".jpg", r.GetPicUrl()))
+        Assert.All(result.Records, Sub(r) Assert.NotEqual("", r.GetShopTitle()))
     End Sub
 
     <Fact>
@@ -97,11 +102,23 @@ Public Class RunTests
     End Sub
 
     <Fact>
-    Public Sub StopReturnsEveryTaskToReady()
+    Public Sub StopReturnsEveryTaskToReadyAndStartsNoQueuedOne()
         Dim form = FreshStart(Dede)
-        Dim task = MakeTask(form, "美丽说", "http://www.meilishuo.com/?www.meilishuo.com/aj/goods&cat=1")
-        task.SetState(Runing.MissionState.排队中)
-        Runing.StopRunTasks()
-        Assert.Equal(Runing.MissionState.就绪, task.GetState())
+        Dim tasks = {"甲", "乙", "丙"}.Select(Function(name) MakeTask(form, "美丽说", "http://www.meilishuo.com/?www.meilishuo.com/aj/goods&cat=1", Dede, name)).ToList
+        For Each task In tasks
+            task.SetState(Runing.MissionState.排队中)
+            task.ResumeQueued()
+        Next
+        Assert.Equal({Runing.MissionState.采集中, Runing.MissionState.排队中, Runing.MissionState.排队中}, tasks.Select(Function(t) t.GetState()).ToArray)
+        Answering(Sub()
+                      Runing.StopRunTasks()
+                      Dim until = Now.AddSeconds(3)
+                      While Now < until
+                          Application.DoEvents()
+                          Threading.Thread.Sleep(20)
+                      End While
+                  End Sub)
+        Assert.All(tasks, Sub(t) Assert.Equal(Runing.MissionState.就绪, t.GetState()))
+        Assert.Empty(Runing.RuningMission)
     End Sub
 End Class

@@ -62,10 +62,15 @@ Public Class ScheduleTests
         Assert.Equal("已開啟定時", form.GetTaskStatusLabel().Text)
         Assert.Equal("已開啟定時", form.GetTaskStatusMenuItem().Text)
         Assert.Equal("等待开始", form.开始采集Button.Text)
+        ' A run that ends while the schedule waits leaves the button waiting.
+        Runing.HaveMissionStart(Runing.Missions("甲"))
+        Answering(Sub() Runing.Missions("甲").FinishRun())
+        Assert.Equal("等待开始", form.开始采集Button.Text)
         Dim asked = Answering(Sub() form.开始采集Button.PerformClick(), DialogResult.Yes)
         Assert.Equal({"任务处于等待开始时间中，确定停止此任务吗？"}, asked)
         Assert.False(c.GetTimer().Enabled)
         Assert.Equal("开始采集", form.开始采集Button.Text)
+        Assert.Equal({"未開啟定時", "未開啟定時", ""}, {form.GetTaskStatusLabel().Text, form.GetTaskStatusMenuItem().Text, form.GetTaskStatusLabel().ToolTipText})
     End Sub
 
     <Fact>

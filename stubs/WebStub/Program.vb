@@ -382,8 +382,8 @@ Public Module Program
         Return Reply.Text("href=""(http://detail\.1688\.com/offer/(\d+)\.html)""|data-url=""(//detail\.1688\.com/offer/(\d+)\.html)""", "text/plain; charset=utf-8")
     End Function
 
-    ' detail.1688.com/offer/<id>.html: layout 1 (even id, root <fixed offer_id>) or layout 2
-    ' (odd id, root <item-sku-image data-property="产品名称:...;">), the other fields inside.
+    ' detail.1688.com/offer/<id>.html: a page holding layout 1 (even id, <fixed offer_id>) or layout 2
+    ' (odd id, <item-sku-image data-property="产品名称:...;">), the other fields inside.
     Private Function Offer(r As Req) As Reply
         Dim m = Regex.Match(r.Path, "^/offer/(\d+)\.html$")
         Dim p = If(m.Success, FindProduct(m.Groups(1).Value), Nothing)
@@ -391,14 +391,14 @@ Public Module Program
         Dim pic = "http://cbu01.alicdn.com/img/ibank/" & p.Id & ".jpg_400x400.jpg"
         Dim shopUrl = "http://shop" & p.ShopId & ".1688.com/"
         If CInt(p.Id) Mod 2 = 0 Then
-            Return Reply.Text(String.Format("<fixed offer_id=""{0}"" member_id=""{1}"">" & vbLf & "<item-sku-image fullpath-image=""{2}""/>" & vbLf &
-                "<sku-price>{3}-{4}</sku-price>" & vbLf & "<fixed-categoryid categoryid=""{5}"">{1}</fixed-categoryid>" & vbLf & "</fixed>",
+            Return Reply.Text(String.Format("<html><body><fixed offer_id=""{0}"" member_id=""{1}"">" & vbLf & "<item-sku-image fullpath-image=""{2}""/>" & vbLf &
+                "<sku-price>{3}-{4}</sku-price>" & vbLf & "<fixed-categoryid categoryid=""{5}"">{1}</fixed-categoryid>" & vbLf & "</fixed></body></html>",
                 X(p.Title), X(p.Shop), pic, p.Price, (CDec(p.Price) + 10D).ToString("0.00"), shopUrl))
         End If
-        Return Reply.Text(String.Format("<item-sku-image data-property=""产品名称:{0};品牌:{1};产地:{2};"">" & vbLf &
+        Return Reply.Text(String.Format("<html><body><item-sku-image data-property=""产品名称:{0};品牌:{1};产地:{2};"">" & vbLf &
             "<script>var iDetailData = {{""calculatedPrice"":""{3}"", ""calculatedSign"":""元""}}</script>" & vbLf &
             "<history-price data-imgs=""{4}""/>" & vbLf & "<sku-price>{3}</sku-price>" & vbLf &
-            "<Fixed_Category_ID categoryid=""{5}""><span>{6}</span></Fixed_Category_ID>" & vbLf & "</item-sku-image>",
+            "<Fixed_Category_ID categoryid=""{5}""><span>{6}</span></Fixed_Category_ID>" & vbLf & "</item-sku-image></body></html>",
             X(p.Title), X(p.Brand), X(p.City), p.Price, pic, shopUrl, X(p.Shop)))
     End Function
 #End Region
