@@ -9,7 +9,7 @@ Public Partial Class Form2
     ''' Every term collected in this run, seeds and suggestions alike. It is used for de-duplication
     ''' and for counts.
     ''' </summary>
-    Dim SiteMap As List(Of String)
+    Dim SiteMap As New List(Of String)
     ''' <summary>
     ''' Stop flag: the UI thread sets it and the collection worker reads it.
     ''' </summary>
@@ -459,8 +459,10 @@ Public Partial Class Form2
     Private Sub 站点名称ComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 站点名称ComboBox.SelectedIndexChanged
         If 站点名称ComboBox.SelectedItem IsNot Nothing Then
             upct = 站点名称ComboBox.SelectedItem
-            ' The next 获取栏目 reaches the newly chosen site.
+            ' The next 获取栏目 reaches the newly chosen site; until then no tree of the old one is offered.
             net = Nothing
+            TreeView1.Nodes.Clear()
+            全选LinkLabel.Enabled = False : 全不选LinkLabel.Enabled = False : 批量创建任务Button.Enabled = False
         End If
     End Sub
 

@@ -138,7 +138,7 @@ Partial Public Module Runing
                     ' A later task with a different database clears the class selection, the rule
                     ' tree and the selected task text.
                     If notFirst AndAlso .GetChapterTree().SelectedNode IsNot Nothing AndAlso .GetChapterTree().SelectedNode.Text <> our.GetUploadRules().Database Then
-                        .GetChapterTree().SelectedNode = Nothing : .GetRuleTree().Nodes.Clear() : .GetKeywordTextBox().Text = String.Empty
+                        .GetChapterTree().SelectedNode = Nothing : .GetRuleTree().Nodes.Clear() : .GetKeywordTextBox().Text = String.Empty : .GetKeywordTextBox().Tag = "new"
                     Else
                         ' The "任务" marker selects the database node once, from the first task that
                         ' reaches here.
@@ -150,7 +150,7 @@ Partial Public Module Runing
                     If .GetChapterTree().SelectedNode IsNot Nothing Then
 
                         If notFirst AndAlso .GetRuleTree().SelectedNode IsNot Nothing AndAlso .GetRuleTree().SelectedNode.FullPath <> our.GetUploadRules().TypeName Then
-                            .GetRuleTree().SelectedNode = Nothing : .GetKeywordTextBox().Text = String.Empty
+                            .GetRuleTree().SelectedNode = Nothing : .GetKeywordTextBox().Text = String.Empty : .GetKeywordTextBox().Tag = "new"
                         Else
                             If Not userarr.Contains("补充分类") Then
                                 ' The type is a full tree path; if no node matches, the selection
@@ -218,7 +218,7 @@ Partial Public Module Runing
                 .GetSiteTree().CollapseAll()
                 .GetFilterTextBox().Text = String.Empty
                 .GetRuleTree().Nodes.Clear()
-                .GetKeywordTextBox().Text = String.Empty
+                .GetKeywordTextBox().Text = String.Empty : .GetKeywordTextBox().Tag = "new"
                 .GetConfigTextBox().Text = String.Empty
             End With
         End If

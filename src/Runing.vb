@@ -22,7 +22,7 @@ Partial Public Module Runing
 
     Public Missions As Dictionary(Of String, AcquisitionTask)
 
-    Public EditChooseMissions As List(Of AcquisitionTask)
+    Public EditChooseMissions As New List(Of AcquisitionTask)
 
     Public EditValue As New List(Of String)
 

@@ -735,6 +735,7 @@ Partial Class 采集
         Me.GetKeywordTextBox().ReadOnly = True
         Me.GetKeywordTextBox().Size = New System.Drawing.Size(173, 21)
         Me.GetKeywordTextBox().TabIndex = 5
+        Me.GetKeywordTextBox().Tag = "new"
         '
         'FilterGroup
         '
@@ -951,7 +952,6 @@ Partial Class 采集
         Me.GetStopColumn().HeaderText = StringTable.GetString(-1793885320)
         Me.GetStopColumn().Name = StringTable.GetString(-1793885320)
         Me.GetStopColumn().Resizable = System.Windows.Forms.DataGridViewTriState.[False]
-        Me.GetStopColumn().Visible = False
         Me.GetStopColumn().Width = 40
         '
         'DividerLabel

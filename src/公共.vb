@@ -200,6 +200,7 @@ Public Module 公共
             _url = name
             If Runing.AppInfo IsNot Nothing AndAlso Runing.AppInfo.DataBases.ContainsKey(name) Then
                 _config = Runing.AppInfo.DataBases(name)
+                If Not akc() Then err = "无法连接网站「" & name & "」的数据库，请检查数据库设置。"
             Else
                 err = "没有找到网站「" & name & "」的数据库设置。"
             End If

@@ -109,6 +109,25 @@ Public Class Form2Tests
     End Sub
 
     <Fact>
+    Public Sub CreateCategoriesBeforeAHarvestWritesNothingAndEnds()
+        Dim tool = OpenTool(Dede)
+        ClickLink(tool.获取栏目LinkLabel)
+        tool.栏目描述ComboBox.Text = "/list"
+        Dim shown = Answering(Sub() tool.创建栏目Button.PerformClick())
+        shown.AddRange(WaitFor(Function() Not tool.ProgressBar1.Visible))
+        Assert.Equal({"导入一级栏目完成"}, shown)
+    End Sub
+
+    <Fact>
+    Public Sub ASwitchedSiteOffersNoTreeOfTheOldOne()
+        Dim tool = OpenTool(Dede, SiteEntry("http://phpcms.cms.test/", "cms_phpcms", "v9"))
+        ClickLink(tool.获取栏目LinkLabel)
+        tool.站点名称ComboBox.SelectedIndex = 1
+        Assert.Empty(tool.TreeView1.Nodes)
+        Assert.False(tool.批量创建任务Button.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub BatchCreateMakesOneSavedTaskPerCheckedCategory()
         Dim tool = OpenTool(Dede)
         ClickLink(tool.获取栏目LinkLabel)

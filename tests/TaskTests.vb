@@ -5,13 +5,14 @@ Public Class TaskTests
     Const Dede As String = "http://dede.cms.test/"
 
     <Fact>
-    Public Sub AddTaskRefusesMissingSiteCategoryAndName()
+    Public Sub AddTaskRefusesMissingSiteSourceTargetAndName()
         Dim form = FreshStart(Dede)
         Dim c = form.采集C
         c.GetPagingGroup().Visible = True
         Assert.Equal({"请在左边选择要要采集的网站！"}, Answering(Sub() c.GetRefreshButton().PerformClick()))
         SelectQuietly(c.GetChapterTree(), c.GetChapterTree().Nodes(Dede))
         Assert.Equal({"还没有指定采集地址的源码！"}, Answering(Sub() c.GetRefreshButton().PerformClick()))
+        Assert.Equal({"没有选择有效的规则,\r无法完成任务!"}, SubmitTask(form, Dede, "无栏目", withTarget:=False))
         Assert.Equal({"您尚未输入采集类型标识"}, SubmitTask(form, Dede, ""))
         Assert.False(Directory.Exists(Path.Combine(StartupPath, "Task")))
     End Sub
@@ -98,6 +99,15 @@ Public Class TaskTests
         Assert.Equal(1, form.采集C.GetPageGrid().Rows.Count)
         StartProgram()
         Assert.Equal({"乙"}, Runing.Missions.Keys.ToArray)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteWithNoTickSaysSoAndANewTaskCanBeBegun()
+        Dim form = FreshStart(Dede)
+        SubmitTask(form, Dede, "甲")
+        Assert.Equal({"没有选中任何需要操作的任务"}, Answering(Sub() form.采集C.GetExitMenuItem().PerformClick()))
+        Answering(Sub() form.采集C.GetOpenMenuItem().PerformClick())
+        Assert.Equal({"任务添加成功,正在运行！"}, SubmitTask(form, Dede, "乙"))
     End Sub
 
     <Fact>
@@ -188,9 +198,10 @@ Public Class SiteCategoryTests
     End Sub
 
     <Fact>
-    Public Sub AnUnreachableSiteGivesNoCategories()
+    Public Sub AnUnreachableSiteGivesNoCategoriesAndSaysWhy()
         FreshStart(SiteEntry("http://gone.cms.test/", "no_such_db"))
         Dim err As String = String.Empty
         Assert.Null(Runing.GetCategory("http://gone.cms.test/", Nothing, err))
+        Assert.Equal({err}, Answering(Sub() Runing.获取网站分类("http://gone.cms.test/")))
     End Sub
 End Class

@@ -30,8 +30,9 @@ Public Module TestSupport
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
             f.Dispose()
         Next
+        ' Runing's fields take their first values again, as in a new process.
         Runing.Missions = Nothing
-        Runing.EditValue.Clear()
+        GetType(Runing).TypeInitializer.Invoke(Nothing, Nothing)
         ' A new start attaches Runing's handlers again; those of the start before go.
         GetType(Runing).GetField("MissionChangeEvent", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         Dim form As New Form1
@@ -73,7 +74,7 @@ Public Module TestSupport
     End Sub
 
     ''' <summary>Fills the task editor for a new task on site, then submits it (提交任务).</summary>
-    Public Function SubmitTask(ByVal form As Form1, ByVal site As String, ByVal name As String, Optional ByVal answer As DialogResult = DialogResult.OK) As List(Of String)
+    Public Function SubmitTask(ByVal form As Form1, ByVal site As String, ByVal name As String, Optional ByVal answer As DialogResult = DialogResult.OK, Optional ByVal withTarget As Boolean = True) As List(Of String)
         Dim c = form.采集C
         c.GetPagingGroup().Visible = True
         c.采集网站ComboBox.SelectedIndex = 1
@@ -81,9 +82,11 @@ Public Module TestSupport
         Dim source = c.GetSiteTree().Nodes.Add("女装")
         source.Tag = "cat-1"
         c.GetSiteTree().SelectedNode = source
-        Dim target = c.GetRuleTree().Nodes.Add("资讯")
-        target.Tag = 2
-        c.GetRuleTree().SelectedNode = target
+        If withTarget Then
+            Dim target = c.GetRuleTree().Nodes.Add("资讯")
+            target.Tag = 2
+            c.GetRuleTree().SelectedNode = target
+        End If
         c.GetConfigTextBox().Text = name
         Return Answering(Sub() c.GetRefreshButton().PerformClick(), answer)
     End Function
@@ -92,13 +95,16 @@ Public Module TestSupport
         Return Path.Combine(StartupPath, "Task", name & ".XML")
     End Function
 
-    ''' <summary>Ticks the batch-edit box of the grid rows of the named tasks, as a click would.</summary>
+    ''' <summary>Ticks the batch-edit box of the grid rows of the named tasks with a click on it.</summary>
     Public Sub Tick(ByVal c As 采集, ParamArray names As String())
         Dim grid = c.GetPageGrid()
         For Each row As DataGridViewRow In grid.Rows
             If names.Contains(DirectCast(row.Tag, Runing.AcquisitionTask).GetCaption()) Then
-                row.Cells(c.GetStopColumn().Index).Value = True
-                Raise(grid, "OnCellContentClick", New DataGridViewCellEventArgs(c.GetStopColumn().Index, row.Index))
+                Dim box = grid.GetCellDisplayRectangle(c.GetStopColumn().Index, row.Index, False)
+                Dim click As New MouseEventArgs(MouseButtons.Left, 1, box.X + box.Width \ 2, box.Y + box.Height \ 2, 0)
+                For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+                    Raise(grid, m, click)
+                Next
             End If
         Next
     End Sub
