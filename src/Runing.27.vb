@@ -16,6 +16,8 @@ Partial Module Runing
         AddHandler _collector.GetExitMenuItem().Click, AddressOf DeleteSelectedMissions
         AddHandler _collector.GetConfigTree().AfterSelect, AddressOf TreeNodeSelected
         AddHandler 任务列表DataGridView.CellClick, AddressOf OnHeaderCellClick
+        ' Mono raises ColumnHeaderMouseClick, not CellClick, for a click on a column header.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then AddHandler 任务列表DataGridView.ColumnHeaderMouseClick, Sub(s, e) OnHeaderCellClick(s, New DataGridViewCellEventArgs(e.ColumnIndex, e.RowIndex))
         AddHandler 任务列表DataGridView.CellContentClick, AddressOf OnCellContentClick
         AddHandler _collector.GetStartButton().Click, AddressOf OnStartClick2
         AddHandler _collector.采集网站ComboBox.SelectedIndexChanged, AddressOf OnSiteChanged

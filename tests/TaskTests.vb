@@ -67,7 +67,8 @@ Public Class TaskTests
         SubmitTask(form, Dede, "乙")
         Application.DoEvents()
         Dim c = form.采集C
-        Tick(c, "甲", "乙")
+        ' A click on the tick column's header ticks every task.
+        ClickCell(c.GetPageGrid(), c.GetStopColumn().Index, -1)
         Answering(Sub() c.GetSaveMenuItem().PerformClick())
         c.GetFifthSource().SetCheckState(TristateCheckBox.BoxState.Checked)
         c.GetRetryUpDown().Value = 200

@@ -99,13 +99,16 @@ Public Module TestSupport
     Public Sub Tick(ByVal c As 采集, ParamArray names As String())
         Dim grid = c.GetPageGrid()
         For Each row As DataGridViewRow In grid.Rows
-            If names.Contains(DirectCast(row.Tag, Runing.AcquisitionTask).GetCaption()) Then
-                Dim box = grid.GetCellDisplayRectangle(c.GetStopColumn().Index, row.Index, False)
-                Dim click As New MouseEventArgs(MouseButtons.Left, 1, box.X + box.Width \ 2, box.Y + box.Height \ 2, 0)
-                For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
-                    Raise(grid, m, click)
-                Next
-            End If
+            If names.Contains(DirectCast(row.Tag, Runing.AcquisitionTask).GetCaption()) Then ClickCell(grid, c.GetStopColumn().Index, row.Index)
+        Next
+    End Sub
+
+    ''' <summary>A left click in the middle of a grid cell (row -1: its column header), as the mouse gives it.</summary>
+    Public Sub ClickCell(ByVal grid As DataGridView, ByVal column As Integer, ByVal row As Integer)
+        Dim box = grid.GetCellDisplayRectangle(column, row, False)
+        Dim click As New MouseEventArgs(MouseButtons.Left, 1, box.X + box.Width \ 2, box.Y + box.Height \ 2, 0)
+        For Each m In {"OnMouseDown", "OnMouseUp", "OnMouseClick"}
+            Raise(grid, m, click)
         Next
     End Sub
 
