@@ -174,8 +174,12 @@ Partial Public Module Runing
         Dim lvi As String, doc0 As XmlDocument, lindex2 As XmlNodeList, index0x As XmlNode
         Dim classify1 As Dictionary(Of String, Dictionary(Of String, String)), c0, c1, c2, indexs As XmlNode, ci As Dictionary(Of String, String)
         urls = "http://users.mjzj.com/aitaobao/"
+        ' A page that fails to load or has another layout ends in the Catch below: the cache is
+        ' reset so the next Start downloads again.
+        Try
         str = ReadUrl(urls, Nothing, Nothing, Nothing, True, False, Nothing)
         str1 = Regex.Match(str, "<div class=""cm-classification fn-clear"">.*?</div>\s+?</div>\s+?</div>").Groups(0).Value
+        If str1.Length = 0 Then Throw New Net.WebException(urls)
         If str1 IsNot Nothing Then
             ' Headings and lists are paired by position: the i-th heading link goes with the i-th
             ' list, and i advances once per heading. The heading's text keys the category.
@@ -243,9 +247,6 @@ Partial Public Module Runing
                 i += 1
             Next
         End If
-        ' Only saving and tree building are guarded. On failure the cache is reset so the next
-        ' Start downloads again.
-        Try
             _categories.GuangClassify = GuangClassify
             _categories.Save2()
             Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), GuangClassify, False)

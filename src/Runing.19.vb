@@ -241,9 +241,10 @@ Partial Public Module Runing
         Dim CurlUrlName As String = "http://www.qiying666.com/category/"
 
         Dim Doc2 As XmlDocument = 公共.GetXmlDocument(CurlUrlName, Encoding.UTF8, Nothing, Nothing)
-        ' When the category page cannot be loaded, the method ends with AitaobaoClassify empty and
-        ' nothing saved.
+        ' A category page that cannot be loaded, or whose layout differs, is reported and leaves
+        ' AitaobaoClassify Nothing, so the next Start downloads again.
         If Not Doc2 Is Nothing Then
+            Try
             Dim NavMenuItem As XmlNodeList = Doc2.SelectNodes("//div[@class=""nav f-menu""]/div")
             For Each NavNode As XmlNode In NavMenuItem
                 Dim AvarcharXmlNode As XmlNode = NavNode.SelectSingleNode("a")
@@ -272,9 +273,6 @@ Partial Public Module Runing
                     AitaobaoClassify.Add(AvarcharXmlNode.InnerText, DicDictionary1)
                 End If
             Next
-            ' Only saving and tree building are guarded here. Parse errors above, such as a
-            ' missing attribute or a duplicate name, propagate out of the method.
-            Try
                 _categories.AitaobaoClassify = AitaobaoClassify
                 _categories.Save2()
                 Mform.Invoke(New AitaobaoCategoriesUpdate(AddressOf BuildAitaobaoTree), AitaobaoClassify, False)
@@ -284,6 +282,11 @@ Partial Public Module Runing
                 MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
 
+            Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
+        Else
+            AitaobaoClassify = Nothing
+            Mform.Invoke(New AitaobaoCategoriesUpdate(AddressOf BuildAitaobaoTree), AitaobaoClassify, True)
+            MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
         End If
     End Sub
