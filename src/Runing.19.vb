@@ -43,14 +43,13 @@ Partial Public Module Runing
                     Dim Matches3 As MatchCollection = Regex.Matches(LIMatche(i).Value, "href=""/classified/(.+?)"">(.+?)</a>")
                     For Each AchMatche As Match In Matches3
                         DataSourceUrl = New Dictionary(Of String, String)
-                        ' Regex.Replace rewrites every occurrence, including the ones inside
-                        ' CurlUrlName, so the four replacements act on the whole joined URL and
-                        ' not just the appended href. Their order matters because the doubled
-                        ' "/classified/" segment is collapsed after each removal.
-                        Dim Orurl = CurlUrlName & "/classified/" & Regex.Match(AchMatche.Value, "href=""(.+?)"">").Groups(1).Value
-                        Orurl = Regex.Replace(Orurl, "/men/", String.Empty)
+                        ' The href is a path from the site's root, so it is resolved against
+                        ' CurlUrlName. A removed "/men/" or "/women/" segment leaves its "/", and
+                        ' a doubled "/classified/" segment is collapsed after each removal.
+                        Dim Orurl = New Uri(New Uri(CurlUrlName), Regex.Match(AchMatche.Value, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
+                        Orurl = Regex.Replace(Orurl, "/men/", "/")
                         Orurl = Regex.Replace(Orurl, "/classified/classified/", "/classified/")
-                        Orurl = Regex.Replace(Orurl, "/women/", String.Empty)
+                        Orurl = Regex.Replace(Orurl, "/women/", "/")
                         Orurl = Regex.Replace(Orurl, "/classified/classified/", "/classified/")
                         Dim AchMatcheName As String = Regex.Match(AchMatche.Value, ">(.+?)</a>").Groups(1).Value
                         ' Both entries share the same base. The second one carries the {页数} token
@@ -88,10 +87,10 @@ Partial Public Module Runing
                     ' When the <dd> link has no text, the name comes from the span after
                     ' "<b>:</b>", and the <dt> link is not added as an entry.
                     If ClassName.Length = 0 Then
-                        ClassName = Regex.Match(Eememt.Value, "<b>:</b>([\f\n\r\t\v\S\s\t])+?</span>").Groups(1).Value.Trim
+                        ClassName = Regex.Match(Eememt.Value, "<b>:</b>([\f\n\r\t\v\S\s\t]+?)</span>").Groups(1).Value.Trim
                     Else
-                        Dim imatchstr As String = Regex.Match(Achdt, "<a href=""[\S\s\t]+?"">").Value
-                        Dim iHref As String = CurlUrlName & Regex.Match(Achdt, "href=""(.+?)"">").Groups(1).Value
+                        Dim imatchstr As String = Regex.Match(Achdt, "<a href=""[\S\s\t]+?</a>").Value
+                        Dim iHref As String = New Uri(New Uri(CurlUrlName), Regex.Match(Achdt, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
                         Dim AtaName As String = Regex.Match(imatchstr, ">(.+?)</a>").Groups(1).Value
                         DataSourceUrl.Add("来源网址", iHref & "index.htm")
                         DataSourceUrl.Add("绝对路径", iHref & "index.htm?page={页数}")
@@ -99,13 +98,13 @@ Partial Public Module Runing
                     End If
                     Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & ClassName, False, -1, -1)
 
-                    Dim itdMatches As MatchCollection = Regex.Matches(Achdt, "<a href=""[\S\s\t]+?</dd>")
+                    Dim itdMatches As MatchCollection = Regex.Matches(Eememt.Value, "<a href=""[\S\s\t]+?</dd>")
                     For Each itdmatch As Match In itdMatches
                         Dim iDataSourceUrl As New Dictionary(Of String, String)
-                        Dim Horurl = CurlUrlName & Regex.Match(itdmatch.Value, "href=""(.+?)"">").Groups(1).Value
-                        Horurl = Regex.Replace(Horurl, "/men/", String.Empty)
+                        Dim Horurl = New Uri(New Uri(CurlUrlName), Regex.Match(itdmatch.Value, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
+                        Horurl = Regex.Replace(Horurl, "/men/", "/")
                         Horurl = Regex.Replace(Horurl, "/classified/classified/", "/classified/")
-                        Horurl = Regex.Replace(Horurl, "/women/", String.Empty)
+                        Horurl = Regex.Replace(Horurl, "/women/", "/")
                         Horurl = Regex.Replace(Horurl, "/classified/classified/", "/classified/")
                         Dim sClassName As String = Regex.Match(itdmatch.Value, ">(.+?)</a>").Groups(1).Value
                         iDataSourceUrl.Add("来源网址", Horurl & "index.htm")
@@ -171,30 +170,29 @@ Partial Public Module Runing
                             Dim ym As XmlNodeList = pinleiNoder(pn).SelectNodes("ul/li")
                             ClassDictionary = New Dictionary(Of String, Dictionary(Of String, String))
                             Dim ClassDictionary1Class As New Dictionary(Of String, String)
-                            ClassDictionary1Class.Add("来源网址", classname.Substring(0, classname.IndexOf("/")) & "index.htm")
-                            ClassDictionary1Class.Add("绝对路径", classname.Substring(0, classname.IndexOf("/")) & "index.htm")
+                            ClassDictionary1Class.Add("来源网址", classname.Substring(0, classname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
+                            ClassDictionary1Class.Add("绝对路径", classname.Substring(0, classname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                             ClassDictionary.Add("其他", ClassDictionary1Class)
                             For y As Integer = 0 To ym.Count - 1
                                 Dim ClassDictionary1S As New Dictionary(Of String, String)
                                 Dim Ys As XmlNode = ym(y).SelectSingleNode("a")
                                 Dim Yname As String = CurlUrlName & ym(y).Attributes("cat-param").Value
-                                ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/")) & "index.htm")
-                                ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/")) & "index.htm")
+                                ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
+                                ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                 ClassDictionary.Add(Ys.InnerText, ClassDictionary1S)
                             Next
                             Dim pinleiRihgt As XmlNode = pinleiNoder(pn).SelectSingleNode("div[@class=""pinlei_right fl""]")
                             If Not pinleiRihgt Is Nothing Then
-                                ' This searches all of Doc3, not only the current left block, for
-                                ' divs with the right block's class name.
-                                Dim Divs As XmlNodeList = Doc3.SelectNodes("//div[@class=""" & pinleiRihgt.Attributes("class").Value & """]")
+                                ' Only the current left block's divs with the right block's class name.
+                                Dim Divs As XmlNodeList = pinleiNoder(pn).SelectNodes("div[@class=""" & pinleiRihgt.Attributes("class").Value & """]")
                                 For d As Integer = 0 To Divs.Count - 1
                                     Dim ClassDictionary1R As XmlNodeList = Divs(d).SelectNodes("div/a")
                                     For cc As Integer = 0 To ClassDictionary1R.Count - 1
                                         Dim ClassDictionary1S As New Dictionary(Of String, String)
                                         Dim Ys As XmlNode = ClassDictionary1R(cc)
                                         Dim Yname As String = CurlUrlName & ClassDictionary1R(cc).Attributes("cat-param").Value
-                                        ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/")) & "index.htm")
-                                        ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/")) & "index.htm")
+                                        ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
+                                        ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                         ClassDictionary.Add(Ys.InnerText, ClassDictionary1S)
                                     Next
                                 Next
