@@ -21,6 +21,9 @@ Partial Public Module Runing
         ' display name used as the top-level key.
         Dim Matche2S As MatchCollection = Regex.Matches(HtmlCode, NavRegStr)
         MeilishuoClassify = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String))))
+        ' A page that fails to load or has another layout ends in the Catch below.
+        Try
+        If Matche2S.Count = 0 Then Throw New Net.WebException(CurlUrlName)
         For Each Match1 As Match In Matche2S
             Dim DicDictionary1 As New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String)))
             Dim myList1HTML As String = ReadUrl(CurlUrlName & Match1.Groups(1).Value, Nothing, Nothing, Encoding.UTF8, True, False, Nothing)
@@ -36,7 +39,7 @@ Partial Public Module Runing
                     Dim DicDictionary2 As New Dictionary(Of String, Dictionary(Of String, String))
                     ' This pairs the i-th <li> with the i-th href match from the same block. If
                     ' the block holds fewer links than <li> elements, ahMatche(i) throws and the
-                    ' whole run stops.
+                    ' whole run fails.
                     Dim Lis As String = Regex.Match(ahMatche(i).Value, "<a href=""/classified/(.+?)"">").Groups(1).Value
                     Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & Lis, False, -1, -1)
                     Dim DataSourceUrl As New Dictionary(Of String, String)
@@ -56,9 +59,8 @@ Partial Public Module Runing
                         ' in its query string.
                         DataSourceUrl.Add("来源网址", Orurl & "index.htm")
                         DataSourceUrl.Add("绝对路径", Orurl & "index.htm?page={页数}")
-                        ' Dictionary.Add throws on a repeated name. This method has no Try, so a
-                        ' duplicate link text anywhere ends the whole collection with an
-                        ' exception.
+                        ' Dictionary.Add throws on a repeated name, so a duplicate link text
+                        ' anywhere fails the whole collection.
                         DicDictionary2.Add(AchMatcheName, DataSourceUrl)
                         Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "栏目:" & AchMatcheName, False, -1, -1)
                     Next
@@ -131,6 +133,11 @@ Partial Public Module Runing
         _categories.MeilishuoClassify = MeilishuoClassify
         _categories.Save2()
         Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MeilishuoClassify, False)
+        Catch ex As Exception
+            MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MeilishuoClassify = Nothing
+            Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MeilishuoClassify, True)
+        End Try
         Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
     End Sub
 
@@ -222,7 +229,7 @@ Partial Public Module Runing
             _categories.Save2()
             Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MogujieClassify, False)
         Catch ex As Exception
-            AitaobaoClassify = Nothing
+            MogujieClassify = Nothing
             Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MogujieClassify, True)
             MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
