@@ -21,6 +21,9 @@ Partial Public Module Runing
         ' display name used as the top-level key.
         Dim Matche2S As MatchCollection = Regex.Matches(HtmlCode, NavRegStr)
         MeilishuoClassify = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String))))
+        ' A page that fails to load or has another layout ends in the Catch below.
+        Try
+        If Matche2S.Count = 0 Then Throw New Net.WebException(CurlUrlName)
         For Each Match1 As Match In Matche2S
             Dim DicDictionary1 As New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String)))
             Dim myList1HTML As String = ReadUrl(CurlUrlName & Match1.Groups(1).Value, Nothing, Nothing, Encoding.UTF8, True, False, Nothing)
@@ -36,30 +39,28 @@ Partial Public Module Runing
                     Dim DicDictionary2 As New Dictionary(Of String, Dictionary(Of String, String))
                     ' This pairs the i-th <li> with the i-th href match from the same block. If
                     ' the block holds fewer links than <li> elements, ahMatche(i) throws and the
-                    ' whole run stops.
+                    ' whole run fails.
                     Dim Lis As String = Regex.Match(ahMatche(i).Value, "<a href=""/classified/(.+?)"">").Groups(1).Value
                     Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & Lis, False, -1, -1)
                     Dim DataSourceUrl As New Dictionary(Of String, String)
                     Dim Matches3 As MatchCollection = Regex.Matches(LIMatche(i).Value, "href=""/classified/(.+?)"">(.+?)</a>")
                     For Each AchMatche As Match In Matches3
                         DataSourceUrl = New Dictionary(Of String, String)
-                        ' Regex.Replace rewrites every occurrence, including the ones inside
-                        ' CurlUrlName, so the four replacements act on the whole joined URL and
-                        ' not just the appended href. Their order matters because the doubled
-                        ' "/classified/" segment is collapsed after each removal.
-                        Dim Orurl = CurlUrlName & "/classified/" & Regex.Match(AchMatche.Value, "href=""(.+?)"">").Groups(1).Value
-                        Orurl = Regex.Replace(Orurl, "/men/", String.Empty)
+                        ' The href is a path from the site's root, so it is resolved against
+                        ' CurlUrlName. A removed "/men/" or "/women/" segment leaves its "/", and
+                        ' a doubled "/classified/" segment is collapsed after each removal.
+                        Dim Orurl = New Uri(New Uri(CurlUrlName), Regex.Match(AchMatche.Value, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
+                        Orurl = Regex.Replace(Orurl, "/men/", "/")
                         Orurl = Regex.Replace(Orurl, "/classified/classified/", "/classified/")
-                        Orurl = Regex.Replace(Orurl, "/women/", String.Empty)
+                        Orurl = Regex.Replace(Orurl, "/women/", "/")
                         Orurl = Regex.Replace(Orurl, "/classified/classified/", "/classified/")
                         Dim AchMatcheName As String = Regex.Match(AchMatche.Value, ">(.+?)</a>").Groups(1).Value
                         ' Both entries share the same base. The second one carries the {页数} token
                         ' in its query string.
                         DataSourceUrl.Add("来源网址", Orurl & "index.htm")
                         DataSourceUrl.Add("绝对路径", Orurl & "index.htm?page={页数}")
-                        ' Dictionary.Add throws on a repeated name. This method has no Try, so a
-                        ' duplicate link text anywhere ends the whole collection with an
-                        ' exception.
+                        ' Dictionary.Add throws on a repeated name, so a duplicate link text
+                        ' anywhere fails the whole collection.
                         DicDictionary2.Add(AchMatcheName, DataSourceUrl)
                         Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "栏目:" & AchMatcheName, False, -1, -1)
                     Next
@@ -88,10 +89,10 @@ Partial Public Module Runing
                     ' When the <dd> link has no text, the name comes from the span after
                     ' "<b>:</b>", and the <dt> link is not added as an entry.
                     If ClassName.Length = 0 Then
-                        ClassName = Regex.Match(Eememt.Value, "<b>:</b>([\f\n\r\t\v\S\s\t])+?</span>").Groups(1).Value.Trim
+                        ClassName = Regex.Match(Eememt.Value, "<b>:</b>([\f\n\r\t\v\S\s\t]+?)</span>").Groups(1).Value.Trim
                     Else
-                        Dim imatchstr As String = Regex.Match(Achdt, "<a href=""[\S\s\t]+?"">").Value
-                        Dim iHref As String = CurlUrlName & Regex.Match(Achdt, "href=""(.+?)"">").Groups(1).Value
+                        Dim imatchstr As String = Regex.Match(Achdt, "<a href=""[\S\s\t]+?</a>").Value
+                        Dim iHref As String = New Uri(New Uri(CurlUrlName), Regex.Match(Achdt, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
                         Dim AtaName As String = Regex.Match(imatchstr, ">(.+?)</a>").Groups(1).Value
                         DataSourceUrl.Add("来源网址", iHref & "index.htm")
                         DataSourceUrl.Add("绝对路径", iHref & "index.htm?page={页数}")
@@ -99,13 +100,13 @@ Partial Public Module Runing
                     End If
                     Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & ClassName, False, -1, -1)
 
-                    Dim itdMatches As MatchCollection = Regex.Matches(Achdt, "<a href=""[\S\s\t]+?</dd>")
+                    Dim itdMatches As MatchCollection = Regex.Matches(Eememt.Value, "<a href=""[\S\s\t]+?</dd>")
                     For Each itdmatch As Match In itdMatches
                         Dim iDataSourceUrl As New Dictionary(Of String, String)
-                        Dim Horurl = CurlUrlName & Regex.Match(itdmatch.Value, "href=""(.+?)"">").Groups(1).Value
-                        Horurl = Regex.Replace(Horurl, "/men/", String.Empty)
+                        Dim Horurl = New Uri(New Uri(CurlUrlName), Regex.Match(itdmatch.Value, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
+                        Horurl = Regex.Replace(Horurl, "/men/", "/")
                         Horurl = Regex.Replace(Horurl, "/classified/classified/", "/classified/")
-                        Horurl = Regex.Replace(Horurl, "/women/", String.Empty)
+                        Horurl = Regex.Replace(Horurl, "/women/", "/")
                         Horurl = Regex.Replace(Horurl, "/classified/classified/", "/classified/")
                         Dim sClassName As String = Regex.Match(itdmatch.Value, ">(.+?)</a>").Groups(1).Value
                         iDataSourceUrl.Add("来源网址", Horurl & "index.htm")
@@ -132,6 +133,11 @@ Partial Public Module Runing
         _categories.MeilishuoClassify = MeilishuoClassify
         _categories.Save2()
         Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MeilishuoClassify, False)
+        Catch ex As Exception
+            MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            MeilishuoClassify = Nothing
+            Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MeilishuoClassify, True)
+        End Try
         Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
     End Sub
 
@@ -171,30 +177,29 @@ Partial Public Module Runing
                             Dim ym As XmlNodeList = pinleiNoder(pn).SelectNodes("ul/li")
                             ClassDictionary = New Dictionary(Of String, Dictionary(Of String, String))
                             Dim ClassDictionary1Class As New Dictionary(Of String, String)
-                            ClassDictionary1Class.Add("来源网址", classname.Substring(0, classname.IndexOf("/")) & "index.htm")
-                            ClassDictionary1Class.Add("绝对路径", classname.Substring(0, classname.IndexOf("/")) & "index.htm")
+                            ClassDictionary1Class.Add("来源网址", classname.Substring(0, classname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
+                            ClassDictionary1Class.Add("绝对路径", classname.Substring(0, classname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                             ClassDictionary.Add("其他", ClassDictionary1Class)
                             For y As Integer = 0 To ym.Count - 1
                                 Dim ClassDictionary1S As New Dictionary(Of String, String)
                                 Dim Ys As XmlNode = ym(y).SelectSingleNode("a")
                                 Dim Yname As String = CurlUrlName & ym(y).Attributes("cat-param").Value
-                                ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/")) & "index.htm")
-                                ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/")) & "index.htm")
+                                ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
+                                ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                 ClassDictionary.Add(Ys.InnerText, ClassDictionary1S)
                             Next
                             Dim pinleiRihgt As XmlNode = pinleiNoder(pn).SelectSingleNode("div[@class=""pinlei_right fl""]")
                             If Not pinleiRihgt Is Nothing Then
-                                ' This searches all of Doc3, not only the current left block, for
-                                ' divs with the right block's class name.
-                                Dim Divs As XmlNodeList = Doc3.SelectNodes("//div[@class=""" & pinleiRihgt.Attributes("class").Value & """]")
+                                ' Only the current left block's divs with the right block's class name.
+                                Dim Divs As XmlNodeList = pinleiNoder(pn).SelectNodes("div[@class=""" & pinleiRihgt.Attributes("class").Value & """]")
                                 For d As Integer = 0 To Divs.Count - 1
                                     Dim ClassDictionary1R As XmlNodeList = Divs(d).SelectNodes("div/a")
                                     For cc As Integer = 0 To ClassDictionary1R.Count - 1
                                         Dim ClassDictionary1S As New Dictionary(Of String, String)
                                         Dim Ys As XmlNode = ClassDictionary1R(cc)
                                         Dim Yname As String = CurlUrlName & ClassDictionary1R(cc).Attributes("cat-param").Value
-                                        ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/")) & "index.htm")
-                                        ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/")) & "index.htm")
+                                        ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
+                                        ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                         ClassDictionary.Add(Ys.InnerText, ClassDictionary1S)
                                     Next
                                 Next
@@ -224,7 +229,7 @@ Partial Public Module Runing
             _categories.Save2()
             Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MogujieClassify, False)
         Catch ex As Exception
-            AitaobaoClassify = Nothing
+            MogujieClassify = Nothing
             Mform.Invoke(New CategoriesUpdate(AddressOf BuildGuangTree), MogujieClassify, True)
             MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         End Try
@@ -241,9 +246,10 @@ Partial Public Module Runing
         Dim CurlUrlName As String = "http://www.qiying666.com/category/"
 
         Dim Doc2 As XmlDocument = 公共.GetXmlDocument(CurlUrlName, Encoding.UTF8, Nothing, Nothing)
-        ' When the category page cannot be loaded, the method ends with AitaobaoClassify empty and
-        ' nothing saved.
+        ' A category page that cannot be loaded, or whose layout differs, is reported and leaves
+        ' AitaobaoClassify Nothing, so the next Start downloads again.
         If Not Doc2 Is Nothing Then
+            Try
             Dim NavMenuItem As XmlNodeList = Doc2.SelectNodes("//div[@class=""nav f-menu""]/div")
             For Each NavNode As XmlNode In NavMenuItem
                 Dim AvarcharXmlNode As XmlNode = NavNode.SelectSingleNode("a")
@@ -272,9 +278,6 @@ Partial Public Module Runing
                     AitaobaoClassify.Add(AvarcharXmlNode.InnerText, DicDictionary1)
                 End If
             Next
-            ' Only saving and tree building are guarded here. Parse errors above, such as a
-            ' missing attribute or a duplicate name, propagate out of the method.
-            Try
                 _categories.AitaobaoClassify = AitaobaoClassify
                 _categories.Save2()
                 Mform.Invoke(New AitaobaoCategoriesUpdate(AddressOf BuildAitaobaoTree), AitaobaoClassify, False)
@@ -284,6 +287,11 @@ Partial Public Module Runing
                 MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End Try
 
+            Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
+        Else
+            AitaobaoClassify = Nothing
+            Mform.Invoke(New AitaobaoCategoriesUpdate(AddressOf BuildAitaobaoTree), AitaobaoClassify, True)
+            MessageBox.Show("采集栏目信息失败,请关闭软件后换个代理运行尝试,如果还有问题,请联系客服解决", "采集失败", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             Mform.Invoke(New SettingsHandler(AddressOf UpdateProgress), False, "采集栏目结束.....", False, -1, -1)
         End If
     End Sub
