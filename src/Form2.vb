@@ -110,13 +110,16 @@ Public Partial Class Form2
             Dim 采集线程 As New Threading.Thread(AddressOf 开始采集)
             采集线程.Start(NumericUpDown1.Value)
         Else
-            开始采词Button.Text = "开始采词"
+            ' The button offers a new start only when ReFresh reports that this worker has ended.
+            开始采词Button.Enabled = False
             cjzt = True
         End If
 
     End Sub
     '采集所填写的地址
     Private Sub 开始采集(ByVal 页数 As Integer)
+        ' The run keeps its own seeds: the clear link and a dropped file replace the field meanwhile.
+        Dim sites As String() = Me.sites
         Dim cookie As CookieContainer = Runing.GetCookie
         SiteMap = New List(Of String)
         qccj = New Hashtable
@@ -165,6 +168,7 @@ Public Partial Class Form2
         采词进度Panel.Visible = False
         已采词TreeView.CollapseAll()
         开始采词Button.Text = "开始采词"
+        开始采词Button.Enabled = TextBox1.Text.Trim.Length <> 0
         Label3.Text = "共采集 " & SiteMap.Count & " 个站点"
     End Sub
 
@@ -216,7 +220,8 @@ Public Partial Class Form2
     End Sub
 
     Private Sub Form2_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
-        If 已采词TreeView.SelectedNode IsNot Nothing Then
+        ' Only between runs: the worker walks and fills these tables and SiteMap while it runs.
+        If 已采词TreeView.SelectedNode IsNot Nothing AndAlso 开始采词Button.Text = "开始采词" Then
             ' Dropping a dragged tree node on the form prunes it. The node's full path walks the
             ' nested tables: "a\b\c" gives qccj("a")("b").Remove("c"). The first element keys qccj
             ' and the last is removed from its parent table.

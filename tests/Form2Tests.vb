@@ -67,6 +67,24 @@ Public Class Form2Tests
     End Sub
 
     <Fact>
+    Public Sub AClearedOrStoppedHarvestEndsAloneBeforeTheNextOne()
+        Dim tool = OpenTool(Dede)
+        tool.TextBox1.Text = "连衣裙;T恤;手机"
+        tool.开始采词Button.PerformClick()
+        WaitFor(Function() tool.已采词TreeView.Nodes.Count > 0)
+        ClickLink(tool.清空词LinkLabel)
+        WaitFor(Function() tool.开始采词Button.Text = "开始采词")
+        Assert.Equal(3, tool.已采词TreeView.Nodes.Count)
+        tool.TextBox1.Text = "连衣裙;T恤;手机"
+        tool.开始采词Button.PerformClick()
+        tool.开始采词Button.PerformClick()
+        ' The user starts again as soon as the button offers it.
+        If tool.开始采词Button.Text <> "开始采词" Then WaitFor(Function() tool.开始采词Button.Text = "开始采词")
+        Harvest(tool, "耳机", 1)
+        Assert.Equal({"耳机"}, tool.已采词TreeView.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+    End Sub
+
+    <Fact>
     Public Sub HarvestTakesSeedsFromDroppedTxtFiles()
         Dim tool = OpenTool(Dede)
         Dim file = Path.Combine(Path.GetTempPath, "seeds.txt")
