@@ -332,15 +332,21 @@ Public Partial Class Form2
                     Exit Do
                 End If
             Loop
-            ' Root nodes get "0" (the Integer converts to a String); other nodes get the parent's
-            ' text.
+            ' Root nodes get "0" (the Integer converts to a String); other nodes get the ids of their
+            ' parent and of their top node, which each node's insert left in its Tag.
             Dim parentid As String = 0
+            Dim topid As String = 0
             If Not t.Parent Is Nothing Then
-                parentid = t.Parent.Text
+                parentid = t.Parent.Tag
+                Dim top As TreeNode = t.Parent
+                Do While top.Parent IsNot Nothing : top = top.Parent : Loop
+                topid = top.Tag
             End If
             Dim pinyin As String = 公共.StringHelper.获取拼音(t.Text)
-            sql = "INSERT INTO dede_arctype VALUES('','" & EscapeSql(parentid) & "','" & EscapeSql(parentid) & "','" & EscapeSql(t.Text) & "','" & EscapeSql(pinyin) & "','0','" & EscapeSql(updir) & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(parentid) & "','" & EscapeSql(t.Text) & "');"
-            net.登陆数据库(sql, cause)
+            sql = "INSERT INTO dede_arctype VALUES('','" & EscapeSql(parentid) & "','" & EscapeSql(topid) & "','" & EscapeSql(t.Text) & "','" & EscapeSql(pinyin) & "','0','" & EscapeSql(updir) & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(parentid) & "','" & EscapeSql(t.Text) & "');"
+            ' The new row's id is read on the insert's own connection.
+            Dim ids As DataTable = net.akm(sql & "SELECT LAST_INSERT_ID();", cause, False)
+            If ids IsNot Nothing Then t.Tag = ids.Rows(0)(0)
             sql = "INSERT INTO dede_scores VALUES('" & EscapeSql(t.Text) & "','" & EscapeSql(t.Text) & "','" & EscapeSql(t.Text) & "');"
             net.登陆数据库(sql, cause)
             ' One progress step per inserted node. The maximum is SiteMap.Count, which equals the
@@ -381,12 +387,13 @@ Public Partial Class Form2
             Loop
             Dim parentid As String = 0
             If Not t.Parent Is Nothing Then
-                parentid = t.Parent.Text
+                parentid = t.Parent.Tag
             End If
             Dim pinyin As String = 公共.StringHelper.获取拼音(t.Text)
             Dim guid As String = "html_name"
             sql = "INSERT INTO v9_category VALUES('','" & EscapeSql(parentid) & "','" & EscapeSql(t.Text) & "','" & EscapeSql(pinyin) & "','" & guid & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(t.Text) & "');"
-            net.登陆数据库(sql, cause)
+            Dim ids As DataTable = net.akm(sql & "SELECT LAST_INSERT_ID();", cause, False)
+            If ids IsNot Nothing Then t.Tag = ids.Rows(0)(0)
             Me.BeginInvoke(New MethodInvoker(AddressOf update))
             If t.Nodes.Count > 0 Then
                 phpcms(t.Nodes, 层级 + 1)

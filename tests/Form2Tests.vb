@@ -37,9 +37,9 @@ Public Class Form2Tests
         Raise(link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(Nothing))
     End Sub
 
-    Private Shared Function Rows(ByVal sql As String) As List(Of String)
+    Private Shared Function Rows(ByVal sql As String, Optional ByVal database As String = "cms_dede") As List(Of String)
         Dim found As New List(Of String)
-        Using conn As New MySqlConnection("Server=127.0.0.1;Uid=cms;Pwd=cms;Database=cms_dede;SslMode=None;CharSet=utf8")
+        Using conn As New MySqlConnection("Server=127.0.0.1;Uid=cms;Pwd=cms;Database=" & database & ";SslMode=None;CharSet=utf8")
             conn.Open()
             Using r = New MySqlCommand(sql, conn).ExecuteReader
                 While r.Read
@@ -112,18 +112,35 @@ Public Class Form2Tests
     <Fact>
     Public Sub CreateCategoriesWritesTheHarvestedTreeOrRefuses()
         Dim tool = OpenTool(Dede)
-        Harvest(tool, "连衣裙", 1)
+        Harvest(tool, "连衣裙", 2)
         Assert.Equal({"请选择有效的连接数据库进行登录"}, Answering(Sub() tool.创建栏目Button.PerformClick()))
         ClickLink(tool.获取栏目LinkLabel)
         tool.栏目描述ComboBox.Text = ""
         Assert.Equal({"请选择一个栏目"}, Answering(Sub() tool.创建栏目Button.PerformClick()))
         tool.栏目描述ComboBox.Text = "/list"
+        Dim before = CInt(Rows("SELECT CONCAT(MAX(id)) FROM dede_arctype")(0))
         tool.创建栏目Button.PerformClick()
         WaitFor(Function() Not tool.ProgressBar1.Visible)
         Dim words = tool.已采词TreeView.Nodes(0).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).Concat({"连衣裙"})
         Dim written = Rows("SELECT typename FROM dede_arctype")
         Assert.All(words, Sub(w) Assert.Contains(w, written))
+        ' A grandchild's row names its parent and its top category by their new rows' ids.
+        Dim child = tool.已采词TreeView.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Nodes.Count > 0)
+        Dim links = Rows("SELECT CONCAT(g.id, '>', g.typename, '>', p.typename, '>', t.typename) FROM dede_arctype g JOIN dede_arctype p ON p.id = g.reid JOIN dede_arctype t ON t.id = g.topid")
+        Assert.Contains(child.Nodes(0).Text & ">" & child.Text & ">连衣裙", links.Where(Function(l) CInt(l.Split(">"c)(0)) > before).Select(Function(l) l.Substring(l.IndexOf(">") + 1)))
         Assert.Contains("连衣裙", Rows("SELECT * FROM dede_scores"))
+    End Sub
+
+    <Fact>
+    Public Sub CreateCategoriesOnPhpcmsLinksEachChildToItsParentsNewRow()
+        Dim tool = OpenTool(SiteEntry("http://phpcms.cms.test/", "cms_phpcms", "v9"))
+        Harvest(tool, "连衣裙", 1)
+        ClickLink(tool.获取栏目LinkLabel)
+        Dim before = CInt(Rows("SELECT CONCAT(MAX(catid)) FROM v9_category", "cms_phpcms")(0))
+        tool.创建栏目Button.PerformClick()
+        WaitFor(Function() Not tool.ProgressBar1.Visible)
+        Dim links = Rows("SELECT CONCAT(c.catid, '>', c.catname, '>', p.catname) FROM v9_category c JOIN v9_category p ON p.catid = c.parentid", "cms_phpcms")
+        Assert.Contains(tool.已采词TreeView.Nodes(0).Nodes(0).Text & ">连衣裙", links.Where(Function(l) CInt(l.Split(">"c)(0)) > before).Select(Function(l) l.Substring(l.IndexOf(">") + 1)))
     End Sub
 
     <Fact>
