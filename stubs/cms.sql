@@ -5,9 +5,9 @@
 -- and the account cms / cms (from localhost and 127.0.0.1) with every right on cms_%.
 -- Loading it again resets these tables to the seed rows below.
 --
--- Form2 (创建栏目) inserts '' into the AUTO_INCREMENT ids and the parent's *name* into the
--- parent columns, so the server runs with sql_mode='' (.ci/run starts mysqld with it; the
--- line below sets it on a server started some other way, for new connections).
+-- Form2 (创建栏目) inserts '' into the AUTO_INCREMENT ids, so the server runs with
+-- sql_mode='' (.ci/run starts mysqld with it; the line below sets it on a server started
+-- some other way, for new connections).
 SET GLOBAL sql_mode = '';
 SET SESSION sql_mode = '';
 SET NAMES utf8mb4;
@@ -18,8 +18,9 @@ SET NAMES utf8mb4;
 CREATE DATABASE IF NOT EXISTS cms_dede CHARACTER SET utf8mb4 COLLATE utf8mb4_general_ci;
 USE cms_dede;
 
--- Categories. Form2.vb dede(): VALUES('', parent, parent, name, pinyin, '0', description,
--- keywords, keywords, parent, name), where parent is '0' at the top or the parent's name.
+-- Categories. Form2.vb dede(): VALUES('', parent, top, name, pinyin, '0', description,
+-- keywords, keywords, parent, name), where parent and top are '0' at the top or the ids of
+-- the parent's and the top category's rows.
 -- The stand-in web server (stubs/WebStub, CmsSite.vb) resolves reid to an id for the
 -- category list: a number is an id, any other text is looked up as a typename.
 DROP TABLE IF EXISTS dede_arctype;
@@ -84,7 +85,7 @@ CREATE DATABASE IF NOT EXISTS cms_phpcms CHARACTER SET utf8mb4 COLLATE utf8mb4_g
 USE cms_phpcms;
 
 -- Categories. Form2.vb phpcms(): VALUES('', parent, name, pinyin, 'html_name', keywords,
--- name), parent '0' at the top or the parent's name (resolved by the web stand-in).
+-- name), parent '0' at the top or the parent's catid.
 DROP TABLE IF EXISTS v9_category;
 CREATE TABLE v9_category (
   catid    INT NOT NULL AUTO_INCREMENT PRIMARY KEY,

@@ -126,7 +126,7 @@ Public Module CmsSite
     End Function
 
     Private Sub Fill(outT As DataTable, k As Kind, src As DataTable, idCol As String, parentCol As String, nameCol As String)
-        ' Rows in id order; a parent is an id, or a name (Form2 writes the parent's name there).
+        ' Rows in id order; a parent is an id, or a name.
         Dim rows = src.Rows.Cast(Of DataRow).
             Select(Function(d) New With {.Id = ToInt(d(idCol)), .Name = CStr(If(IsDBNull(d(nameCol)), "", d(nameCol))),
                                          .Parent = If(parentCol Is Nothing, "0", CStr(If(IsDBNull(d(parentCol)), "0", d(parentCol))).Trim)}).
