@@ -110,13 +110,16 @@ Public Partial Class Form2
             Dim 采集线程 As New Threading.Thread(AddressOf 开始采集)
             采集线程.Start(NumericUpDown1.Value)
         Else
-            开始采词Button.Text = "开始采词"
+            ' The button offers a new start only when ReFresh reports that this worker has ended.
+            开始采词Button.Enabled = False
             cjzt = True
         End If
 
     End Sub
     '采集所填写的地址
     Private Sub 开始采集(ByVal 页数 As Integer)
+        ' The run keeps its own seeds: the clear link and a dropped file replace the field meanwhile.
+        Dim sites As String() = Me.sites
         Dim cookie As CookieContainer = Runing.GetCookie
         SiteMap = New List(Of String)
         qccj = New Hashtable
@@ -165,6 +168,7 @@ Public Partial Class Form2
         采词进度Panel.Visible = False
         已采词TreeView.CollapseAll()
         开始采词Button.Text = "开始采词"
+        开始采词Button.Enabled = TextBox1.Text.Trim.Length <> 0
         Label3.Text = "共采集 " & SiteMap.Count & " 个站点"
     End Sub
 
@@ -216,7 +220,8 @@ Public Partial Class Form2
     End Sub
 
     Private Sub Form2_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragDrop
-        If 已采词TreeView.SelectedNode IsNot Nothing Then
+        ' Only between runs: the worker walks and fills these tables and SiteMap while it runs.
+        If 已采词TreeView.SelectedNode IsNot Nothing AndAlso 开始采词Button.Text = "开始采词" Then
             ' Dropping a dragged tree node on the form prunes it. The node's full path walks the
             ' nested tables: "a\b\c" gives qccj("a")("b").Remove("c"). The first element keys qccj
             ' and the last is removed from its parent table.
@@ -327,15 +332,21 @@ Public Partial Class Form2
                     Exit Do
                 End If
             Loop
-            ' Root nodes get "0" (the Integer converts to a String); other nodes get the parent's
-            ' text.
+            ' Root nodes get "0" (the Integer converts to a String); other nodes get the ids of their
+            ' parent and of their top node, which each node's insert left in its Tag.
             Dim parentid As String = 0
+            Dim topid As String = 0
             If Not t.Parent Is Nothing Then
-                parentid = t.Parent.Text
+                parentid = t.Parent.Tag
+                Dim top As TreeNode = t.Parent
+                Do While top.Parent IsNot Nothing : top = top.Parent : Loop
+                topid = top.Tag
             End If
             Dim pinyin As String = 公共.StringHelper.获取拼音(t.Text)
-            sql = "INSERT INTO dede_arctype VALUES('','" & EscapeSql(parentid) & "','" & EscapeSql(parentid) & "','" & EscapeSql(t.Text) & "','" & EscapeSql(pinyin) & "','0','" & EscapeSql(updir) & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(parentid) & "','" & EscapeSql(t.Text) & "');"
-            net.登陆数据库(sql, cause)
+            sql = "INSERT INTO dede_arctype VALUES('','" & EscapeSql(parentid) & "','" & EscapeSql(topid) & "','" & EscapeSql(t.Text) & "','" & EscapeSql(pinyin) & "','0','" & EscapeSql(updir) & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(parentid) & "','" & EscapeSql(t.Text) & "');"
+            ' The new row's id is read on the insert's own connection.
+            Dim ids As DataTable = net.akm(sql & "SELECT LAST_INSERT_ID();", cause, False)
+            If ids IsNot Nothing Then t.Tag = ids.Rows(0)(0)
             sql = "INSERT INTO dede_scores VALUES('" & EscapeSql(t.Text) & "','" & EscapeSql(t.Text) & "','" & EscapeSql(t.Text) & "');"
             net.登陆数据库(sql, cause)
             ' One progress step per inserted node. The maximum is SiteMap.Count, which equals the
@@ -376,12 +387,13 @@ Public Partial Class Form2
             Loop
             Dim parentid As String = 0
             If Not t.Parent Is Nothing Then
-                parentid = t.Parent.Text
+                parentid = t.Parent.Tag
             End If
             Dim pinyin As String = 公共.StringHelper.获取拼音(t.Text)
             Dim guid As String = "html_name"
             sql = "INSERT INTO v9_category VALUES('','" & EscapeSql(parentid) & "','" & EscapeSql(t.Text) & "','" & EscapeSql(pinyin) & "','" & guid & "','" & EscapeSql(ks.ToString) & "','" & EscapeSql(t.Text) & "');"
-            net.登陆数据库(sql, cause)
+            Dim ids As DataTable = net.akm(sql & "SELECT LAST_INSERT_ID();", cause, False)
+            If ids IsNot Nothing Then t.Tag = ids.Rows(0)(0)
             Me.BeginInvoke(New MethodInvoker(AddressOf update))
             If t.Nodes.Count > 0 Then
                 phpcms(t.Nodes, 层级 + 1)
