@@ -188,7 +188,7 @@ Partial Public Module Runing
                     End Select
                 End With
             Else
-                MessageBox.Show("没有选择有效的规则,\r无法完成任务!", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                MessageBox.Show("没有选择有效的规则," & vbCrLf & "无法完成任务!", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Return
             End If
 
@@ -256,9 +256,10 @@ Partial Public Module Runing
             ''创建启动任务
             sd = 19
             ' The new task replaces the old one under the same caption and carries over its
-            ' completed result ids.
+            ' completed result ids; the old task's timer is disposed.
             If Missions.ContainsKey(mi.GetCaption()) Then
                 mi.SetCompleteResultId(Missions(mi.GetCaption()).GetCompleteResultId())
+                Missions(mi.GetCaption()).GetTimeRun().Dispose()
                 Missions(mi.GetCaption()) = mi
                 mi.SaveConfig()
                 MessageBox.Show("任务修改成功,重新开始运行！")

@@ -30,9 +30,9 @@ Partial Public Module Runing
                             _collector.GetConfigTextBox().Focus()
                             Exit Sub
                         Else
-                            Dim nTask As AcquisitionTask = EditChooseMissions(0)
-                            ' This checks the task being edited, not the one with the clashing
-                            ' name. A running task cancels the whole edit.
+                            Dim nTask As AcquisitionTask = Missions(Newasdr)
+                            ' The task with the clashing name is replaced, so it must not be
+                            ' collecting. A running task cancels the whole edit.
                             If nTask.GetState() = MissionState.采集中 Then
                                 MessageBox.Show("不能采集进行中的任务，任务名： " & nTask.GetCaption() & " 。", "不可操作的状态", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                                 Exit Sub
@@ -157,11 +157,11 @@ Partial Public Module Runing
             If Not tmp Is Nothing Then
 
                 ' Missions still holds the edited task under its old key. Its caption is set back
-                ' to that key while its timer is disposed and its task and .ietask files are
-                ' deleted.
+                ' to that key while its old task and .ietask files are deleted. The timer of the
+                ' task it replaces, if any, is disposed.
                 Dim Ntmp As AcquisitionTask = Missions(tmpkey)
                 Ntmp.SetCaption(tmpkey)
-                Ntmp.GetTimeRun().Dispose()
+                If Missions.ContainsKey(tmpkey2) Then Missions(tmpkey2).GetTimeRun().Dispose()
                 Dim hh As String = Ntmp.GetTaskFileName().Replace(IO.Path.GetExtension(Ntmp.GetTaskFileName()), ".ietask")
                 IO.File.Delete(Ntmp.GetTaskFileName())
                 IO.File.Delete(hh)
@@ -368,6 +368,7 @@ js:
             row.Cells(StringTable.GetString(-1793857709)).Value = Mission.GetPage().Y
             row.Cells(_collector.GetProgressColumn().Name).Value = Mission.GetState().ToString()
 
+            Mission.SetListRow(_collector.GetPageGrid().Rows(i))
             _collector.GetPageGrid().Rows(i).Tag = Mission
         Next
     End Sub

@@ -134,7 +134,7 @@ Partial Public Module Runing
                         End If
                     End If
                     If notFirst AndAlso .GetTertiarySource().GetCheckState() <> IIf(our.GetUploadRules().TagName.Length > 0, 1, 0) Then .GetTertiarySource().SetCheckState(2) Else .GetTertiarySource().SetCheckState(IIf(our.GetUploadRules().TagName.Length > 0, 1, 0))
-                    If notFirst AndAlso .GetSecondarySource().GetCheckState() <> our.GetUploadRules().PseTitle Then .GetSecondarySource().SetCheckState(2) Else .GetSecondarySource().SetCheckState(IIf(our.GetUploadRules().PseTitle, 1, 0))
+                    If notFirst AndAlso .GetSecondarySource().GetCheckState() <> IIf(our.GetUploadRules().PseTitle, 1, 0) Then .GetSecondarySource().SetCheckState(2) Else .GetSecondarySource().SetCheckState(IIf(our.GetUploadRules().PseTitle, 1, 0))
                     ' A later task with a different database clears the class selection, the rule
                     ' tree and the selected task text.
                     If notFirst AndAlso .GetChapterTree().SelectedNode IsNot Nothing AndAlso .GetChapterTree().SelectedNode.Text <> our.GetUploadRules().Database Then

@@ -12,7 +12,7 @@ Public Class TaskTests
         Assert.Equal({"请在左边选择要要采集的网站！"}, Answering(Sub() c.GetRefreshButton().PerformClick()))
         SelectQuietly(c.GetChapterTree(), c.GetChapterTree().Nodes(Dede))
         Assert.Equal({"还没有指定采集地址的源码！"}, Answering(Sub() c.GetRefreshButton().PerformClick()))
-        Assert.Equal({"没有选择有效的规则,\r无法完成任务!"}, SubmitTask(form, Dede, "无栏目", withTarget:=False))
+        Assert.Equal({"没有选择有效的规则," & vbCrLf & "无法完成任务!"}, SubmitTask(form, Dede, "无栏目", withTarget:=False))
         Assert.Equal({"您尚未输入采集类型标识"}, SubmitTask(form, Dede, ""))
         Assert.False(Directory.Exists(Path.Combine(StartupPath, "Task")))
     End Sub
@@ -56,6 +56,10 @@ Public Class TaskTests
         Dim siteNode = c.GetConfigTree().Nodes.Cast(Of TreeNode).Single(Function(n) n.Text.StartsWith("http://phpcms"))
         c.GetConfigTree().SelectedNode = siteNode
         Assert.Equal({"乙"}, c.GetPageGrid().Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(c.GetKeywordColumn().Index).Value).ToArray)
+        ' The site's grid shows the task's later states.
+        Runing.Missions("乙").SetState(Runing.MissionState.采集中)
+        Runing.ChangeState(Runing.Missions("乙"))
+        Assert.Equal("采集中", c.GetPageGrid().Rows(0).Cells(c.GetProgressColumn().Index).Value)
         c.GetConfigTree().SelectedNode = c.GetConfigTree().Nodes("任务列表")
         Assert.Equal(2, c.GetPageGrid().Rows.Count)
     End Sub
@@ -63,13 +67,17 @@ Public Class TaskTests
     <Fact>
     Public Sub BatchEditAppliesAChangeToEveryTickedTaskAndARenameMovesTheFile()
         Dim form = FreshStart(Dede)
-        SubmitTask(form, Dede, "甲")
-        SubmitTask(form, Dede, "乙")
+        For Each name In {"甲", "乙"}
+            SubmitTask(form, Dede, name)
+            Runing.Missions(name).GetUploadRules().PseTitle(True)
+        Next
         Application.DoEvents()
         Dim c = form.采集C
         ' A click on the tick column's header ticks every task.
         ClickCell(c.GetPageGrid(), c.GetStopColumn().Index, -1)
         Answering(Sub() c.GetSaveMenuItem().PerformClick())
+        ' Both tasks have the title flag set, so its box shows it set.
+        Assert.Equal(TristateCheckBox.BoxState.Checked, c.GetSecondarySource().GetCheckState())
         c.GetFifthSource().SetCheckState(TristateCheckBox.BoxState.Checked)
         c.GetRetryUpDown().Value = 200
         Dim applied = Answering(Sub() c.GetRefreshButton().PerformClick())
@@ -86,6 +94,33 @@ Public Class TaskTests
         Assert.Equal("宽度300", Runing.Missions("丙").GetUploadRules().LitPicName)
         Assert.False(File.Exists(TaskFile("乙")))
         Assert.True(File.Exists(TaskFile("丙")))
+    End Sub
+
+    <Fact>
+    Public Sub ATaskReplacedByNameLosesItsTimerButACollectingOneIsKept()
+        Dim form = FreshStart(Dede)
+        SubmitTask(form, Dede, "甲")
+        SubmitTask(form, Dede, "乙")
+        Application.DoEvents()
+        Dim c = form.采集C
+        Dim 甲 = Runing.Missions("甲"), 乙 = Runing.Missions("乙"), disposed As New List(Of String)
+        AddHandler 甲.GetTimeRun().Disposed, Sub() disposed.Add("甲")
+        AddHandler 乙.GetTimeRun().Disposed, Sub() disposed.Add("乙")
+        乙.SetState(Runing.MissionState.采集中)
+        Tick(c, "甲")
+        Answering(Sub() c.GetSaveMenuItem().PerformClick())
+        c.GetConfigTextBox().Text = "乙"
+        c.GetRetryUpDown().Value = 300
+        Assert.Equal({"已存在任务名为 乙 的任务，是否替换此任务？", "不能采集进行中的任务，任务名： 乙 。"}, Answering(Sub() c.GetRefreshButton().PerformClick(), DialogResult.Yes))
+        Assert.Same(乙, Runing.Missions("乙"))
+        乙.SetState(Runing.MissionState.就绪)
+        Answering(Sub() c.GetRefreshButton().PerformClick(), DialogResult.Yes)
+        Assert.Same(甲, Runing.Missions.Values.Single)
+        Assert.Equal({"乙"}, disposed)
+        ' A new task under the same name replaces it the same way.
+        Answering(Sub() c.GetOpenMenuItem().PerformClick())
+        Assert.Contains("任务修改成功,重新开始运行！", SubmitTask(form, Dede, "乙", DialogResult.Yes))
+        Assert.Equal({"乙", "甲"}, disposed)
     End Sub
 
     <Fact>
