@@ -17,8 +17,8 @@ Partial Public Module Runing
             Try
                 Line = i
                 Dim IconPath As String
-                ' If WaterMarkName is not a key of WaterMarkCases, Item throws. The empty Catch
-                ' then ends Schedule with no timer set.
+                ' If WaterMarkName is not a key of WaterMarkCases, Item throws. The Catch then
+                ' logs the error and marks the task as erroring, with no timer set.
                 If GetUploadRules().WaterMarkName.Length > 0 Then
                     IconPath = AppInfo.WaterMarkCases.Item(GetUploadRules().WaterMarkName).IconPath
                     If Not IO.File.Exists(IconPath) Then
@@ -102,6 +102,9 @@ Partial Public Module Runing
                 GetTimeRun().Start()
                 ChangeState(Me)
             Catch ex As Exception
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportStepOne), TimeOfDay.TimeOfDay.ToString & "|" & GetCaption() & "|" & ex.Message)
+                SetState(MissionState.排错中)
+                Me.StateErrInfo = ex.Message
             End Try
         End Sub
         ''' <summary>
@@ -149,8 +152,8 @@ Partial Public Module Runing
                 RuningMission(0).SetState(MissionState.采集中)
                 Dim NextThread As New Thread(AddressOf RunTask)
                 NextThread.Start(RuningMission(0))
-                ' The event is raised with this finished task, not with RuningMission(0).
-                RaiseEvent MissionStart(Me)
+                ' The event is raised with the task just started.
+                RaiseEvent MissionStart(RuningMission(0))
             End If
         End Sub
 

@@ -287,8 +287,8 @@ Partial Public Module Runing
 				If _logStore.ContainsKey(newtaskname) = False Then _logStore.Add(newtaskname, Join(_logLines.ToArray, vbCrLf))
 				_logBox.Clear()
 				_logLines.Clear()
-				' Index 1 keeps the newest archive directly below the live entry.
-				_collector.GetLogListBox().Items.Insert(1, newtaskname)
+				' Index 1 keeps the newest archive directly below the live entry (0 in an empty list).
+				_collector.GetLogListBox().Items.Insert(Math.Min(1, _collector.GetLogListBox().Items.Count), newtaskname)
 				If _collector.GetLogListBox().Visible = False Then
 					_collector.GetToolTip1().ToolTipTitle = "切换显示"
 					_collector.GetToolTip1().Show("您可以在这切换要查看的任务", _collector.ParentForm, 5000)

@@ -33,7 +33,7 @@ Partial Public Class 采集
     End Sub
 
     Private Sub ShowEndPageTooltip(ByVal 发件人 As System.Object, ByVal E As System.EventArgs) Handles 结束页码NumericUpDown.ValueChanged
-        If CInt(公共.加载窗体) = 0 AndAlso 结束页码NumericUpDown.Validate > 1 Then
+        If CInt(公共.加载窗体) = 0 AndAlso 结束页码NumericUpDown.Value > 1 Then
             GetInfoToolTip().ToolTipTitle = StringDecryptor.Decrypt(-1389092219)
             ' The tooltip stays for 5000 ms.
             GetInfoToolTip().Show(StringDecryptor.Decrypt(-1389041709), Me.结束页码NumericUpDown, 5000)
@@ -288,10 +288,10 @@ Partial Public Class 采集
     Private Sub GenerateTimeSlots(ByVal 发件人 As System.Object, ByVal E As System.EventArgs)
         If GetSortByPriceRadio().Checked Then
             Dim 定时间隔数值 As Integer = Convert.ToInt32(GetPageLimitUpDown().Value)
-            ' Minute steps: slot count is 1440 / interval, less one for the zero-based loop. At 30
-            ' that is 48 - 1 = 47, so there are 48 slots. CInt rounds, so at 999 it is 1.44 - 1 =
-            ' 0.44, giving 0 and one slot.
-            Dim 定时次数数量 As Integer = CInt(1440 / 定时间隔数值 - 1)
+            ' Minute steps: slot count is 1440 / interval rounded up, less one for the zero-based
+            ' loop. At 30 that is 48 - 1 = 47, so there are 48 slots. At 999 it is 2 - 1 = 1,
+            ' giving two slots.
+            Dim 定时次数数量 As Integer = CInt(Math.Ceiling(1440 / 定时间隔数值) - 1)
             Dim 定时间隔时刻 As DateTime = DateTime.Parse(StringDecryptor.Decrypt(-1389041558))
             GetHistoryListBox().Items.Clear()
             For i As Integer = 0 To 定时次数数量
@@ -301,8 +301,8 @@ Partial Public Class 采集
         ElseIf GetHourModeRadio().Checked Then
             Dim 定时间隔数值 As Integer = Convert.ToInt32(GetPageLimitUpDown().Value)
             ' Hour steps, same rule. At 6 it is 24 / 6 - 1 = 3, so 4 slots 6 hours apart. At 7 it
-            ' is 3.43 - 1 = 2.43, giving 2 and 3 slots. At 24 there is one slot.
-            Dim 定时次数数量 As Integer = CInt(24 / 定时间隔数值 - 1)
+            ' is 4 - 1 = 3, so 4 slots up to 21:00. At 24 there is one slot.
+            Dim 定时次数数量 As Integer = CInt(Math.Ceiling(24 / 定时间隔数值) - 1)
             Dim 定时间隔时刻 As DateTime = DateTime.Parse(StringDecryptor.Decrypt(-1389041558))
             GetHistoryListBox().Items.Clear()
             For i As Integer = 0 To 定时次数数量
@@ -352,10 +352,10 @@ Partial Public Class 采集
             If GetExcludeSoldOutCheckBox().Checked Then
                 If GetHistoryListBox().Tag IsNot Nothing Then
                     任务列表定时Now = GetHistoryListBox().Tag
-                    ' Tag is cleared before the redraw, so the old slot is painted without the
-                    ' marker.
+                    ' Tag is cleared before the redraw, so the old slot, if still in the list, is
+                    ' painted without the marker.
                     GetHistoryListBox().Tag = Nothing
-                    If GetHistoryListBox().Items.Count > 0 Then
+                    If GetHistoryListBox().Items.Count > 任务列表定时Now Then
                         DrawListItem(GetHistoryListBox(), New DrawItemEventArgs(GetHistoryListBox().CreateGraphics, GetHistoryListBox().Font, GetHistoryListBox().GetItemRectangle(任务列表定时Now), 任务列表定时Now, DrawItemState.None))
                     End If
                 End If

@@ -2,7 +2,7 @@ Partial Public Class 采集
     Inherits System.Windows.Forms.UserControl
 
     Private Sub ShowEndPageTip(ByVal sender As Object, ByVal e As System.EventArgs) Handles 结束页码NumericUpDown.ValueChanged
-        If CInt(公共.ShowTip) = 0 AndAlso CInt(结束页码NumericUpDown.Validate()) > 1 Then
+        If CInt(公共.ShowTip) = 0 AndAlso 结束页码NumericUpDown.Value > 1 Then
 
             GetToolTip1().ToolTipTitle = "提示"
             GetToolTip1().Show("你的采集运行出错。", 结束页码NumericUpDown, 5000)
@@ -345,10 +345,10 @@ Partial Public Class 采集
 
         If GetLowerRadioButton().Checked Then
             Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
-            ' With 30 to 999 minutes the divisor is never zero. "/" divides as a Double and the
-            ' Integer takes the rounded result, so 100 minutes gives round(14.4) = 14, cc = 13,
-            ' and 14 slots from 00:00 to 21:40. The last slot is always before 24:00.
-            Dim cc As Integer = 1440 / ss - 1
+            ' With 30 to 999 minutes the divisor is never zero. The count is rounded up, so 100
+            ' minutes gives ceiling(14.4) = 15, cc = 14, and 15 slots from 00:00 to 23:20. The
+            ' last slot is always before 24:00.
+            Dim cc As Integer = Math.Ceiling(1440 / ss) - 1
             Dim cv As DateTime = Date.Parse("00:00")
 
             GetDepthListBox().Items.Clear()
@@ -360,9 +360,9 @@ Partial Public Class 采集
 
         ElseIf GetUpperRadioButton().Checked Then
             Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
-            ' Same rounding in hours, with 1 to 24 hours. For example, 5 gives round(4.8) = 5, cc
-            ' = 4, and slots 00:00, 05:00, 10:00, 15:00, 20:00. 24 gives a single slot at 00:00.
-            Dim cc As Integer = 24 / ss - 1
+            ' Same rounding in hours, with 1 to 24 hours. For example, 7 gives ceiling(3.43) = 4,
+            ' cc = 3, and slots 00:00, 07:00, 14:00, 21:00. 24 gives a single slot at 00:00.
+            Dim cc As Integer = Math.Ceiling(24 / ss) - 1
             Dim cv As DateTime = Date.Parse("00:00")
 
             GetDepthListBox().Items.Clear()
@@ -409,11 +409,12 @@ Partial Public Class 采集
 
         ElseIf GetDepthCheckBox().Checked Then
             ' Tag holds the index of the highlighted next slot. It is cleared before redrawing, so
-            ' the old row is painted without its icon before a new slot is marked.
+            ' the old row, if still in the list, is painted without its icon before a new slot is
+            ' marked.
             If GetDepthListBox().Tag IsNot Nothing Then
                 Dim ii As Integer = GetDepthListBox().Tag
                 GetDepthListBox().Tag = Nothing
-                If GetDepthListBox().Items.Count > 0 Then
+                If GetDepthListBox().Items.Count > ii Then
                     DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ii), ii, DrawItemState.None))
                 End If
             End If

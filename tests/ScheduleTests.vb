@@ -24,6 +24,9 @@ Public Class ScheduleTests
         c.GetDepthUpDown().Value = 8
         c.GetAddDepthButton().PerformClick()
         Assert.Equal({"00:00", "08:00", "16:00"}, Slots(c))
+        c.GetDepthUpDown().Value = 7
+        c.GetAddDepthButton().PerformClick()
+        Assert.Equal({"00:00", "07:00", "14:00", "21:00"}, Slots(c))
         c.GetLowerRadioButton().Checked = True
         Assert.Equal({30D, 999D}, {c.GetDepthUpDown().Minimum, c.GetDepthUpDown().Maximum})
         c.GetDepthUpDown().Value = 360
@@ -62,6 +65,13 @@ Public Class ScheduleTests
         Assert.Equal("已開啟定時", form.GetTaskStatusLabel().Text)
         Assert.Equal("已開啟定時", form.GetTaskStatusMenuItem().Text)
         Assert.Equal("等待开始", form.开始采集Button.Text)
+        ' With the last slot marked, fewer slots are built: the first is marked and armed.
+        c.GetDepthListBox().Tag = Slots(c).Length - 1
+        c.GetUpperRadioButton().Checked = True
+        c.GetDepthUpDown().Value = 24
+        c.GetAddDepthButton().PerformClick()
+        Assert.Equal(0, CInt(c.GetDepthListBox().Tag))
+        Assert.True(c.GetTimer().Enabled)
         ' A run that ends while the schedule waits leaves the button waiting.
         Runing.HaveMissionStart(Runing.Missions("甲"))
         Answering(Sub() Runing.Missions("甲").FinishRun())
@@ -100,6 +110,11 @@ Public Class ScheduleTests
         Assert.Equal(Runing.MissionState.已结束, task.GetState())
         Assert.True(task.GetTimeRun().Enabled)
         Assert.InRange(task.GetTimeRun().Interval, 9 * 60 * 1000, 11 * 60 * 1000)
+        ' A watermark that is not set up stops the task with the reason shown.
+        task.GetUploadRules().WaterMarkName("无此水印")
+        task.Schedule(1)
+        Assert.Equal(Runing.MissionState.排错中, task.GetState())
+        Assert.NotEmpty(task.StateErrInfo)
     End Sub
 End Class
 
@@ -131,6 +146,9 @@ Public Class LogTests
         Assert.DoesNotContain(session, c.GetLogListBox().Items.Cast(Of String))
         c.GetLogMenuItem().PerformClick()
         Assert.Empty(c.GetLogListBox().Items)
+        ' A run that ends after the clear is archived in the emptied list.
+        Answering(Sub() task.FinishRun())
+        Assert.EndsWith("-日志任务", c.GetLogListBox().Items.Cast(Of String).Single)
     End Sub
 
     <Fact>
