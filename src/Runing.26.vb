@@ -19,6 +19,7 @@ Partial Public Module Runing
             Dim xmlUp As Xml.XmlNode
             Dim decl As Xml.XmlDeclaration = xmlDoc.CreateXmlDeclaration(StringTable.io(-1793912243), String.Empty, String.Empty)
             decl.Encoding = StringTable.io(-1793912249)
+            xmlDoc.AppendChild(decl)
             ' An empty namespace URI here and on every child keeps the output free of xmlns
             ' attributes.
             xmlUp = xmlDoc.CreateNode(Xml.XmlNodeType.Element, StringTable.io(-1793912766), String.Empty)

@@ -250,7 +250,7 @@ Partial Public Module Runing
     End Sub
 
     Public Sub ReportTime()
-        Dim thisTime As DateTime = DateTime.Parse("00:00:00")
+        Dim thisTime As DateTime = DateTime.MaxValue
         For Each amt As KeyValuePair(Of String, AcquisitionTask) In Missions
             If amt.Value.GetExecute() AndAlso amt.Value.GetState() = MissionState.忽略 Then
                 For n As Integer = 0 To amt.Value.GetAcqTime().Count - 1

@@ -116,10 +116,15 @@ Partial Class 采集
             ' so its right and bottom edges stay inside the bounds.
             hoverBrush = New LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 235, 243, 253))
             e.Graphics.FillRectangle(hoverBrush, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
+            hoverBrush.Dispose()
             borderRect = New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1)
-            e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(255, 184, 214, 251))), borderRect)
+            Using borderPen As New Pen(Color.FromArgb(255, 184, 214, 251))
+                e.Graphics.DrawRectangle(borderPen, borderRect)
+            End Using
         Else
-            e.Graphics.FillRectangle(New SolidBrush(e.Node.TreeView.BackColor), e.Bounds)
+            Using backBrush As New SolidBrush(e.Node.TreeView.BackColor)
+                e.Graphics.FillRectangle(backBrush, e.Bounds)
+            End Using
         End If
         If e.Node.Nodes.Count > 0 Then
             If e.Node.IsExpanded Then
@@ -149,18 +154,26 @@ Partial Class 采集
         If e.State = TreeNodeStates.Hot Or e.State = (TreeNodeStates.Focused Or TreeNodeStates.Hot Or TreeNodeStates.Selected) Or e.State = (TreeNodeStates.Hot Or TreeNodeStates.Selected) Then
             hoverBrush = New LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 235, 243, 253))
             e.Graphics.FillRectangle(hoverBrush, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
+            hoverBrush.Dispose()
             borderRect = New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1)
-            e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(255, 184, 214, 251))), borderRect)
+            Using borderPen As New Pen(Color.FromArgb(255, 184, 214, 251))
+                e.Graphics.DrawRectangle(borderPen, borderRect)
+            End Using
         Else
-            e.Graphics.FillRectangle(New SolidBrush(e.Node.TreeView.BackColor), e.Bounds)
+            Using backBrush As New SolidBrush(e.Node.TreeView.BackColor)
+                e.Graphics.FillRectangle(backBrush, e.Bounds)
+            End Using
         End If
         ' This tree draws no expand glyph, but selected text with children still starts at 32 px.
         If e.State = TreeNodeStates.Selected Or e.State = (TreeNodeStates.Focused Or TreeNodeStates.Selected) Or e.State = (TreeNodeStates.Focused Or TreeNodeStates.Hot Or TreeNodeStates.Selected) Or e.State = (TreeNodeStates.Hot Or TreeNodeStates.Selected) Then
             selectedBrush = New LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 181, 217, 254))
             selectedRect = New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1)
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(255, 250, 251, 253)), selectedRect)
-            e.Graphics.FillRectangle(selectedBrush, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
-            e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(255, 47, 123, 202))), selectedRect)
+            Using backBrush As New SolidBrush(Color.FromArgb(255, 250, 251, 253)), borderPen As New Pen(Color.FromArgb(255, 47, 123, 202))
+                e.Graphics.FillRectangle(backBrush, selectedRect)
+                e.Graphics.FillRectangle(selectedBrush, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
+                e.Graphics.DrawRectangle(borderPen, selectedRect)
+            End Using
+            selectedBrush.Dispose()
             e.Graphics.DrawString(e.Node.Text, e.Node.TreeView.Font, Brushes.Black, New Point(CInt(e.Bounds.X + IIf(e.Node.Nodes.Count > 0, 32, 16) + indent), e.Bounds.Y + 3))
         Else
             e.Graphics.DrawString(e.Node.Text, e.Node.TreeView.Font, Brushes.Black, New Point(e.Bounds.X + 16 + indent, e.Bounds.Y + 3))

@@ -124,11 +124,14 @@ Partial Public Class 采集
             ' hover gradient. Hot|Focused without Selected, for example, gets the plain
             ' background.
             If e.State = TreeNodeStates.Hot Or e.State = (TreeNodeStates.Focused Or TreeNodeStates.Hot Or TreeNodeStates.Selected) Or e.State = (TreeNodeStates.Hot Or TreeNodeStates.Selected) Then
-                Dim b As New Drawing2D.LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 235, 243, 253))
-                e.Graphics.FillRectangle(b, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
-                e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(255, 184, 214, 251))), New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
+                Using b As New Drawing2D.LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 235, 243, 253)), p As New Pen(Color.FromArgb(255, 184, 214, 251))
+                    e.Graphics.FillRectangle(b, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
+                    e.Graphics.DrawRectangle(p, New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
+                End Using
             Else
-                e.Graphics.FillRectangle(New SolidBrush(e.Node.TreeView.BackColor), e.Bounds)
+                Using back As New SolidBrush(e.Node.TreeView.BackColor)
+                    e.Graphics.FillRectangle(back, e.Bounds)
+                End Using
             End If
 #End Region
 #Region "画图标"
@@ -159,20 +162,24 @@ Partial Public Class 采集
             Dim offset As Integer = (e.Node.Level * 19)
 #Region "画背景"
             If e.State = TreeNodeStates.Hot Or e.State = (TreeNodeStates.Focused Or TreeNodeStates.Hot Or TreeNodeStates.Selected) Or e.State = (TreeNodeStates.Hot Or TreeNodeStates.Selected) Then
-                Dim b As New Drawing2D.LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 235, 243, 253))
-                e.Graphics.FillRectangle(b, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
-                e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(255, 184, 214, 251))), New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
+                Using b As New Drawing2D.LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 235, 243, 253)), p As New Pen(Color.FromArgb(255, 184, 214, 251))
+                    e.Graphics.FillRectangle(b, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
+                    e.Graphics.DrawRectangle(p, New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1))
+                End Using
             Else
-                e.Graphics.FillRectangle(New SolidBrush(e.Node.TreeView.BackColor), e.Bounds)
+                Using back As New SolidBrush(e.Node.TreeView.BackColor)
+                    e.Graphics.FillRectangle(back, e.Bounds)
+                End Using
             End If
 #End Region
 #Region "选中的时候画边框"
             If e.State = (TreeNodeStates.Selected) Or e.State = (TreeNodeStates.Focused Or TreeNodeStates.Selected) Or e.State = (TreeNodeStates.Focused Or TreeNodeStates.Hot Or TreeNodeStates.Selected) Or e.State = (TreeNodeStates.Hot Or TreeNodeStates.Selected) Then
-                Dim b As New Drawing2D.LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 181, 217, 254))
                 Dim bg As New Rectangle(e.Bounds.X, e.Bounds.Y, e.Bounds.Width - 1, e.Bounds.Height - 1)
-                e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(255, 250, 251, 253)), bg)
-                e.Graphics.FillRectangle(b, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
-                e.Graphics.DrawRectangle(New Pen(New SolidBrush(Color.FromArgb(255, 47, 123, 202))), bg)
+                Using b As New Drawing2D.LinearGradientBrush(New Point(1, e.Bounds.Top + 1), New Point(1, e.Bounds.Bottom - 3), Color.FromArgb(255, 250, 251, 253), Color.FromArgb(255, 181, 217, 254)), back As New SolidBrush(Color.FromArgb(255, 250, 251, 253)), p As New Pen(Color.FromArgb(255, 47, 123, 202))
+                    e.Graphics.FillRectangle(back, bg)
+                    e.Graphics.FillRectangle(b, New Rectangle(e.Bounds.X + 2, e.Bounds.Top + 2, e.Bounds.Width - 4, e.Bounds.Height - 4))
+                    e.Graphics.DrawRectangle(p, bg)
+                End Using
                 e.Graphics.DrawString(e.Node.Text, e.Node.TreeView.Font, Brushes.Black, New Point(e.Bounds.X + (IIf(e.Node.Nodes.Count > 0, 32, 16)) + offset, e.Bounds.Y + 3))
             Else
                 e.Graphics.DrawString(e.Node.Text, e.Node.TreeView.Font, Brushes.Black, New Point(e.Bounds.X + 16 + offset, e.Bounds.Y + 3))
