@@ -13,7 +13,7 @@ Partial Public Class 采集
             For Each line As String In lines
                 If line.Trim.Length = 0 Then Continue For
                 Dim RS As String = line.Trim
-                If RS.Length >= 7 = False OrElse RS.Substring(0, 7) <> "http://" Then RS = "http://" & RS
+                If Not System.Text.RegularExpressions.Regex.IsMatch(RS, "^\w+://") Then RS = "http://" & RS
                 ' An unparsable line throws here and is skipped, so the rest of the drop is
                 ' still read.
                 Try
@@ -43,7 +43,7 @@ Partial Public Class 采集
                 For Each line As String In lines
                     If line.Trim.Length = 0 Then Continue For
                     Dim RS As String = line.Trim
-                    If RS.Length >= 7 = False OrElse RS.Substring(0, 7) <> "http://" Then RS = "http://" & RS
+                    If Not System.Text.RegularExpressions.Regex.IsMatch(RS, "^\w+://") Then RS = "http://" & RS
                     Try
                         Dim parsedUri As New Uri(RS)
                         If parsedUri.HostNameType = UriHostNameType.Unknown Then Continue For

@@ -246,7 +246,7 @@ Partial Public Class 采集
         If GetKeywordEntryTextBox().Text.Trim.Length > 0 Then
             检测任务地址 = GetKeywordEntryTextBox().Text.Trim
 
-            If (检测任务地址.Length < 7 OrElse (检测任务地址.Length >= 7 AndAlso 检测任务地址.Substring(0, 7) <> "http://")) AndAlso Not 检测任务地址.StartsWith("https://", StringComparison.Ordinal) Then
+            If Not System.Text.RegularExpressions.Regex.IsMatch(检测任务地址, "^\w+://") Then
                 检测任务地址 = "http://" & 检测任务地址
 
             End If

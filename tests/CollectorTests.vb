@@ -22,8 +22,9 @@ Public Class CollectorTests
         AddUrl(c, "shop.test/list?page=1")
         AddUrl(c, "http://shop.test/b")
         AddUrl(c, "shop.test/list?page=1")
-        Assert.Equal({"http://shop.test/list?page=1", "http://shop.test/b"}, c.GetKeywordListBox().Items.Cast(Of String).ToArray)
-        Assert.Equal(2D, c.结束页码NumericUpDown.Value)
+        AddUrl(c, "HTTP://shop.test/c")
+        Assert.Equal({"http://shop.test/list?page=1", "http://shop.test/b", "HTTP://shop.test/c"}, c.GetKeywordListBox().Items.Cast(Of String).ToArray)
+        Assert.Equal(3D, c.结束页码NumericUpDown.Value)
         Assert.Contains("采集任务", Runing.EditValue)
         Assert.False(c.GetAddKeywordButton().Enabled)
     End Sub
@@ -52,12 +53,12 @@ Public Class CollectorTests
     Public Sub UrlListTakesDroppedTextAndTxtFiles()
         Dim c = UrlListPanel()
         Dim list = c.GetKeywordListBox()
-        Raise(list, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.Text, "x.test/1" & vbCrLf & "x.test/2"), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
+        Raise(list, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.Text, "x.test/1" & vbCrLf & "x.test/2" & vbCrLf & "HTTPS://x.test/3"), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
         Dim file = Path.Combine(Path.GetTempPath, "urls.txt")
-        IO.File.WriteAllText(file, "y.test/1" & vbCrLf & "x.test/2" & vbCrLf)
+        IO.File.WriteAllText(file, "y.test/1" & vbCrLf & "x.test/2" & vbCrLf & "https://y.test/2" & vbCrLf)
         Raise(list, "OnDragDrop", New DragEventArgs(New DataObject(DataFormats.FileDrop, New String() {file, Path.ChangeExtension(file, ".csv")}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy))
-        Assert.Equal({"http://x.test/1", "http://x.test/2", "http://y.test/1"}, list.Items.Cast(Of String).ToArray)
-        Assert.Equal(3D, c.结束页码NumericUpDown.Value)
+        Assert.Equal({"http://x.test/1", "http://x.test/2", "HTTPS://x.test/3", "http://y.test/1", "https://y.test/2"}, list.Items.Cast(Of String).ToArray)
+        Assert.Equal(5D, c.结束页码NumericUpDown.Value)
     End Sub
 
     <Fact>
