@@ -37,7 +37,7 @@ Partial Public Module Runing
             Return String.Empty
         Else
 
-            If Urls.IndexOf("http://") = -1 Then Urls = "http://" + Urls
+            If Not Regex.IsMatch(Urls, "^\w+://") Then Urls = "http://" + Urls
             If Encode Then Urls = URLEncode(Urls, String.Empty)
 
             Try
@@ -73,7 +73,7 @@ Partial Public Module Runing
             Req.Headers.Add(HttpRequestHeader.AcceptEncoding, "gzip, deflate")
             If IsPost Then
                 Req.ContentType = "application/x-www-form-urlencoded"
-                Req.ContentLength = PostData.Length
+                Req.ContentLength = Encoding.UTF8.GetByteCount(PostData)
                 Req.Headers.Add(HttpRequestHeader.CacheControl, "no-cache")
             End If
             Req.KeepAlive = False
@@ -289,11 +289,12 @@ Partial Public Module Runing
                 End If
                 Dim shopid As System.Text.RegularExpressions.Match = Regex.Match(str, "shopId\s*?[:='""]?\s*?(\d+)")
                 ' If no shopId is found, the digits are empty but the URL is still set.
-                Rec.SetRateUrl("http://shop" & Rec.GetId() & ".taobao.com/mall-list.htm?search=y" & shopid.Groups.Item(1).Value.Trim & "&cat=")
+                Rec.SetRateUrl("http://shop" & shopid.Groups.Item(1).Value.Trim & ".taobao.com/mall-list.htm?search=y&cat=" & Rec.GetId())
                 Rec.IsTmall = True
             Else    '淘宝
                 out1 = Regex.Match(str, "<div class=""shop-name"">[\s\S]*?<a href=""(.*?)"" target=""_blank"">")
-                If web.aki = 公共.Website.SystemType.Discuz OrElse 公共.ajo Then
+                ' The description is read only from a link the page holds.
+                If out1.Success AndAlso (web.aki = 公共.Website.SystemType.Discuz OrElse 公共.ajo) Then
                     Rec.SetDescHtml(Runing.ReadUrl(out1.Groups.Item(1).Value.Trim, Nothing, Nothing))
                     Rec.SetDescHtml(Rec.GetDescHtml().Replace("}};</li></p>", String.Empty))
                     Rec.SetDescHtml(Rec.GetDescHtml().Substring(0, Rec.GetDescHtml().Length - 3))

@@ -278,13 +278,13 @@ Partial Public Module Runing
                 If Me.FileAdd.Length = 0 Then
                     Dim dataLocation As String = e.GetDataLocation()
                     Dim caseName As String = e.GetCaseName()
-                    Dim invalidChars As [Char]() = Path.GetInvalidPathChars()
+                    Dim invalidChars As [Char]() = Path.GetInvalidFileNameChars()
                     For i As Integer = 0 To invalidChars.Length - 1
                         caseName = caseName.Replace(invalidChars(i), StringTable.io(-1793912127))
                     Next
 
-                    ' GetInvalidPathChars does not include '/', so it is replaced here separately.
-                    ' For example, a case name "A/B" becomes "A-B" in the file name.
+                    ' '/' is already replaced above, since every system counts it among the invalid
+                    ' file-name characters.
                     caseName = caseName.Replace("/"c, "-"c)
                     ' A separator is added only when the data location does not already end with
                     ' one, so "D:\data" and "D:\data\" give the same folder. An empty data
@@ -303,6 +303,7 @@ Partial Public Module Runing
                     e.SaveTextFile()
                 End If
             Catch ex As Exception
+                Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & e.Line & "保存采集结果失败：" & ex.Message)
             End Try
         End Sub
         ''' <summary>
@@ -444,6 +445,7 @@ Partial Public Module Runing
             Dim doc As New XmlDocument, rootNode As XmlNode, tagsNode As XmlNode, errRecordsNode As XmlNode, result As XmlDocument, recordsNode As XmlNode, rulesNode As XmlNode
             Dim xdec As XmlDeclaration = doc.CreateXmlDeclaration(StringTable.io(-1793912243), String.Empty, String.Empty)
             xdec.Encoding = StringTable.io(-1793912249)
+            doc.AppendChild(xdec)
             rootNode = doc.CreateNode(XmlNodeType.Element, StringTable.io(-1793912623), String.Empty)
 
             ' UploadRule must be set, or this call throws before anything is built.

@@ -116,9 +116,9 @@ Partial Public Module Runing
                 items = CType(CType(rootTable(ResourceText.GetText(-1793908615)), Hashtable)(ResourceText.GetText(-1793908615)), ArrayList)
                 If items Is Nothing Then
                     pageIndex += 1
-                    ' With no page limit (Y = 0), an empty page never ends the loop here. Only a
-                    ' page with items reaches the 400 cap.
-                    If AT.GetPage.Y > 0 AndAlso pageIndex > AT.GetPage.Y * 4 Then
+                    ' With no page limit (Y = 0), empty pages end the loop at the same 400 cap as
+                    ' pages with items.
+                    If (AT.GetPage.Y > 0 AndAlso pageIndex > AT.GetPage.Y * 4) OrElse (AT.GetPage.Y = 0 AndAlso pageIndex > 400) Then
                         Exit Do
                     End If
                 Else

@@ -168,6 +168,8 @@ Rty1:
                         End Try
                     Next
                 Catch ex As Exception
+                    ' Without a page limit a list that cannot be read or parsed ends the run too.
+                    If AT.GetPage.Y <= 0 Then Exit Do
                 End Try
                 _gridWired = False
                 ' 行 walks tagid 0 to 7 for each page. After 7 it resets and 列 moves to the
@@ -176,8 +178,8 @@ Rty1:
                 If 行 = 7 Then
                     行 = 0
                     列 = 列 + 1
-                    ' A Y of 0 or less means no page limit, so only an empty "cd" list ends
-                    ' the loop.
+                    ' A Y of 0 or less means no page limit, so only an empty "cd" list or a
+                    ' failed list request ends the loop.
                     If AT.GetPage.Y > 0 AndAlso 列 >= AT.GetPage.Y Then
                         Exit Do
                     Else
@@ -202,7 +204,7 @@ Rty1:
 
     Public Function GetString(ByVal str As String) As String
         Dim ReturnValue As String = String.Empty
-        If str.Substring(0, 2) = "\u" Then
+        If str.Length >= 2 AndAlso str.Substring(0, 2) = "\u" Then
             Try
                 ReturnValue = ChrW(CInt("&H" & str.Substring(2, 4)))
             Catch ex As Exception
@@ -284,7 +286,7 @@ Rty1:
             End Select
         Next
 
-        Dim NewlbF As String = AT.GetUrl
+        Dim NewlbF As String = AT.GetUrl & swh
 
         For s As Integer = 0 To 页数 - 1
             Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第" & (s + 1).ToString & "列"})

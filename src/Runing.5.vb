@@ -18,7 +18,7 @@ Partial Public Module Runing
         Dim CPage As Integer = 1
         Do
             Dim Html As String = ReadUrl(KeyBuffer & CPage, Nothing, Nothing, Nothing, True, False, Nothing)
-            Dim mcollectionRateItems As MatchCollection = Regex.Matches(Html, "<div class=""tb-revbd""[\s\S]*?</tr>")
+            Dim mcollectionRateItems As MatchCollection = Regex.Matches(Html, "<div class=""tb-revbd""([\s\S]*?)</tr>")
             If mcollectionRateItems.Count > 0 Then
                 For i As Integer = 0 To mcollectionRateItems.Count - 1
                     Dim rateContent As MatchCollection = Regex.Matches(mcollectionRateItems.Item(i).Groups(1).Value, "<div class=""tb-rev-item[\s\S]*?class=""tb-tbcr"">([\s\S]*?)</div>")
@@ -89,7 +89,7 @@ Partial Public Module Runing
         Dim CPage As Integer = 1
         Do
             Dim Html As String = ReadUrl(KeyBuffer & CPage, Nothing, Nothing, Nothing, True, False, Nothing)
-            Dim mcollectionRateItems As MatchCollection = Regex.Matches(Html, "<div class=""rate-tabbody""[\s\S]*?</tr>")
+            Dim mcollectionRateItems As MatchCollection = Regex.Matches(Html, "<div class=""rate-tabbody""([\s\S]*?)</tr>")
             Dim id As MatchCollection = Regex.Matches(Html, "<div class=""appahm-util"">([\s\S]*?)</div>")
             Dim Contents As MatchCollection = Regex.Matches(Html, "<td class=""tb-rate-price tb-rate-list"">([\s\S]*?)</td>")
             Dim Values As MatchCollection = Regex.Matches(Html, "<span class=""tb-rev-title"">([\s\S]*?)</span")

@@ -44,66 +44,70 @@ Partial Public Module Runing
 
 		Try
 			For page = 0 To AT.URLAcquisition.Count - 1
-				Dim Savepic As String = String.Empty
-				If AT.GetPicLocation().Length > 0 Then
-					' This ensures exactly one separator before the date folder. DedeCMS uses the
-					' rule's PHP-style AddonSavetype, anything else uses yyyyMMdd. Now is read per
-					' page, so a run can span two folders.
-					Savepic = AT.GetPicLocation() & IIf(AT.GetPicLocation().Substring(AT.GetPicLocation().Length - 1, 1) <> IO.Path.DirectorySeparatorChar, IO.Path.DirectorySeparatorChar, String.Empty) & IIf(AR.UploadRule.SystemType = 公共.Website.SystemType.DedeCMS, PHPDateFormat(AT.GetUploadRules().AddonSavetype, Now), Format(Now, "yyyyMMdd")) & IO.Path.DirectorySeparatorChar
-				End If
-				Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 开始采集网址：" & AT.URLAcquisition(page))
-				Dim pageString As String = web.DownloadWebCode(AT.URLAcquisition(page), String.Empty)
+				Try
+					Dim Savepic As String = String.Empty
+					If AT.GetPicLocation().Length > 0 Then
+						' This ensures exactly one separator before the date folder. DedeCMS uses the
+						' rule's PHP-style AddonSavetype, anything else uses yyyyMMdd. Now is read per
+						' page, so a run can span two folders.
+						Savepic = AT.GetPicLocation() & IIf(AT.GetPicLocation().Substring(AT.GetPicLocation().Length - 1, 1) <> IO.Path.DirectorySeparatorChar, IO.Path.DirectorySeparatorChar, String.Empty) & IIf(AR.UploadRule.SystemType = 公共.Website.SystemType.DedeCMS, PHPDateFormat(AT.GetUploadRules().AddonSavetype, Now), Format(Now, "yyyyMMdd")) & IO.Path.DirectorySeparatorChar
+					End If
+					Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 开始采集网址：" & AT.URLAcquisition(page))
+					Dim pageString As String = web.DownloadWebCode(AT.URLAcquisition(page), String.Empty)
 
-				' Each "|"-separated part of the user setting is one regex. Group 1 is the product
-				' link and group 2 the item id; when group 1 is empty, groups 3 and 4 are used
-				' instead.
-				Dim regStr() As String = UserSetingOK.Split("|")
-				Dim GetItemID As New Dictionary(Of String, String)
-				For i = 0 To UBound(regStr)
-					Dim mc As MatchCollection = Regex.Matches(pageString, regStr(i))
-					For Each m1 As Match In mc
-						Dim url As String = m1.Groups(1).Value
-						Dim itemid As String = m1.Groups(2).Value
-						If url.Contains("#") Then
-							url = "item/" + m1.Groups(2).Value
-						Else
-							If url.Length > 2 AndAlso url.Substring(0, 2) = "//" Then url = "http:" + url
-							If url.Length > 7 AndAlso url.Substring(0, 7) <> "http://" Then url = "http://" + url
-							If url.Length = 0 Then
-								If m1.Groups.Count > 2 Then
-									url = m1.Groups(3).Value
-									itemid = m1.Groups(4).Value
-								Else
-									Continue For
+					' Each "|"-separated part of the user setting is one regex. Group 1 is the product
+					' link and group 2 the item id; when group 1 is empty, groups 3 and 4 are used
+					' instead.
+					Dim regStr() As String = UserSetingOK.Split("|")
+					Dim GetItemID As New Dictionary(Of String, String)
+					For i = 0 To UBound(regStr)
+						Dim mc As MatchCollection = Regex.Matches(pageString, regStr(i))
+						For Each m1 As Match In mc
+							Dim url As String = m1.Groups(1).Value
+							Dim itemid As String = m1.Groups(2).Value
+							If url.Contains("#") Then
+								url = "item/" + m1.Groups(2).Value
+							Else
+								If url.Length > 2 AndAlso url.Substring(0, 2) = "//" Then url = "http:" + url
+								If url.Length > 7 AndAlso Not Regex.IsMatch(url, "^\w+://") Then url = "http://" + url
+								If url.Length = 0 Then
+									If m1.Groups.Count > 2 Then
+										url = m1.Groups(3).Value
+										itemid = m1.Groups(4).Value
+									Else
+										Continue For
+									End If
 								End If
 							End If
-						End If
-						' Ids already taken are skipped. Within a page, only the first link found
-						' for an id is kept.
-						If buyList.Contains(itemid) Then Continue For
-						If GetItemID.ContainsKey(itemid) = False Then GetItemID.Add(itemid, url)
+							' Ids already taken are skipped. Within a page, only the first link found
+							' for an id is kept.
+							If buyList.Contains(itemid) Then Continue For
+							If GetItemID.ContainsKey(itemid) = False Then GetItemID.Add(itemid, url)
+						Next
 					Next
-				Next
 
-				For Each baike In GetItemID
-					Dim Record As AcquisitionResult.Record = GetDataFromTbPage(web, baike.Value)
+					For Each baike In GetItemID
+						Dim Record As AcquisitionResult.Record = GetDataFromTbPage(web, baike.Value)
 
-					If Record IsNot Nothing Then
-						Record.SetPicAddress(Savepic)
-						Record.SetPicFtpUrl(AT.GetUploadRules().MediasDir)
-						Record.SetResult(AR)
-						Record.SetId(baike.Key)
-						Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取数据成功：" & Record.GetTitle())
-						AR.Records.Add(Record)
-						' The id is added at once so later pages in this run skip the same item.
-						buyList.Add(Record.GetId())
-					Else
-						Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取宝贝数据失败：" & baike.Value & " 可能宝贝已下架！")
-					End If
-				Next
+						If Record IsNot Nothing Then
+							Record.SetPicAddress(Savepic)
+							Record.SetPicFtpUrl(AT.GetUploadRules().MediasDir)
+							Record.SetResult(AR)
+							Record.SetId(baike.Key)
+							Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取数据成功：" & Record.GetTitle())
+							AR.Records.Add(Record)
+							' The id is added at once so later pages in this run skip the same item.
+							buyList.Add(Record.GetId())
+						Else
+							Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取宝贝数据失败：" & baike.Value & " 可能宝贝已下架！")
+						End If
+					Next
+				Catch ex As Exception
+					' A page that fails is reported and skipped; the others are still read.
+					Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 采集网址出错：" & AT.URLAcquisition(page) & " " & ex.Message)
+				End Try
 			Next
-			' The list is written back to the same store it was read from. This is skipped if any
-			' page throws, because the write is inside the Try.
+			' The list is written back to the same store it was read from, also when a page failed.
 			If My.Settings.WebSiteSaveID Then
 				AT.WebInterface.SaveBuyID = buyList
 			Else
@@ -153,11 +157,11 @@ Partial Public Module Runing
 							.SetPicUrl(Node.Attributes("fullpath-image").Value.Trim)
 							' The picture URL is cut just after its first ".jpg". For example,
 							' "img/p.jpg_400x400.jpg" gives "img/p.jpg", since ".jpg" is at index
-							' 5 and the cut is at 5+4=9.
+							' 5 and the cut is at 5+4=9. An address without ".jpg" is kept whole.
 							Dim endIndex = .GetPicUrl().IndexOf(".jpg")
 							If .GetPicUrl().IndexOf("_.webp") > 0 AndAlso .GetPicUrl().IndexOf("_.webp") < endIndex Then endIndex = .GetPicUrl().IndexOf("_.webp")
 							If .GetPicUrl().IndexOf("_.jpg") > 0 AndAlso .GetPicUrl().IndexOf("_.jpg") < endIndex Then endIndex = .GetPicUrl().IndexOf("_.jpg")
-							.SetPicUrl(.GetPicUrl().Substring(0, endIndex + 4))
+							If endIndex >= 0 Then .SetPicUrl(.GetPicUrl().Substring(0, endIndex + 4))
 						End If
 						.SetSynopsis(.GetTitle())
 						Node = html.SelectSingleNode("//sku-price")
@@ -189,7 +193,7 @@ Partial Public Module Runing
 					Else
 						Dim Node As Xml.XmlNode = html.SelectSingleNode("//item-sku-image")
 						If Node IsNot Nothing Then .SetTitle(Regex.Match(Node.Attributes("data-property").Value, "产品名称:(.*?);").Groups(1).Value.Trim)
-						If .GetTitle().Length = 0 Then Stop : Return Nothing
+						If .GetTitle().Length = 0 Then Return Nothing
 						.SetNick(Regex.Match(html.InnerXml, "calculatedPrice"":""(.+?), ""calculatedSign").Groups(1).Value.Trim)
 						.SetSendDate(Now.ToShortDateString)
 						.SetLink(url)
@@ -199,7 +203,7 @@ Partial Public Module Runing
 							Dim endIndex = .GetPicUrl().IndexOf(".jpg")
 							If .GetPicUrl().IndexOf("_.webp") > 0 AndAlso .GetPicUrl().IndexOf("_.webp") < endIndex Then endIndex = .GetPicUrl().IndexOf("_.webp")
 							If .GetPicUrl().IndexOf("_.jpg") > 0 AndAlso .GetPicUrl().IndexOf("_.jpg") < endIndex Then endIndex = .GetPicUrl().IndexOf("_.jpg")
-							.SetPicUrl(.GetPicUrl().Substring(0, endIndex + 4))
+							If endIndex >= 0 Then .SetPicUrl(.GetPicUrl().Substring(0, endIndex + 4))
 						End If
 						.SetSynopsis(.GetTitle())
 						Node = html.SelectSingleNode("//sku-price")

@@ -87,8 +87,63 @@ Public Class RunTests
         Assert.All(result.Records, Sub(r) Assert.NotEqual("", r.GetTitle()))
         ' Each field is found wherever the item page holds it.
         Assert.All(result.Records, Sub(r) Assert.True(r.GetPrice() > 0))
-        Assert.All(result.Records, Sub(r) Assert.EndsWith(".jpg", r.GetPicUrl()))
+        Assert.All(result.Records, Sub(r) Assert.Matches("^http://cbu01\.alicdn\.com/img/ibank/\d+\.(jpg|png)$", r.GetPicUrl()))
         Assert.All(result.Records, Sub(r) Assert.NotEqual("", r.GetShopTitle()))
+    End Sub
+
+    <Fact>
+    Public Sub S8SettingsFilterTheSearch()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "蘑菇街", "cat=1&q=")
+        task.PidAcquisition = New Dictionary(Of String, String) From {{"num", "1"}}
+        Dim first = Runing.GetData_S8(task).Records.Select(Function(r) r.GetId()).ToList
+        task.PidAcquisition.Add("page", "2")
+        Dim second = Runing.GetData_S8(task).Records.Select(Function(r) r.GetId()).ToList
+        Assert.NotEmpty(second)
+        Assert.Empty(first.Intersect(second))
+    End Sub
+
+    <Fact>
+    Public Sub AMallItemsReviewsComeFromItsShopEachOnce()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "蘑菇街", "cat=1&q=")
+        task.SetRatePage(3)
+        task.SetRateRnd(True)
+        Dim rec As New Runing.AcquisitionResult.Record
+        rec.SetId("10001")
+        rec.SetResult(New Runing.AcquisitionResult(task))
+        Runing.GetItemInfo(New 公共.Website(Dede, ""), "http://item.taobao.com/item.htm?id=10001", rec)
+        Assert.Equal("http://shop60001.taobao.com/mall-list.htm?search=y&cat=10001", rec.GetRateUrl())
+        ' Two of its seven reviews have the same title.
+        Runing.GetRates(rec)
+        Assert.Equal(7, rec.Rates.Count)
+    End Sub
+
+    <Fact>
+    Public Sub PagesAreReadWithAnUppercaseSchemeAndChinesePostBodies()
+        FreshStart(Dede)
+        Assert.Contains("nav f-menu", Runing.ReadUrl("HTTP://www.qiying666.com/category/", Nothing, Nothing))
+        Assert.Contains("nav f-menu", Runing.ReadUrl("www.qiying666.com/category/", Nothing, Nothing, Nothing, True, True, "q=连衣裙"))
+        Assert.Equal("中a", Runing.GetString("\u4e2da"))
+    End Sub
+
+    <Fact>
+    Public Sub AMeilishuoTaskWithoutPageLimitEndsWhenItsListFails()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "美丽说", "http://www.meilishuo.com/?nosuch.test/aj/goods&cat=1")
+        task.SetPage(New Point(1, 0))
+        Dim collect = Threading.Tasks.Task.Run(Function() Runing.GetData_Meilishuo(task))
+        Assert.True(collect.Wait(20000))
+    End Sub
+
+    <Fact>
+    Public Sub AResultFileThatCannotBeWrittenIsReported()
+        Dim form = FreshStart(Dede)
+        Dim task = MakeTask(form, "美丽说", "http://www.meilishuo.com/?www.meilishuo.com/aj/goods&cat=1")
+        task.SetPage(New Point(1, 1))
+        ' A data folder below a file cannot be made.
+        task.SetDataLocation(Path.Combine(TaskFile("美丽说"), "data"))
+        Assert.Contains("保存采集结果失败", Run(form, task))
     End Sub
 
     <Fact>

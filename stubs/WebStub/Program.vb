@@ -388,7 +388,8 @@ Public Module Program
         Dim m = Regex.Match(r.Path, "^/offer/(\d+)\.html$")
         Dim p = If(m.Success, FindProduct(m.Groups(1).Value), Nothing)
         If p Is Nothing Then Return Reply.NotFound()
-        Dim pic = "http://cbu01.alicdn.com/img/ibank/" & p.Id & ".jpg_400x400.jpg"
+        ' Shops with an odd id keep their pictures as PNG.
+        Dim pic = "http://cbu01.alicdn.com/img/ibank/" & p.Id & If(CInt(p.ShopId) Mod 2 = 1, ".png", ".jpg_400x400.jpg")
         Dim shopUrl = "http://shop" & p.ShopId & ".1688.com/"
         If CInt(p.Id) Mod 2 = 0 Then
             Return Reply.Text(String.Format("<html><body><fixed offer_id=""{0}"" member_id=""{1}"">" & vbLf & "<item-sku-image fullpath-image=""{2}""/>" & vbLf &
@@ -445,14 +446,12 @@ Public Module Program
                                         X(p.Title), X(p.Brand), X(p.City), p.Price, "http://img01.taobaocdn.com/bao/uploaded/i2/" & p.Id & "_d1.jpg"))
     End Function
 
-    ' shop<id>.taobao.com/mall-list.htm?search=y<shopId>&cat=&currentPage=n (or
+    ' shop<shopId>.taobao.com/mall-list.htm?search=y&cat=<id>&currentPage=n (or
     ' page.taobao.com/p/searchItemSimple.htm?...&cat=<id>&currentPage=n): 2-7 reviews per product,
     ' RateSize to a page, a page without blocks past the end.
     Private Function Rates(r As Req) As Reply
-        Dim digits = Regex.Replace(If(r.Host = "page.taobao.com", r.Arg("cat"), r.Host.Split("."c)(0)), "\D", "")
-        Dim p = FindProduct(digits)
-        If p Is Nothing Then p = Products.FirstOrDefault(Function(x) "y" & x.ShopId = r.Arg("search"))
-        If p Is Nothing Then Return Reply.NotFound()
+        Dim p = FindProduct(r.Arg("cat"))
+        If p Is Nothing OrElse (r.Host <> "page.taobao.com" AndAlso r.Host <> "shop" & p.ShopId & ".taobao.com") Then Return Reply.NotFound()
         Dim total = 2 + CInt(p.Id) Mod 6, page = Math.Max(r.IntArg("currentPage", 1), 1)
         Dim sb As New StringBuilder("<html><head><title>评价</title></head><body><div id=""reviews"">" & vbLf)
         For i = (page - 1) * RateSize To Math.Min(total, page * RateSize) - 1
