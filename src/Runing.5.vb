@@ -261,7 +261,7 @@ Partial Public Module Runing
     ''' </summary>
     Public Function S8GetTaokeLink(ByVal Url As String, ByVal id As String) As String
         Dim html As String = ReadUrl(Url, GetCookie(), Nothing, Nothing, True, False, Nothing)
-        Dim taokelink As String = Regex.Match(html, "<tr id=""item_id_" & id & """[\s\S]*?</tr>", RegexOptions.Singleline).Groups(0).Value
+        Dim taokelink As String = Regex.Match(html, "<tr id=""item_id_" & Regex.Escape(id) & """[\s\S]*?</tr>", RegexOptions.Singleline).Groups(0).Value
         If taokelink.Length = 0 Then Return String.Empty
         Dim taolink As String = Regex.Match(taokelink, "<td class=""l red"">([\s\S]*?)</td>").Groups(1).Value
         If taolink.Length = 0 Then Return String.Empty
@@ -272,7 +272,7 @@ Partial Public Module Runing
     ''' </summary>
     Public Function ProveTaokeLink(ByVal url As String, ByVal id As String) As Boolean
         Dim Html As String = ReadUrl(url, GetCookie(), Nothing, Nothing, True, False, Nothing)
-        Dim taokelink As String = Regex.Match(Html, "<tr id=""item_id_" & id & """[\s\S]*?</tr>").Value
+        Dim taokelink As String = Regex.Match(Html, "<tr id=""item_id_" & Regex.Escape(id) & """[\s\S]*?</tr>").Value
         Return taokelink.Length > 0
     End Function
     ''' <summary>

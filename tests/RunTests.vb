@@ -39,11 +39,12 @@ Public Class RunTests
         Assert.NotEmpty(result.Records)
         Assert.All(result.Records, Sub(r) Assert.Contains("连衣裙", r.GetTitle()))
         Assert.All(result.Records, Sub(r) Assert.True(r.GetPrice() > 0))
-        Assert.All(result.Records, Sub(r) Assert.StartsWith("http://item.taobao.com/item/", r.GetLink()))
+        Assert.All(result.Records, Sub(r) Assert.StartsWith("http://item.taobao.com/item.htm?id=", r.GetLink()))
         ' The ids taken are remembered; forgetting them lets the run take the same items again.
         task.GetCompleteResultId().Clear()
         Dim log = Run(form, task)
         Assert.Contains("生成淘客链接完成", log)
+        Assert.DoesNotContain("宝贝页没有提交商品淘客链接", log)
         Assert.Contains("上传完毕", log)
         Assert.Equal(Runing.MissionState.未开始, task.GetState())
         Assert.Empty(Runing.RuningMission)

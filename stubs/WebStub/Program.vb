@@ -352,9 +352,9 @@ Public Module Program
         Dim items = all.Skip(slot * MlsSize).Take(MlsSize).Select(Function(p) "{""c"":" & J("http://www.meilishuo.com/share/item/" & p.Id) & ",""id"":" & J(p.Id) & "}")
         Return Reply.Text("{""cd"":[" & String.Join(",", items) & "],""total"":" & all.Count & "}", "application/json; charset=utf-8")
     End Function
-    ' No "?" in it: the program uses it as a regex in the ml.meilijie row id.
+    ' The item's own page, as the guide links it.
     Private Function DaogouUrl(p As Product) As String
-        Return "http://item.taobao.com/item/" & p.Id & ".htm"
+        Return ItemUrl(p)
     End Function
 
     ' s8.taobao.com/search: cat= or Class_id= (category code), q= (keyword), page= (1-based).
