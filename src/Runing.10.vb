@@ -71,9 +71,10 @@ Partial Public Module Runing
                     NewsAuthor = AppInfo.RndName
                 End If
                 If NewsAuthor.Length > 15 Then NewsAuthor = NewsAuthor.Substring(0, 15)
+                NewsAuthor = SqlText(NewsAuthor)
                 Dim PostDetailSql As String = StringTable.io(-1793900619) & IIf(AcqR.Task.GetUploadRules.PseudoStaticImageLink, StringTable.io(-1793901026), StringTable.io(-1793867296)) & StringTable.io(-1793867313) & StringTable.io(-1793867302) & StringTable.io(-1793867377) & StringTable.io(-1793867420) & StringTable.io(-1793867535) & StringTable.io(-1793867579) & StringTable.io(-1793867579) & StringTable.io(-1793867558) & StringTable.io(-1793867579) & StringTable.io(-1793867599)
                 Dim StartTime As Date = Now.AddHours(0 - Now.Hour)
-                Dim PostSql As String = PostDetailSql.Replace(StringTable.io(-1793867628), IIf(AcqR.Task.GetPicLocation.Length > 0, Record.GetPicFtpUrl, PictureUrl)).Replace(StringTable.io(-1793867672), ArticleContent).Replace(StringTable.io(-1793888212), StringTable.io(-1793914212)).Replace(StringTable.io(-1793890968), StringTable.io(-1793904317)).Replace(StringTable.io(-1793893940), StringTable.io(-1793893948)).Replace(StringTable.io(-1793904300), StringTable.io(-1793904340)).Replace(StringTable.io(-1793914182), StringTable.io(-1793904347)).Replace(StringTable.io(-1793914161), StringTable.io(-1793904321)).Replace(StringTable.io(-1793914122), StringTable.io(-1793904335)).Replace(StringTable.io(-1793914152), StringTable.io(-1793904373)).Replace(StringTable.io(-1793904355), StringTable.io(-1793904362)).Replace(StringTable.io(-1793867655), Record.GetId).Replace(StringTable.io(-1793867700), PostTitle).Replace(StringTable.io(-1793867710), Record.GetDescHtml)
+                Dim PostSql As String = PostDetailSql.Replace(StringTable.io(-1793867628), IIf(AcqR.Task.GetPicLocation.Length > 0, Record.GetPicFtpUrl, PictureUrl)).Replace(StringTable.io(-1793867672), ArticleContent).Replace(StringTable.io(-1793888212), StringTable.io(-1793914212)).Replace(StringTable.io(-1793890968), StringTable.io(-1793904317)).Replace(StringTable.io(-1793893940), StringTable.io(-1793893948)).Replace(StringTable.io(-1793904300), StringTable.io(-1793904340)).Replace(StringTable.io(-1793914182), StringTable.io(-1793904347)).Replace(StringTable.io(-1793914161), StringTable.io(-1793904321)).Replace(StringTable.io(-1793914122), StringTable.io(-1793904335)).Replace(StringTable.io(-1793914152), StringTable.io(-1793904373)).Replace(StringTable.io(-1793904355), StringTable.io(-1793904362)).Replace(StringTable.io(-1793867655), SqlText(Record.GetId)).Replace(StringTable.io(-1793867700), PostTitle).Replace(StringTable.io(-1793867710), SqlText(Record.GetDescHtml))
                 '上传数据到讨论区 
                 Dim UpdateSql As New List(Of String)
                 Dim PostTimeSql As New List(Of String)
@@ -103,6 +104,7 @@ Partial Public Module Runing
                             NewsAuthor = AppInfo.RndName
                         End If
                         If NewsAuthor.Length > 15 Then NewsAuthor = NewsAuthor.Substring(0, 15)
+                        NewsAuthor = SqlText(NewsAuthor)
 
                         '水泥楼房
                         UpdateSql.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793867689) & UploadKey & StringTable.io(-1793916405) & NewsAuthor & StringTable.io(-1793916405) & PostTimeKey & StringTable.io(-1793866762) & StartTime.AddDays(-5).ToString & StringTable.io(-1793866790) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793893746))
@@ -112,7 +114,7 @@ Partial Public Module Runing
                         UpdateSql.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793865816) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793865247) & TableConfig.afo() & StringTable.io(-1793865342) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793901555))
                         UpdateSql.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793865408) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793865453) & TableConfig.afo() & StringTable.io(-1793865561) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793901555))
                         UpdateSql.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793865628) & TableConfig.afo() & StringTable.io(-1793864823) & NewsAuthor & StringTable.io(-1793864861) & TableConfig.afo() & StringTable.io(-1793864916) & NewsAuthor & StringTable.io(-1793893746))
-                        UpdateSql.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793864659) & TableConfig.afo() & StringTable.io(-1793864478) & AcqR.UploadRule.Typeid & StringTable.io(-1793891016) & RecordAddNum & StringTable.io(-1793863838) & NewsAuthor & StringTable.io(-1793865069) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793865151) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793863819) & StartTime.ToString & StringTable.io(-1793903204) & Record.Rates(j).AppendComment & StringTable.io(-1793863892))
+                        UpdateSql.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793864659) & TableConfig.afo() & StringTable.io(-1793864478) & AcqR.UploadRule.Typeid & StringTable.io(-1793891016) & RecordAddNum & StringTable.io(-1793863838) & NewsAuthor & StringTable.io(-1793865069) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793865151) & TableConfig.afo() & StringTable.io(-1793866904) & NewsAuthor & StringTable.io(-1793863819) & StartTime.ToString & StringTable.io(-1793903204) & SqlText(Record.Rates(j).AppendComment) & StringTable.io(-1793863892))
                         UpdateSql.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793864563) & TableConfig.afo() & StringTable.io(-1793864589))
                     Next
                     UpdateSql.Add(StringTable.io(-1793894857) & TableConfig.afo() & StringTable.io(-1793863875) & TableConfig.afo() & StringTable.io(-1793864000) & RecordAddNum & StringTable.io(-1793864031) & TableConfig.afo() & StringTable.io(-1793864000) & RecordAddNum & StringTable.io(-1793864084) & RecordAddNum)
@@ -134,9 +136,9 @@ Partial Public Module Runing
                 If UseTag Then
                     Dim TaglistResultString As New List(Of String)
                     For Each TagsValue As KeyValuePair(Of String, AcquisitionResult.TagEntry) In AcqR.Tags.TagValues
-                        TaglistResultString.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793862841) & TagsValue.Value.TagName & StringTable.io(-1793862851) & TableConfig.afo() & StringTable.io(-1793862918) & TagsValue.Value.TagName & StringTable.io(-1793893746))
+                        TaglistResultString.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793862841) & SqlText(TagsValue.Value.TagName) & StringTable.io(-1793862851) & TableConfig.afo() & StringTable.io(-1793862918) & SqlText(TagsValue.Value.TagName) & StringTable.io(-1793893746))
                         For i = 0 To TagsValue.Value.acr().Count - 1
-                            TaglistResultString.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793862954) & TableConfig.afo() & StringTable.io(-1793862918) & TagsValue.Value.TagName & StringTable.io(-1793863066) & TagsValue.Value.acr()(i) & StringTable.io(-1793863048))
+                            TaglistResultString.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793862954) & TableConfig.afo() & StringTable.io(-1793862918) & SqlText(TagsValue.Value.TagName) & StringTable.io(-1793863066) & TagsValue.Value.acr()(i) & StringTable.io(-1793863048))
                         Next
                     Next
 
@@ -149,7 +151,7 @@ Partial Public Module Runing
                             If i > 0 Then
                                 TagListString = TagListString & StringTable.io(-1793863084)
                             End If
-                            TagListString = TagListString & StringTable.io(-1793863125) & TableConfig.afo() & StringTable.io(-1793862918) & TagList(i) & StringTable.io(-1793893746)
+                            TagListString = TagListString & StringTable.io(-1793863125) & TableConfig.afo() & StringTable.io(-1793862918) & SqlText(TagList(i)) & StringTable.io(-1793893746)
                         Next
                         TagListString = TagListString & StringTable.io(-1793863146)
                         TaglistResultString.Add(StringTable.io(-1793894857) & TableConfig.afo() & StringTable.io(-1793862161) & TagListString & StringTable.io(-1793862195) & Record.GetTotalId & StringTable.io(-1793862183))

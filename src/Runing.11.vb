@@ -95,18 +95,18 @@ Partial Public Module Runing
                     content = mm.GetPicUrl()
                 End If
 
-                DefaultBody = AppInfo.BodyCodes(AcqR.UploadRule.BodyName).PhpCMS_get_FieldCode().Replace(StringTable.GetString(-1793903837), IIf(AcqR.Task.GetPicLocation().Length > 0, mm.GetPicFtpUrl(), content)).Replace(StringTable.GetString(-1793903822), thattr_value).Replace(StringTable.GetString(-1793888212), StringTable.GetString(-1793914212)).Replace(StringTable.GetString(-1793890968), StringTable.GetString(-1793904317)).Replace(StringTable.GetString(-1793893940), StringTable.GetString(-1793893948)).Replace(StringTable.GetString(-1793904300), StringTable.GetString(-1793904340)).Replace(StringTable.GetString(-1793914182), StringTable.GetString(-1793904347)).Replace(StringTable.GetString(-1793914161), StringTable.GetString(-1793904321)).Replace(StringTable.GetString(-1793914122), StringTable.GetString(-1793904335)).Replace(StringTable.GetString(-1793914152), StringTable.GetString(-1793904373)).Replace(StringTable.GetString(-1793904355), StringTable.GetString(-1793904362)) & mm.GetDescHtml()
+                DefaultBody = AppInfo.BodyCodes(AcqR.UploadRule.BodyName).PhpCMS_get_FieldCode().Replace(StringTable.GetString(-1793903837), IIf(AcqR.Task.GetPicLocation().Length > 0, mm.GetPicFtpUrl(), content)).Replace(StringTable.GetString(-1793903822), thattr_value).Replace(StringTable.GetString(-1793888212), StringTable.GetString(-1793914212)).Replace(StringTable.GetString(-1793890968), StringTable.GetString(-1793904317)).Replace(StringTable.GetString(-1793893940), StringTable.GetString(-1793893948)).Replace(StringTable.GetString(-1793904300), StringTable.GetString(-1793904340)).Replace(StringTable.GetString(-1793914182), StringTable.GetString(-1793904347)).Replace(StringTable.GetString(-1793914161), StringTable.GetString(-1793904321)).Replace(StringTable.GetString(-1793914122), StringTable.GetString(-1793904335)).Replace(StringTable.GetString(-1793914152), StringTable.GetString(-1793904373)).Replace(StringTable.GetString(-1793904355), StringTable.GetString(-1793904362)) & SqlText(mm.GetDescHtml())
                 list2 = New List(Of String)
                 list = New List(Of String)
                 i = 6
                 If mm.GetPicFtpUrl() Is Nothing Then
                     mm.SetPicFtpUrl(String.Empty)
                 End If
-                list2.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793862274) & articleid & StringTable.GetString(-1793891016) & AcqR.UploadRule.Typeid & StringTable.GetString(-1793863838) & thvalue & StringTable.GetString(-1793902087) & IIf(mm.GetLitPicAddress().Length > 0, mm.GetPicFtpUrl().Substring(0, mm.GetPicFtpUrl().LastIndexOf(StringTable.GetString(-1793896471)) + 1) & Path.GetFileName(mm.GetLitPicAddress()), IIf(mm.GetPicAddress().Length > 0, mm.GetPicFtpUrl(), content)) & StringTable.GetString(-1793916405) & IIf(AcqR.UploadRule.TagName = StringTable.GetString(-1793914838) OrElse mm.GetTag().Length > 40, String.Empty, mm.GetTag()) & StringTable.GetString(-1793916405) & thvalue & StringTable.GetString(-1793862440) & MysqlField & StringTable.GetString(-1793862484) & mm.GetNick() & StringTable.GetString(-1793865204) & mm.GetSendDate() & StringTable.GetString(-1793865195) & mm.GetSendDate() & StringTable.GetString(-1793901555))
+                list2.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793862274) & articleid & StringTable.GetString(-1793891016) & AcqR.UploadRule.Typeid & StringTable.GetString(-1793863838) & thvalue & StringTable.GetString(-1793902087) & SqlText(IIf(mm.GetLitPicAddress().Length > 0, mm.GetPicFtpUrl().Substring(0, mm.GetPicFtpUrl().LastIndexOf(StringTable.GetString(-1793896471)) + 1) & Path.GetFileName(mm.GetLitPicAddress()), IIf(mm.GetPicAddress().Length > 0, mm.GetPicFtpUrl(), content))) & StringTable.GetString(-1793916405) & IIf(AcqR.UploadRule.TagName = StringTable.GetString(-1793914838) OrElse mm.GetTag().Length > 40, String.Empty, SqlText(mm.GetTag())) & StringTable.GetString(-1793916405) & thvalue & StringTable.GetString(-1793862440) & MysqlField & StringTable.GetString(-1793862484) & SqlText(mm.GetNick()) & StringTable.GetString(-1793865204) & SqlText(mm.GetSendDate()) & StringTable.GetString(-1793865195) & SqlText(mm.GetSendDate()) & StringTable.GetString(-1793901555))
                 list.Add(StringTable.GetString(-1793902113) & cinfo.detail_cat() & StringTable.GetString(-1793862493) & articleid & StringTable.GetString(-1793890968))
 
                 i = 7
-                list2.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793862524) & articleid & StringTable.GetString(-1793865062) & DefaultBody & StringTable.GetString(-1793861689) & mm.GetPrice() & StringTable.GetString(-1793916405) & mm.GetId() & StringTable.GetString(-1793893746))
+                list2.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793862524) & articleid & StringTable.GetString(-1793865062) & DefaultBody & StringTable.GetString(-1793861689) & mm.GetPrice() & StringTable.GetString(-1793916405) & SqlText(mm.GetId()) & StringTable.GetString(-1793893746))
                 list.Add(StringTable.GetString(-1793902113) & cinfo.detail_cat() & StringTable.GetString(-1793861701) & articleid)
 
                 i = 8
@@ -115,7 +115,7 @@ Partial Public Module Runing
                     i = 9
                     For ri = 0 To mm.Rates.Count - 1
                         i = 10
-                        list2.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793861925) & AcqR.UploadRule.Typeid & StringTable.GetString(-1793912127) & articleid & StringTable.GetString(-1793862106) & mm.Rates(ri).Nick & StringTable.GetString(-1793865204) & Format(DateTime.Parse(mm.Rates(ri).Reply), StringTable.GetString(-1793901753)) & StringTable.GetString(-1793862090) & mm.Rates(ri).AppendComment & StringTable.GetString(-1793862138))
+                        list2.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793861925) & AcqR.UploadRule.Typeid & StringTable.GetString(-1793912127) & articleid & StringTable.GetString(-1793862106) & SqlText(mm.Rates(ri).Nick) & StringTable.GetString(-1793865204) & Format(DateTime.Parse(mm.Rates(ri).Reply), StringTable.GetString(-1793901753)) & StringTable.GetString(-1793862090) & SqlText(mm.Rates(ri).AppendComment) & StringTable.GetString(-1793862138))
                     Next
                     list2.Add(StringTable.GetString(-1793894857) & cinfo.detail_cat() & StringTable.GetString(-1793862123) & cinfo.detail_cat() & StringTable.GetString(-1793861159))
 
@@ -143,11 +143,11 @@ Partial Public Module Runing
                     For Each keyData In AcqR.Tags.TagValues
                         i = 14
                         content2 = StringHelper.ConvertText(keyData.Value.TagName)
-                        itemList.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793861198) & keyData.Value.TagName & StringTable.GetString(-1793916405) & content2 & StringTable.GetString(-1793861255) & cinfo.detail_cat() & StringTable.GetString(-1793861322) & keyData.Value.TagName & StringTable.GetString(-1793893746))
-                        itemList.Add(StringTable.GetString(-1793894857) & cinfo.detail_cat() & StringTable.GetString(-1793861353) & keyData.Value.TagCount & StringTable.GetString(-1793861435) & keyData.Value.TagName & StringTable.GetString(-1793890968))
+                        itemList.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793861198) & SqlText(keyData.Value.TagName) & StringTable.GetString(-1793916405) & SqlText(content2) & StringTable.GetString(-1793861255) & cinfo.detail_cat() & StringTable.GetString(-1793861322) & SqlText(keyData.Value.TagName) & StringTable.GetString(-1793893746))
+                        itemList.Add(StringTable.GetString(-1793894857) & cinfo.detail_cat() & StringTable.GetString(-1793861353) & keyData.Value.TagCount & StringTable.GetString(-1793861435) & SqlText(keyData.Value.TagName) & StringTable.GetString(-1793890968))
                         For i2 As Integer = 0 To keyData.Value.ArticleIds().Count - 1
                             i = 15
-                            itemList.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793861464) & cinfo.detail_cat() & StringTable.GetString(-1793861322) & keyData.Value.TagName & StringTable.GetString(-1793861506) & keyData.Value.ArticleIds()(i2) & StringTable.GetString(-1793861517))
+                            itemList.Add(StringTable.GetString(-1793893539) & cinfo.detail_cat() & StringTable.GetString(-1793861464) & cinfo.detail_cat() & StringTable.GetString(-1793861322) & SqlText(keyData.Value.TagName) & StringTable.GetString(-1793861506) & keyData.Value.ArticleIds()(i2) & StringTable.GetString(-1793861517))
 
                         Next
 

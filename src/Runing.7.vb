@@ -55,4 +55,11 @@ Partial Public Module Runing
         Dim result As String = Format(timest, Builder)
         Return result
     End Function
+    ''' <summary>
+    ''' Scraped text as the publishers put it into their SQL: the same replacements that titles get.
+    ''' </summary>
+    Public Function SqlText(ByVal value As String) As String
+        If value Is Nothing Then Return String.Empty
+        Return value.Replace(StringTable.GetString(-1793888212), StringTable.GetString(-1793914212)).Replace(StringTable.GetString(-1793890968), StringTable.GetString(-1793904317)).Replace(StringTable.GetString(-1793893940), StringTable.GetString(-1793893948)).Replace(StringTable.GetString(-1793904300), StringTable.GetString(-1793904340)).Replace(StringTable.GetString(-1793914182), StringTable.GetString(-1793904347)).Replace(StringTable.GetString(-1793914161), StringTable.GetString(-1793904321)).Replace(StringTable.GetString(-1793914122), StringTable.GetString(-1793904335)).Replace(StringTable.GetString(-1793914152), StringTable.GetString(-1793904373)).Replace(StringTable.GetString(-1793904355), StringTable.GetString(-1793904362))
+    End Function
 End Module
