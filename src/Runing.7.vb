@@ -29,8 +29,9 @@ Partial Public Module Runing
         re.Add(StringTable.io(-1793905042), StringTable.io(-1793904996))
         re.Add(StringTable.io(-1793910405), StringTable.io(-1793905050))
         re.Add(StringTable.io(-1793911554), StringTable.io(-1793905031))
-        ' This value is formatted and lowercased now, not in the final Format call.
-        re.Add(StringTable.io(-1793905038), Format(timest, StringTable.io(-1793905078)).ToLower())
+        ' This value is formatted and lowercased now, and quoted like the others so the final Format
+        ' call copies it as it is.
+        re.Add(StringTable.io(-1793905038), StringTable.io(-1793890968) & Format(timest, StringTable.io(-1793905078)).ToLower() & StringTable.io(-1793890968))
         re.Add(StringTable.io(-1793905085), StringTable.io(-1793905078))
         re.Add(StringTable.io(-1793905061), StringTable.io(-1793905069))
         re.Add(StringTable.io(-1793905109), StringTable.io(-1793905117))
@@ -40,9 +41,7 @@ Partial Public Module Runing
         re.Add(StringTable.io(-1793913990), StringTable.io(-1793905130))
         Dim pSNet = FormatStr.ToCharArray
         Dim Builder As String = String.Empty
-        ' A Byte counter cannot go past 255, so a format string longer than 256 characters
-        ' overflows.
-        Dim i As Byte
+        Dim i As Integer
         For i = 0 To UBound(pSNet)
             If re.ContainsKey(pSNet(i)) Then
                 Builder = Builder + re(pSNet(i))
