@@ -54,8 +54,9 @@ Partial Public Module Runing
             Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":创建采集分类成功", CategoryNum)
             SQL = "SELECT Top 1 TreeNo FROM " & PageModel.TableName & " WHERE ObjciType=8 and B_Hide=1"
             TaleD = m_Website.ExecuteQuery(SQL, m_treeid, False)
-            ' A non-empty m_treeid after this query is treated as a failure and stops the upload.
-            If m_treeid.Length > 0 Then
+            ' A non-empty m_treeid or no album row after this query is treated as a failure and stops
+            ' the upload.
+            If m_treeid.Length > 0 OrElse TaleD Is Nothing OrElse TaleD.Rows.Count = 0 Then
                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
                 Exit Sub
             End If
@@ -66,6 +67,7 @@ Partial Public Module Runing
             Dim NowCount As Integer
             For Each Eitem In AcqR.Records
                 NowCount += 1
+                icont = NowCount
                 ' NowCount counts skipped records too, so progress reaches 100%. Only accepted
                 ' records take a serial: last D_Data 120 with the second of three records rejected
                 ' gives serials 121 and 122.
