@@ -201,7 +201,7 @@ Partial Module Runing
                     End If
 
                     ' The dated remote folder is created once per batch, before any upload.
-                    MakeDir(WebInterface.Interface.GetValidAddress & RemoteBaseFolder.Substring(1), WebInterface.Interface.UserName, WebInterface.Interface.Pwd, String.Empty, False)
+                    MakeDir(WebInterface.Interface.GetValidAddress & IIf(RemoteBaseFolder.StartsWith("/"), RemoteBaseFolder.Substring(1), RemoteBaseFolder), WebInterface.Interface.UserName, WebInterface.Interface.Pwd, String.Empty, False)
 
                     For j As Integer = 0 To TempFileAddress(h).Count - 1
 
@@ -213,7 +213,7 @@ Partial Module Runing
                                 If IO.File.Exists(TempLocalImagePath) Then
                                     img = System.Drawing.Image.FromStream(New IO.FileStream(TempLocalImagePath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite), False, False)
                                 Else
-                                    img = New System.Drawing.Bitmap(System.Net.WebRequest.Create(TempFileAddress(h)(j)(1)).GetResponse.GetResponseStream)
+                                    img = New System.Drawing.Bitmap(New MemoryStream(New System.Net.WebClient().DownloadData(TempFileAddress(h)(j)(1))))
                                 End If
 
 
@@ -243,7 +243,7 @@ Partial Module Runing
                                     newSize.Y = img.Height
                                 End If
                             Else
-                                If img.Height > Size.Y Then
+                                If Size.Y > 0 AndAlso img.Height > Size.Y Then
                                     newSize.X = (Size.Y / img.Height) * img.Width
                                     newSize.Y = Size.Y
                                 Else
@@ -266,7 +266,7 @@ Partial Module Runing
                                 ' The original is saved under its remote file name, so a later
                                 ' thumbnail entry can reuse it. Its file size and dimensions come
                                 ' from this local copy.
-                                k = New System.Drawing.Bitmap(System.Net.WebRequest.Create(TempFileAddress(h)(j)(1)).GetResponse.GetResponseStream)
+                                k = New System.Drawing.Bitmap(New MemoryStream(New System.Net.WebClient().DownloadData(TempFileAddress(h)(j)(1))))
                                 TempLocalImage = Path.Combine(Application.StartupPath, "TempImage", Path.GetFileName(TempFileAddress(h)(j)(2)))
                                 k.Save(TempLocalImage)
                                 With AcqR.Records(CInt(TempFileAddress(h)(j)(0)))

@@ -137,8 +137,8 @@ Partial Module Runing
                 '得到了文件名列表和服务器列表列表数组 ，可以开始上传了。。
                 那个上传账号.SendCommand(StringTable.io(-1793860779) & String.Join(vbTab, MainCommand(i).ToArray) & StringTable.io(-1793907555), ErrInfo0)
                 ' Both an empty reply and the one listed reply count as a failed submission.
-                ' Either one switches this batch to local download and FTP upload.
-                If ErrInfo0.Length = 0 OrElse ErrInfo0 = StringTable.io(-1793860819) Then
+                ' Either one switches this batch to local download and FTP upload, when it is armed.
+                If ifRtryC AndAlso (ErrInfo0.Length = 0 OrElse ErrInfo0 = StringTable.io(-1793860819)) Then
                     Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片提交申请上传失败，将尝试本地上传")
                     RtryNumber = -1
                     '首先创建临时图片文件夹位置
@@ -165,7 +165,7 @@ Partial Module Runing
                         Try
                             ' Any download or decode error leaves ImgUrl as Nothing. The record is
                             ' then marked PicDownloadFailed instead of aborting the batch.
-                            ImgUrl = New Bitmap(WebRequest.Create(AddImgsToRecord2(i)(j)(1)).GetResponse.GetResponseStream)
+                            ImgUrl = New Bitmap(New MemoryStream(New WebClient().DownloadData(AddImgsToRecord2(i)(j)(1))))
                         Catch ex As Exception
                         End Try
                         If ImgUrl Is Nothing Then
@@ -186,7 +186,7 @@ Partial Module Runing
                                     NewSize.Y = ImgUrl.Height
                                 End If
                             Else
-                                If ImgUrl.Height > ImgSize.Y Then
+                                If ImgSize.Y > 0 AndAlso ImgUrl.Height > ImgSize.Y Then
                                     NewSize.X = CInt(ImgSize.Y / ImgUrl.Height * ImgUrl.Width)
                                     NewSize.Y = ImgSize.Y
                                 Else

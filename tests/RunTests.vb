@@ -78,6 +78,31 @@ Public Class RunTests
     End Sub
 
     <Fact>
+    Public Sub WhenTheImageHelperFailsImagesAreFetchedHereIntoTheMediaFolder()
+        ' No image helper answers on this host, so the pictures are fetched and thumbnailed here.
+        Const Site As String = "http://nohelper.cms.test/"
+        Dim form = FreshStart(SiteEntry(Site, "cms_phpcms", "v9"))
+        Dim task = MakeTask(form, "蘑菇街", "cat=1&q=", Site)
+        task.PidAcquisition = New Dictionary(Of String, String) From {{"num", "1"}}
+        Dim result = Runing.GetData_S8(task)
+        Runing.AppInfo.ThumbnailCases("原图") = New Runing.ApplicationData.ThumbnailCase("原图", New Point(0, 0))
+        result.UploadRule.LitPicName("原图")
+        Dim media = "up" & Now.Ticks
+        result.UploadRule.MediasDir(media)
+        Runing.MakeDir("ftp://127.0.0.1/" & media, "cms", "cms", String.Empty, True)
+        Answering(Sub() Runing.DownLoadFile(result))
+        Assert.NotEmpty(result.Records)
+        ' Every picture was fetched, and the dated folder made under the media directory.
+        Assert.All(result.Records, Sub(r) Assert.NotEqual(Runing.AcquisitionResult.AcquisitionErrInfo.FailCreateFolder, r.GetAcquisitionInfo()))
+        Dim list = Net.FtpWebRequest.Create("ftp://127.0.0.1/" & media & "/")
+        list.Method = Net.WebRequestMethods.Ftp.ListDirectory
+        list.Credentials = New Net.NetworkCredential("cms", "cms")
+        Using reader As New StreamReader(list.GetResponse().GetResponseStream())
+            Assert.Contains(Format(Now, "yyyy-MM-dd"), reader.ReadToEnd())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub AitaobaoPagesBecomeRecords()
         Dim form = FreshStart(Dede)
         Dim task = MakeTask(form, "艾淘宝", "")
