@@ -65,7 +65,7 @@ Partial Public Module Runing
         If dtb Is Nothing OrElse dtb.Rows.Count = 0 Then MessageBox.Show("没有获取到此网站的分类信息，无法完成选择，请先检查网站地址是否正确，这个网站是否可正常登陆", "提示", MessageBoxButtons.OK, MessageBoxIcon.Error) : Exit Sub
         Select Case g.aki
             Case Website.SystemType.DedeCMS : SetDEDEArcType(dtb, _collector.GetRuleTree.Nodes, 0)
-            Case Website.SystemType.WordPress
+            Case Website.SystemType.WordPress : SetWordPressArcType(dtb, _collector.GetRuleTree.Nodes, 0)
             Case Website.SystemType.Fangwei : SetFangweiArcType(dtb, _collector.GetRuleTree.Nodes, 0)
             Case Website.SystemType.DisCuz : SetDiscuzArcType(dtb, _collector.GetRuleTree.Nodes, 0)
             Case Website.SystemType.PhpWind : SetPHPWindArcType(dtb, _collector.GetRuleTree.Nodes, 0)
@@ -159,9 +159,12 @@ Partial Public Module Runing
         End If
         Exit Sub
     End Sub
+    ''' <summary>
+    ''' Parent column favo_id, as in SetDEDEArcType, id XPath, text name.
+    ''' </summary>
     Public Sub SetWordPressArcType(ByVal dtb As DataTable, ByRef Nodes As TreeNodeCollection, ByVal reid As Integer)
         Dim adr() As DataRow
-        adr = dtb.Select("XPath=" & reid, "favo_id")
+        adr = dtb.Select("favo_id=" & reid, "favo_id")
         If Not (adr Is Nothing OrElse adr.Length <= 0) Then
             For i As Integer = 0 To UBound(adr)
                 Dim Rtn As New TreeNode(adr(i).Item("name"))

@@ -199,6 +199,22 @@ Public Class SiteCategoryTests
     End Sub
 
     <Fact>
+    Public Sub WordPressCategoriesNestUnderTheirParents()
+        Dim t As New DataTable
+        t.Columns.Add("favo_id", GetType(Integer))
+        t.Columns.Add("name", GetType(String))
+        t.Columns.Add("XPath", GetType(Integer))
+        t.Rows.Add(0, "资讯", 1)
+        t.Rows.Add(1, "服饰", 2)
+        t.Rows.Add(0, "美妆", 3)
+        Dim tree As New TreeView
+        Runing.SetWordPressArcType(t, tree.Nodes, 0)
+        Assert.Equal(2, tree.Nodes.Count)
+        Assert.Equal("服饰", tree.Nodes("资讯").Nodes(0).Text)
+        Assert.Equal(2, tree.Nodes("资讯").Nodes(0).Tag)
+    End Sub
+
+    <Fact>
     Public Sub AnUnreachableSiteGivesNoCategoriesAndSaysWhy()
         FreshStart(SiteEntry("http://gone.cms.test/", "no_such_db"))
         Dim err As String = String.Empty
