@@ -21,7 +21,7 @@ Public Module CmsSite
         Public TableEnd As String
         Public IdCols, ParentCols, NameCols As String()
         Public OutParent, OutName, OutId As String   ' OutParent Nothing: no parent column
-        Public ParentIsFavo As Boolean                ' DedeCMS: favo_id is the parent
+        Public ParentIsFavo As Boolean                ' DedeCMS, WordPress: favo_id is the parent
     End Class
 
     Private ReadOnly Kinds As Kind() = {
@@ -30,7 +30,7 @@ Public Module CmsSite
                        .Matches = Function(r) r.Path = "/plus/carbuyaction.php" AndAlso r.Arg("fmdo") = "user" AndAlso
                                               r.Arg("dopost").StartsWith("getSortList") AndAlso r.Args.ContainsKey("ChannelID")},
         New Kind With {.Type = 2, .TableEnd = "terms", .IdCols = {"term_id", "id"}, .ParentCols = {}, .NameCols = {"name"},
-                       .OutParent = Nothing, .OutName = "name", .OutId = "XPath",
+                       .OutParent = "favo_id", .OutName = "name", .OutId = "XPath", .ParentIsFavo = True,
                        .Matches = Function(r) r.Path = "/wp-admin/post.php" AndAlso r.Args.ContainsKey("post") AndAlso r.Arg("action").EndsWith("edit")},
         New Kind With {.Type = 3, .TableEnd = "fanwe_deal_cate", .IdCols = {"id"}, .ParentCols = {"pid", "parent_id"}, .NameCols = {"name", "title"},
                        .OutParent = "catOrder", .OutName = "catName", .OutId = "catID",
