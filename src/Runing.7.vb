@@ -29,8 +29,9 @@ Partial Public Module Runing
         re.Add(StringTable.io(-1793905042), StringTable.io(-1793904996))
         re.Add(StringTable.io(-1793910405), StringTable.io(-1793905050))
         re.Add(StringTable.io(-1793911554), StringTable.io(-1793905031))
-        ' This value is formatted and lowercased now, not in the final Format call.
-        re.Add(StringTable.io(-1793905038), Format(timest, StringTable.io(-1793905078)).ToLower())
+        ' This value is formatted and lowercased now, and quoted like the others so the final Format
+        ' call copies it as it is.
+        re.Add(StringTable.io(-1793905038), StringTable.io(-1793890968) & Format(timest, StringTable.io(-1793905078)).ToLower() & StringTable.io(-1793890968))
         re.Add(StringTable.io(-1793905085), StringTable.io(-1793905078))
         re.Add(StringTable.io(-1793905061), StringTable.io(-1793905069))
         re.Add(StringTable.io(-1793905109), StringTable.io(-1793905117))
@@ -40,9 +41,7 @@ Partial Public Module Runing
         re.Add(StringTable.io(-1793913990), StringTable.io(-1793905130))
         Dim pSNet = FormatStr.ToCharArray
         Dim Builder As String = String.Empty
-        ' A Byte counter cannot go past 255, so a format string longer than 256 characters
-        ' overflows.
-        Dim i As Byte
+        Dim i As Integer
         For i = 0 To UBound(pSNet)
             If re.ContainsKey(pSNet(i)) Then
                 Builder = Builder + re(pSNet(i))
@@ -54,5 +53,12 @@ Partial Public Module Runing
         ' still replaced.
         Dim result As String = Format(timest, Builder)
         Return result
+    End Function
+    ''' <summary>
+    ''' Scraped text as the publishers put it into their SQL: the same replacements that titles get.
+    ''' </summary>
+    Public Function SqlText(ByVal value As String) As String
+        If value Is Nothing Then Return String.Empty
+        Return value.Replace(StringTable.GetString(-1793888212), StringTable.GetString(-1793914212)).Replace(StringTable.GetString(-1793890968), StringTable.GetString(-1793904317)).Replace(StringTable.GetString(-1793893940), StringTable.GetString(-1793893948)).Replace(StringTable.GetString(-1793904300), StringTable.GetString(-1793904340)).Replace(StringTable.GetString(-1793914182), StringTable.GetString(-1793904347)).Replace(StringTable.GetString(-1793914161), StringTable.GetString(-1793904321)).Replace(StringTable.GetString(-1793914122), StringTable.GetString(-1793904335)).Replace(StringTable.GetString(-1793914152), StringTable.GetString(-1793904373)).Replace(StringTable.GetString(-1793904355), StringTable.GetString(-1793904362))
     End Function
 End Module
