@@ -1,4 +1,4 @@
-Imports System.Management
+﻿Imports System.Management
 Imports System.Security.Cryptography
 Imports System.Web
 Imports System.Threading
@@ -295,9 +295,10 @@ Partial Public Module Runing
             Exit Sub
         End If
         If Task IsNot Nothing Then
-            ' A row index of -1 means the row is not in the grid, for example because it was
-            ' removed. Writing to it would affect nothing visible.
-            If Task.GetListRow().Index = -1 Then
+            ' A row index of -1, or no grid, means the row is not in the grid, for example because
+            ' it was removed (Mono keeps the index of a cleared row). Writing to it would affect
+            ' nothing visible.
+            If Task.GetListRow().Index = -1 OrElse Task.GetListRow().DataGridView Is Nothing Then
                 Exit Sub
             End If
             Task.GetListRow().Cells(_collector.GetProgressColumn().Name).Value = Task.GetState().ToString()

@@ -60,6 +60,8 @@ Public Class TaskTests
         Runing.Missions("乙").SetState(Runing.MissionState.采集中)
         Runing.ChangeState(Runing.Missions("乙"))
         Assert.Equal("采集中", c.GetPageGrid().Rows(0).Cells(c.GetProgressColumn().Index).Value)
+        ' A task of another site, out of view, changes state without touching the grid.
+        Runing.ChangeState(Runing.Missions("甲"))
         c.GetConfigTree().SelectedNode = c.GetConfigTree().Nodes("任务列表")
         Assert.Equal(2, c.GetPageGrid().Rows.Count)
     End Sub
