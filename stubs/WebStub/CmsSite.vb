@@ -1,7 +1,7 @@
 ' Stand-in web server for tests and manual runs (WebStub); not part of the program.
 ' The own endpoints of the CMS sites listed in data\sites.txt ("host|database"), answered from
 ' that site's MariaDB database on 127.0.0.1 (user cms, password cms; see stubs/cms.sql):
-'  - the category list of each system type (the paths of GetCategory, Runing.14.vb), as a
+'  - the category list of each system type (the paths of GetCategory, Runing.CategoryTrees.vb), as a
 '    DataTable written with its schema (table "category") that DataSet.ReadXml reads back,
 '    with the columns the Set*ArcType tree builders read, plus favo_id, which they all sort by;
 '  - the image helper GET /getpic.php?urls=<items joined by "|">&do=down, answering a JSON
