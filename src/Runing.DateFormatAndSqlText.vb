@@ -39,14 +39,14 @@ Partial Public Module Runing
         re.Add(StringTable.io(-1793905117), StringTable.io(-1793905140))
         re.Add(StringTable.io(-1793905147), StringTable.io(-1793905123))
         re.Add(StringTable.io(-1793913990), StringTable.io(-1793905130))
-        Dim pSNet = FormatStr.ToCharArray
+        Dim formatChars = FormatStr.ToCharArray
         Dim Builder As String = String.Empty
         Dim i As Integer
-        For i = 0 To UBound(pSNet)
-            If re.ContainsKey(pSNet(i)) Then
-                Builder = Builder + re(pSNet(i))
+        For i = 0 To UBound(formatChars)
+            If re.ContainsKey(formatChars(i)) Then
+                Builder = Builder + re(formatChars(i))
             Else
-                Builder = Builder + pSNet(i)
+                Builder = Builder + formatChars(i)
             End If
         Next
         ' Copied characters are also read by Format, so any that are .NET pattern characters are
