@@ -37,30 +37,30 @@ Partial Public Module Runing
             ' The row with the highest D_Data among 类型=1 rows gives the last serial number, and
             ' new records continue from it.
             Dim SQL As String = "SELECT Top 1 * FROM " & PageModel.TableName & " where 类型=1 order by D_Data desc" '得到最大的顺序号
-            Dim TaleD As DataTable = m_Website.ExecuteQuery(SQL, m_treeid, False)
+            Dim resultTable As DataTable = m_Website.ExecuteQuery(SQL, m_treeid, False)
             ' The table must hold at least one 类型=1 row, or the run stops here.
-            If TaleD Is Nothing OrElse TaleD.Rows.Count = 0 Then
+            If resultTable Is Nothing OrElse resultTable.Rows.Count = 0 Then
                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
                 Exit Sub
             End If
             Dim Seriencode As Integer
             ' A null D_Data restarts numbering, so the first uploaded record gets serial 1.
-            If IsDBNull(TaleD.Rows(0).Item("D_Data")) Then
+            If IsDBNull(resultTable.Rows(0).Item("D_Data")) Then
                 Seriencode = 0
             Else
-                Seriencode = CType(TaleD.Rows(0).Item("D_Data"), Integer)
+                Seriencode = CType(resultTable.Rows(0).Item("D_Data"), Integer)
             End If
-            TaleD.Dispose()
+            resultTable.Dispose()
             Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":创建采集分类成功", CategoryNum)
             SQL = "SELECT Top 1 TreeNo FROM " & PageModel.TableName & " WHERE ObjciType=8 and B_Hide=1"
-            TaleD = m_Website.ExecuteQuery(SQL, m_treeid, False)
+            resultTable = m_Website.ExecuteQuery(SQL, m_treeid, False)
             ' A non-empty m_treeid or no album row after this query is treated as a failure and stops
             ' the upload.
-            If m_treeid.Length > 0 OrElse TaleD Is Nothing OrElse TaleD.Rows.Count = 0 Then
+            If m_treeid.Length > 0 OrElse resultTable Is Nothing OrElse resultTable.Rows.Count = 0 Then
                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
                 Exit Sub
             End If
-            Dim albumNo As String = CType(TaleD.Rows(0).Item(0), String)
+            Dim albumNo As String = CType(resultTable.Rows(0).Item(0), String)
             Dim HadTag As Boolean = AcqR.UploadRule.TagName.Length > 0
             Dim InterfaceLS As New List(Of ImportRow)()
             Dim TotalInt As Integer = AcqR.Records.Count
