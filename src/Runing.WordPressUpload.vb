@@ -21,8 +21,7 @@ Partial Public Module Runing
             ' When the task carries no site interface, one is built from the upload rule's
             ' database setting.
             If m_Website Is Nothing Then '如果没有传递变量，则新建一个
-                Dim Tem As String = AcqR.UploadRule.Database
-                m_Website = New Website(Tem, String.Empty, Nothing)
+                m_Website = New Website(AcqR.UploadRule.Database, String.Empty, Nothing)
             End If
             If m_Website.IsLogin = False Then
                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
