@@ -160,7 +160,7 @@ Partial Public Module Runing
                                 Case 公共.Website.CMSTYPE.DZ
                                     Dz_UpLoadData(poesjk)
                                     Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始描绘缩略图.........")
-                                    DwonLoadLitPicFoDz(poesjk)
+                                    DownloadDiscuzThumbnails(poesjk)
                                 Case 公共.Website.CMSTYPE.PHPCMS
                                     PhpCMS_UpLoadData(poesjk)
                                 Case 公共.Website.CMSTYPE.wordpress    '上传到wordpress
@@ -268,7 +268,7 @@ Partial Public Module Runing
                             Case 公共.Website.CMSTYPE.DZ
                                 Dz_UpLoadData(poesjk)
                                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "开始描绘缩略图.........")
-                                DwonLoadLitPicFoDz(poesjk)
+                                DownloadDiscuzThumbnails(poesjk)
                             Case 公共.Website.CMSTYPE.PHPCMS
 
                                 PhpCMS_UpLoadData(poesjk)

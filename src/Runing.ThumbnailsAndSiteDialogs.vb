@@ -8,7 +8,7 @@ Partial Module Runing
     ''' </summary>
     ''' <param name="AcqR"></param>
     ''' <remarks></remarks>
-    Public Sub DwonLoadLitPicFoDz(ByVal AcqR As AcquisitionResult)
+    Public Sub DownloadDiscuzThumbnails(ByVal AcqR As AcquisitionResult)
 
         Dim Acqindex%
         Dim RecordIndex%
