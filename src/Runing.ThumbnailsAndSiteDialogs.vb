@@ -21,7 +21,7 @@ Partial Module Runing
         Dim RtryNumber%
         Dim ErrNumber% = 0
         Dim SuccNumber% = 0
-        Dim ifRtryC As Boolean = False
+        Dim useFtpFallback As Boolean = False
         '命令集合
         Dim MainCommand As Generic.List(Of Generic.List(Of String))
         Dim AddImgsToRecord As Generic.List(Of String())
@@ -45,7 +45,7 @@ Partial Module Runing
             ' password are all non-empty.
             If 那个上传账号.Config.GetRemoteRoot.Length > 0 AndAlso 那个上传账号.Config.GetFtpPassword IsNot Nothing AndAlso 那个上传账号.Config.GetFtpPassword.Length > 0 _
                 AndAlso 那个上传账号.Config.GetFtpUser IsNot Nothing AndAlso 那个上传账号.Config.GetFtpUser.Length > 0 Then
-                ifRtryC = True
+                useFtpFallback = True
             End If
             CommandTest = New Generic.List(Of String)
             真正的上传地址 = AcqR.UploadRule.MediasDir & StringTable.io(-1793861023) '临时定个主目录  以后调用配置文件
@@ -63,9 +63,9 @@ Partial Module Runing
                 Rec2.SetLitPicAddress(真正的上传地址 & "/" & ImgFileName)
             Next
             AddImgsToRecord = Nothing
-            If ifRtryC Then
+            If useFtpFallback Then
                 ' This list stays Nothing unless the fallback is armed. Every use of it must sit
-                ' behind ifRtryC.
+                ' behind useFtpFallback.
                 AddImgsToRecord = New Generic.List(Of String())
             End If
             For Acqindex = 0 To AcqR.Records.Count - 1
@@ -87,7 +87,7 @@ Partial Module Runing
                     End If
                     CommandTest.Add("$" & Acqindex & "$" & Rec.GetPicUrl() & "$" & Rec.GetLitPicAddress() & "$" & Crume & "$")
                     '添加批处理
-                    If ifRtryC Then
+                    If useFtpFallback Then
                         ' The item holds the record index, the source picture URL and the FTP
                         ' target. The target is the remote root plus the thumbnail address with
                         ' one leading "/" or "\" removed, so the join does not double the
@@ -110,7 +110,7 @@ Partial Module Runing
                     CList.AddRange(CommandTest.ToArray) '列表移动
                     CommandTest.Clear() '当前列表清空
                     MainCommand.Add(CList) '需要上传的用一个大数组包含
-                    If ifRtryC Then
+                    If useFtpFallback Then
                         Dim BList As New Generic.List(Of String())
                         BList.AddRange(AddImgsToRecord.ToArray) '列表移动
                         AddImgsToRecord.Clear() '当前列表清空
@@ -122,7 +122,7 @@ Partial Module Runing
                     CList.AddRange(CommandTest.GetRange(0, DownImageQuantity).ToArray) '列表移动
                     CommandTest.RemoveRange(0, DownImageQuantity) '移出已取的部分
                     MainCommand.Add(CList) '需要上传的用一个大数组包含
-                    If ifRtryC Then
+                    If useFtpFallback Then
                         Dim BList As New Generic.List(Of String())
                         BList.AddRange(AddImgsToRecord.GetRange(0, DownImageQuantity).ToArray) '列表移动
                         AddImgsToRecord.RemoveRange(0, DownImageQuantity) '移出已取的部分
@@ -138,7 +138,7 @@ Partial Module Runing
                 那个上传账号.SendCommand(StringTable.io(-1793860779) & String.Join(vbTab, MainCommand(i).ToArray) & StringTable.io(-1793907555), ErrInfo0)
                 ' Both an empty reply and the one listed reply count as a failed submission.
                 ' Either one switches this batch to local download and FTP upload, when it is armed.
-                If ifRtryC AndAlso (ErrInfo0.Length = 0 OrElse ErrInfo0 = StringTable.io(-1793860819)) Then
+                If useFtpFallback AndAlso (ErrInfo0.Length = 0 OrElse ErrInfo0 = StringTable.io(-1793860819)) Then
                     Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片提交申请上传失败，将尝试本地上传")
                     RtryNumber = -1
                     '首先创建临时图片文件夹位置
