@@ -346,31 +346,31 @@ Partial Module Runing
     ''' <param name="Domn"></param>
     ''' <remarks></remarks>
     Public Sub 获取网站分类(ByVal Domn As String)
-        Dim TmpWebType As 公共.Website = Nothing
+        Dim fetchedSite As 公共.Website = Nothing
         Dim ErrInfo0$ = String.Empty
-        Dim tm1 As DataTable = GetCategory(Domn, TmpWebType, ErrInfo0)
+        Dim categoryTable As DataTable = GetCategory(Domn, fetchedSite, ErrInfo0)
         If ErrInfo0.Length = 0 Then
             If _categoryCache Is Nothing Then _categoryCache = New Dictionary(Of String, CategoryCache)
             ' The first fetched table stays in the session cache. Later fetches only refresh
             ' _categories.
             If Not _categoryCache.ContainsKey(Domn) Then
-                _categoryCache.Add(Domn, New CategoryCache With {.Table = tm1, .Site = TmpWebType})
+                _categoryCache.Add(Domn, New CategoryCache With {.Table = categoryTable, .Site = fetchedSite})
             End If
             '处理缓存情况
             If Not _categories.MyDomainCategory.ContainsKey(Domn) Then
                 ' A new entry stores the CMS type. An existing entry only has its table replaced
                 ' and keeps its stored type.
-                _categories.MyDomainCategory.Add(Domn, New Categorys.DomCat(tm1, TmpWebType.aki))
+                _categories.MyDomainCategory.Add(Domn, New Categorys.DomCat(categoryTable, fetchedSite.aki))
                 _categories.Save2()
             Else
-                _categories.MyDomainCategory(Domn).Dtb = tm1
+                _categories.MyDomainCategory(Domn).Dtb = categoryTable
                 _categories.Save2()
             End If
             ' An empty table is still saved and passed on, with a message attached.
-            If tm1.Rows.Count = 0 Then ErrInfo0 = "未能获取不到该类信息,程序将不会巨自动更新该分类信息。"
+            If categoryTable.Rows.Count = 0 Then ErrInfo0 = "未能获取不到该类信息,程序将不会巨自动更新该分类信息。"
         End If
         ' The result is passed to the form even when ErrInfo0 is set. Invoke blocks this worker
         ' until the form has loaded it.
-        _collector.Invoke(New CategoryLoadHandler(AddressOf 加载网站分类), tm1, TmpWebType, ErrInfo0)
+        _collector.Invoke(New CategoryLoadHandler(AddressOf 加载网站分类), categoryTable, fetchedSite, ErrInfo0)
     End Sub
 End Module
