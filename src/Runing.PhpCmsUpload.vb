@@ -15,7 +15,7 @@ Partial Public Module Runing
         Dim ws As Website
         Dim categoryid As String
         Dim articleid As Integer
-        Dim itemid As Boolean
+        Dim hasTags As Boolean
         Dim is_success As Boolean
         Dim MysqlField As String
         Dim articleList As List(Of ImportRow)
@@ -64,7 +64,7 @@ Partial Public Module Runing
 
             i = 3
             Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902868), ThraedID)
-            itemid = AcqR.UploadRule.TagName.Length > 0
+            hasTags = AcqR.UploadRule.TagName.Length > 0
             articleList = New List(Of ImportRow)
             CountSum = AcqR.Records.Count
             For Each mm In AcqR.Records
@@ -124,7 +124,7 @@ Partial Public Module Runing
                 articleList.Add(New ImportRow(Join(list2.ToArray(), StringTable.GetString(-1793903238)), Join(list.ToArray(), StringTable.GetString(-1793903238))))
                 mm.SetTotalId(articleid)
 
-                If itemid Then
+                If hasTags Then
 
                     AcqR.Tags.AddTag(mm.GetTag(), articleid)
                 End If
@@ -137,7 +137,7 @@ Partial Public Module Runing
             If is_success Then
 
                 i = 13
-                If itemid Then
+                If hasTags Then
 
                     Dim itemList As New List(Of String)
                     For Each keyData In AcqR.Tags.TagValues
