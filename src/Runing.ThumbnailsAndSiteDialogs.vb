@@ -75,17 +75,17 @@ Partial Module Runing
                 Dim Rec As AcquisitionResult.Record = AcqR.Records(Acqindex)
                 If AppInfo.ThumbnailCases.ContainsKey(AcqR.UploadRule.LitPicName) Then
                     ImgSize = AppInfo.ThumbnailCases(AcqR.UploadRule.LitPicName).GetSize()
-                    Dim Crume$ = String.Empty
+                    Dim sizePart$ = String.Empty
                     ' A width limit takes precedence over a height limit. With neither set, the
                     ' size part of the command is empty.
                     If ImgSize.X > 0 Then
-                        Crume = "^" & ImgSize.X
+                        sizePart = "^" & ImgSize.X
                     Else
                         If ImgSize.Y > 0 Then
-                            Crume = "$" & ImgSize.Y
+                            sizePart = "$" & ImgSize.Y
                         End If
                     End If
-                    CommandTest.Add("$" & Acqindex & "$" & Rec.GetPicUrl() & "$" & Rec.GetLitPicAddress() & "$" & Crume & "$")
+                    CommandTest.Add("$" & Acqindex & "$" & Rec.GetPicUrl() & "$" & Rec.GetLitPicAddress() & "$" & sizePart & "$")
                     '添加批处理
                     If useFtpFallback Then
                         ' The item holds the record index, the source picture URL and the FTP
