@@ -118,7 +118,7 @@ Partial Public Module Runing
                 If isRealtag = True Then
                     AcqR.Tags.Add(rd.GetTag(), MaxID)
                 End If
-                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(CDbl(rdkdj / al), StringTable.GetString(-1793903265)), Threadid)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(rdkdj / al, StringTable.GetString(-1793903265)), Threadid)
 
             Next
 
