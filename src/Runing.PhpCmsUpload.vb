@@ -34,9 +34,7 @@ Partial Public Module Runing
         Try
             ws = AcqR.Task.WebInterface
             If ws Is Nothing Then
-                Dim ue As String = AcqR.UploadRule.Database
-                Dim rebody As String = String.Empty
-                ws = New Website(ue, rebody, Nothing)
+                ws = New Website(AcqR.UploadRule.Database, String.Empty, Nothing)
             End If
             If Not ws.Logined Then
                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902778))
