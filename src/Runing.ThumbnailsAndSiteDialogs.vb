@@ -33,8 +33,7 @@ Partial Module Runing
         ' When the task has no account, one is built from the upload rule's database.
         Dim 那个上传账号 As 公共.Website = AcqR.Task.WebInterface
         If 那个上传账号 Is Nothing Then
-            Dim Errthink$ = String.Empty
-            那个上传账号 = New 公共.Website(AcqR.UploadRule.Database, Errthink, Nothing) '如果已有注册账号则和Form1-添加网址 添加以一样的。。
+            那个上传账号 = New 公共.Website(AcqR.UploadRule.Database, String.Empty, Nothing) '如果已有注册账号则和Form1-添加网址 添加以一样的。。
         End If
         ' With no usable account, the records are cleared, not marked as errors.
         If Not 那个上传账号.IsValid Then
