@@ -161,9 +161,9 @@ Partial Module Runing
                 ' The local download and FTP upload fallback runs only when full credentials
                 ' exist.
                 If str.Length > 0 AndAlso str <> My.Resources.FtpConnectionFailure Then
-                    Dim hashs As ResponseParser = New ResponseParser(str)
+                    Dim parser As ResponseParser = New ResponseParser(str)
 
-                    Dim deserial As ArrayList = hashs.DeserializeArray()
+                    Dim deserial As ArrayList = parser.DeserializeArray()
 
                     For Each key As Hashtable In deserial
 
