@@ -193,12 +193,12 @@ Partial Module Runing
                                     NewSize.Y = ImgUrl.Height
                                 End If
                             End If
-                            Dim imdm As Bitmap = New Bitmap(ImgUrl, NewSize.X, NewSize.Y)
+                            Dim thumbnail As Bitmap = New Bitmap(ImgUrl, NewSize.X, NewSize.Y)
                             ' Only the file name is kept locally, e.g. "345.jpg". Files from
                             ' different folders with the same id would share one temp path.
                             tmpLocUrl = Application.StartupPath & "\Mytemp\" & Path.GetFileName(AddImgsToRecord2(i)(j)(2))
-                            imdm.Save(tmpLocUrl)
-                            imdm.Dispose()
+                            thumbnail.Save(tmpLocUrl)
+                            thumbnail.Dispose()
                             ImgUrl.Dispose()
                             Try
                                 Dim WebClient1 As New UploadClient
