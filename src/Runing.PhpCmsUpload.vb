@@ -10,7 +10,7 @@ Partial Public Module Runing
 #Region "PhpCms内容上传函数"
     '上传采集结果到网站，传入参数为采集结果
     Public Sub PhpCMS_UpLoadData(ByVal AcqR As AcquisitionResult)
-        Dim i, ThraedID, LineCount, CountSum As Integer
+        Dim i, progressLine, LineCount, CountSum As Integer
         Dim tablePage As DataTable
         Dim ws As Website
         Dim categoryid As String
@@ -41,8 +41,8 @@ Partial Public Module Runing
                 Return
             End If
             i = 1
-            ThraedID = -1
-            ThraedID = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), ThraedID)
+            progressLine = -1
+            progressLine = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), progressLine)
             categoryid = String.Empty
             Dim cinfo As ApplicationData.DataBaseConfig = ws.GetCategoryinfo
             Dim caturl As String = StringTable.GetString(-1793902813) & cinfo.detail_cat() & StringTable.GetString(-1793862234)
@@ -61,7 +61,7 @@ Partial Public Module Runing
             tablePage.Dispose()
 
             i = 3
-            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902868), ThraedID)
+            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902868), progressLine)
             hasTags = AcqR.UploadRule.TagName.Length > 0
             articleList = New List(Of ImportRow)
             CountSum = AcqR.Records.Count
@@ -126,7 +126,7 @@ Partial Public Module Runing
 
                     AcqR.Tags.AddTag(mm.GetTag(), articleid)
                 End If
-                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(LineCount / CountSum, StringTable.GetString(-1793903265)), ThraedID)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(LineCount / CountSum, StringTable.GetString(-1793903265)), progressLine)
             Next
 
             i = 12
