@@ -27,10 +27,10 @@ Partial Public Module Runing
                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":" & AcqR.Task.Line & "线发布失败，请检查登录信息设置和网站是否能够正常访问。 ")
                 Exit Sub
             End If
-            Dim CategoryNum As Integer = -1
-            ' Invoke is synchronous, so the category number it returns is available to the later
+            Dim progressLine As Integer = -1
+            ' Invoke is synchronous, so the progress line it returns is available to the later
             ' progress calls; it starts at -1.
-            CategoryNum = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":创建采集分类", CategoryNum))
+            progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":创建采集分类", progressLine))
             Dim m_treeid As String = String.Empty
             Dim PageModel As ApplicationData.DataBaseConfig = m_Website.DataBase
             ' The row with the highest D_Data among 类型=1 rows gives the last serial number, and
@@ -50,7 +50,7 @@ Partial Public Module Runing
                 Seriencode = CType(resultTable.Rows(0).Item("D_Data"), Integer)
             End If
             resultTable.Dispose()
-            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":创建采集分类成功", CategoryNum)
+            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":创建采集分类成功", progressLine)
             SQL = "SELECT Top 1 TreeNo FROM " & PageModel.TableName & " WHERE ObjciType=8 and B_Hide=1"
             resultTable = m_Website.ExecuteQuery(SQL, m_treeid, False)
             ' A non-empty m_treeid or no album row after this query is treated as a failure and stops
@@ -120,7 +120,7 @@ Partial Public Module Runing
                 End If
 
                 ' "P" formats the ratio as a percentage, e.g. 3 of 4 records shows about 75%.
-                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":分析新增记录  进度：" & Format((NowCount / TotalInt), "P"), CategoryNum)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & ":分析新增记录  进度：" & Format((NowCount / TotalInt), "P"), progressLine)
             Next
             Mform.Invoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & ":准备上传数据")
             Dim ReTureV As Boolean = m_Website.UploadRecords(InterfaceLS, AcqR.Records, m_treeid) '传输数据据
