@@ -332,8 +332,8 @@ Partial Module Runing
                     ' The panel is shown before the worker starts. The fetch runs off the UI
                     ' thread and hands its result back through Invoke.
                     _collector.GetThreadLabel().Visible = True
-                    Dim Ml As New System.Threading.Thread(New System.Threading.ParameterizedThreadStart(AddressOf 获取网站分类))
-                    Ml.Start(_collector.GetChapterTree().SelectedNode.Text)
+                    Dim fetchThread As New System.Threading.Thread(New System.Threading.ParameterizedThreadStart(AddressOf 获取网站分类))
+                    fetchThread.Start(_collector.GetChapterTree().SelectedNode.Text)
                 End If
             End If
         End If
