@@ -22,8 +22,8 @@ Partial Public Module Runing
 
             Dim MaxID As Integer = If(((RsObj.Rows.Count <> 0) AndAlso Not IsDBNull(RsObj.Rows(0).Item(StringTable.GetString(-1793904285)))), CInt(RsObj.Rows(0).Item(StringTable.GetString(-1793904285))), 0)
             RsObj.Dispose()
-            Dim Threadid As Integer = -1
-            Threadid = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), Threadid))
+            Dim progressLine As Integer = -1
+            progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), progressLine))
 
             Dim sqlTableName As String = ModuleInterface.TablePrefix()
             Dim ContentFeildname As String = AcqR.UploadRule.AddTable()
@@ -118,7 +118,7 @@ Partial Public Module Runing
                 If isRealtag = True Then
                     AcqR.Tags.Add(rd.GetTag(), MaxID)
                 End If
-                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(rdkdj / al, StringTable.GetString(-1793903265)), Threadid)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(rdkdj / al, StringTable.GetString(-1793903265)), progressLine)
 
             Next
 
