@@ -18,7 +18,7 @@ Partial Module Runing
         Dim ImgSize As New Drawing.Point
         Dim NewSize As Drawing.Point
         '用于上传
-        Dim RtryNumber%
+        Dim progressLine%
         Dim ErrNumber% = 0
         Dim SuccNumber% = 0
         Dim useFtpFallback As Boolean = False
@@ -139,7 +139,7 @@ Partial Module Runing
                 ' Either one switches this batch to local download and FTP upload, when it is armed.
                 If useFtpFallback AndAlso (ErrInfo0.Length = 0 OrElse ErrInfo0 = StringTable.io(-1793860819)) Then
                     Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片提交申请上传失败，将尝试本地上传")
-                    RtryNumber = -1
+                    progressLine = -1
                     '首先创建临时图片文件夹位置
                     If Not System.IO.Directory.Exists(Application.StartupPath & "\Mytemp\") Then
                         System.IO.Directory.CreateDirectory(Application.StartupPath & "\Mytemp\")
@@ -171,7 +171,7 @@ Partial Module Runing
                             AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.PicDownloadFailed) '无法获取图片
                             AcqR.ErrRecords.Add(AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))))
                             ErrNumber = ErrNumber + 1
-                            RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                            progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), progressLine))
                         Else
                             ' The resize keeps the aspect ratio and never enlarges. Width limit
                             ' 200 on an 800x600 image gives 200x150. Height limit 150 on the same
@@ -207,12 +207,12 @@ Partial Module Runing
                                 WebClient1.UploadFile(AddImgsToRecord2(i)(j)(2), tmpLocUrl) '上传图片了
                                 WebClient1.Dispose()
                                 SuccNumber = SuccNumber + 1
-                                RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                                progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), progressLine))
                             Catch ex As Exception
                                 AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.PicUploadFailed)
                                 AcqR.ErrRecords.Add(AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))))
                                 ErrNumber = ErrNumber + 1
-                                RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                                progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), progressLine))
                             End Try
                         End If
                     Next
