@@ -191,7 +191,7 @@ Partial Module Runing
                     Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.AcquireCurrentGroupUserAddress & AcqR.Task.Line & My.Resources.yyyacu})
                     ' -1 is passed as the starting value, and each progress callback returns the
                     ' value to send next time.
-                    Dim CurrentSuccess As Integer = -1
+                    Dim progressLine As Integer = -1
                     Dim SuccessCount As Integer
                     Dim FailCount As Integer
 
@@ -225,7 +225,7 @@ Partial Module Runing
                                 AcqR.Records(CInt(TempFileAddress(h)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.FailCreateFolder)
                                 AcqR.ErrRecords.Add(AcqR.Records(CInt(TempFileAddress(h)(j)(0))))
                                 FailCount += 1
-                                CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwothmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.PiecesFailedtoprocessim, CurrentSuccess}))
+                                progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwothmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.PiecesFailedtoprocessim, progressLine}))
                                 Continue For
                             End If
 
@@ -280,7 +280,7 @@ Partial Module Runing
                                 AcqR.Records(CInt(TempFileAddress(h)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.FailCreateFolder)
                                 AcqR.ErrRecords.Add(AcqR.Records(CInt(TempFileAddress(h)(j)(0))))
                                 FailCount += 1
-                                CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwothmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.PiecesFailedtoprocessim, CurrentSuccess}))
+                                progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwothmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.PiecesFailedtoprocessim, progressLine}))
                                 Continue For
                             End Try
                         End If
@@ -293,12 +293,12 @@ Partial Module Runing
                             wc.UploadFile(TempFileAddress(h)(j)(2), TempLocalImage)
                             wc.Dispose()
                             SuccessCount += 1
-                            CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.Piecesdownloadimages, CurrentSuccess}))
+                            progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.Piecesdownloadimages, progressLine}))
                         Catch ex As Exception
                             AcqR.Records(CInt(TempFileAddress(h)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.FailUploadImage)
                             AcqR.ErrRecords.Add(AcqR.Records(CInt(TempFileAddress(h)(j)(0))))
                             FailCount += 1
-                            CurrentSuccess = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.Piecesdownloadimages, CurrentSuccess}))
+                            progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), New Object() {TimeOfDay.TimeOfDay.ToString & ":" & My.Resources.CurrentGroup & AcqR.Task.Line & My.Resources.kwmgth & SuccessCount & My.Resources.uejmgth & FailCount & My.Resources.Piecesdownloadimages, progressLine}))
                             Continue For
                         End Try
                     Next
