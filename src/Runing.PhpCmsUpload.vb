@@ -10,12 +10,12 @@ Partial Public Module Runing
 #Region "PhpCms内容上传函数"
     '上传采集结果到网站，传入参数为采集结果
     Public Sub PhpCMS_UpLoadData(ByVal AcqR As AcquisitionResult)
-        Dim i, ThraedID, LineCount, CountSum As Integer
+        Dim i, progressLine, LineCount, CountSum As Integer
         Dim tablePage As DataTable
         Dim ws As Website
         Dim categoryid As String
         Dim articleid As Integer
-        Dim itemid As Boolean
+        Dim hasTags As Boolean
         Dim is_success As Boolean
         Dim MysqlField As String
         Dim articleList As List(Of ImportRow)
@@ -34,17 +34,15 @@ Partial Public Module Runing
         Try
             ws = AcqR.Task.WebInterface
             If ws Is Nothing Then
-                Dim ue As String = AcqR.UploadRule.Database
-                Dim rebody As String = String.Empty
-                ws = New Website(ue, rebody, Nothing)
+                ws = New Website(AcqR.UploadRule.Database, String.Empty, Nothing)
             End If
             If Not ws.Logined Then
                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793912630) & AcqR.Task.Line & StringTable.GetString(-1793902778))
                 Return
             End If
             i = 1
-            ThraedID = -1
-            ThraedID = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), ThraedID)
+            progressLine = -1
+            progressLine = Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793904268), progressLine)
             categoryid = String.Empty
             Dim cinfo As ApplicationData.DataBaseConfig = ws.GetCategoryinfo
             Dim caturl As String = StringTable.GetString(-1793902813) & cinfo.detail_cat() & StringTable.GetString(-1793862234)
@@ -63,8 +61,8 @@ Partial Public Module Runing
             tablePage.Dispose()
 
             i = 3
-            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902868), ThraedID)
-            itemid = AcqR.UploadRule.TagName.Length > 0
+            Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793902868), progressLine)
+            hasTags = AcqR.UploadRule.TagName.Length > 0
             articleList = New List(Of ImportRow)
             CountSum = AcqR.Records.Count
             For Each mm In AcqR.Records
@@ -124,11 +122,11 @@ Partial Public Module Runing
                 articleList.Add(New ImportRow(Join(list2.ToArray(), StringTable.GetString(-1793903238)), Join(list.ToArray(), StringTable.GetString(-1793903238))))
                 mm.SetTotalId(articleid)
 
-                If itemid Then
+                If hasTags Then
 
                     AcqR.Tags.AddTag(mm.GetTag(), articleid)
                 End If
-                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(LineCount / CountSum, StringTable.GetString(-1793903265)), ThraedID)
+                Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.GetString(-1793903284) & Format(LineCount / CountSum, StringTable.GetString(-1793903265)), progressLine)
             Next
 
             i = 12
@@ -137,7 +135,7 @@ Partial Public Module Runing
             If is_success Then
 
                 i = 13
-                If itemid Then
+                If hasTags Then
 
                     Dim itemList As New List(Of String)
                     For Each keyData In AcqR.Tags.TagValues

@@ -8,7 +8,7 @@ Partial Module Runing
     ''' </summary>
     ''' <param name="AcqR"></param>
     ''' <remarks></remarks>
-    Public Sub DwonLoadLitPicFoDz(ByVal AcqR As AcquisitionResult)
+    Public Sub DownloadDiscuzThumbnails(ByVal AcqR As AcquisitionResult)
 
         Dim Acqindex%
         Dim RecordIndex%
@@ -18,10 +18,10 @@ Partial Module Runing
         Dim ImgSize As New Drawing.Point
         Dim NewSize As Drawing.Point
         '用于上传
-        Dim RtryNumber%
+        Dim progressLine%
         Dim ErrNumber% = 0
         Dim SuccNumber% = 0
-        Dim ifRtryC As Boolean = False
+        Dim useFtpFallback As Boolean = False
         '命令集合
         Dim MainCommand As Generic.List(Of Generic.List(Of String))
         Dim AddImgsToRecord As Generic.List(Of String())
@@ -33,8 +33,7 @@ Partial Module Runing
         ' When the task has no account, one is built from the upload rule's database.
         Dim 那个上传账号 As 公共.Website = AcqR.Task.WebInterface
         If 那个上传账号 Is Nothing Then
-            Dim Errthink$ = String.Empty
-            那个上传账号 = New 公共.Website(AcqR.UploadRule.Database, Errthink, Nothing) '如果已有注册账号则和Form1-添加网址 添加以一样的。。
+            那个上传账号 = New 公共.Website(AcqR.UploadRule.Database, String.Empty, Nothing) '如果已有注册账号则和Form1-添加网址 添加以一样的。。
         End If
         ' With no usable account, the records are cleared, not marked as errors.
         If Not 那个上传账号.IsValid Then
@@ -45,7 +44,7 @@ Partial Module Runing
             ' password are all non-empty.
             If 那个上传账号.Config.GetRemoteRoot.Length > 0 AndAlso 那个上传账号.Config.GetFtpPassword IsNot Nothing AndAlso 那个上传账号.Config.GetFtpPassword.Length > 0 _
                 AndAlso 那个上传账号.Config.GetFtpUser IsNot Nothing AndAlso 那个上传账号.Config.GetFtpUser.Length > 0 Then
-                ifRtryC = True
+                useFtpFallback = True
             End If
             CommandTest = New Generic.List(Of String)
             真正的上传地址 = AcqR.UploadRule.MediasDir & StringTable.io(-1793861023) '临时定个主目录  以后调用配置文件
@@ -63,9 +62,9 @@ Partial Module Runing
                 Rec2.SetLitPicAddress(真正的上传地址 & "/" & ImgFileName)
             Next
             AddImgsToRecord = Nothing
-            If ifRtryC Then
+            If useFtpFallback Then
                 ' This list stays Nothing unless the fallback is armed. Every use of it must sit
-                ' behind ifRtryC.
+                ' behind useFtpFallback.
                 AddImgsToRecord = New Generic.List(Of String())
             End If
             For Acqindex = 0 To AcqR.Records.Count - 1
@@ -75,19 +74,19 @@ Partial Module Runing
                 Dim Rec As AcquisitionResult.Record = AcqR.Records(Acqindex)
                 If AppInfo.ThumbnailCases.ContainsKey(AcqR.UploadRule.LitPicName) Then
                     ImgSize = AppInfo.ThumbnailCases(AcqR.UploadRule.LitPicName).GetSize()
-                    Dim Crume$ = String.Empty
+                    Dim sizePart$ = String.Empty
                     ' A width limit takes precedence over a height limit. With neither set, the
                     ' size part of the command is empty.
                     If ImgSize.X > 0 Then
-                        Crume = "^" & ImgSize.X
+                        sizePart = "^" & ImgSize.X
                     Else
                         If ImgSize.Y > 0 Then
-                            Crume = "$" & ImgSize.Y
+                            sizePart = "$" & ImgSize.Y
                         End If
                     End If
-                    CommandTest.Add("$" & Acqindex & "$" & Rec.GetPicUrl() & "$" & Rec.GetLitPicAddress() & "$" & Crume & "$")
+                    CommandTest.Add("$" & Acqindex & "$" & Rec.GetPicUrl() & "$" & Rec.GetLitPicAddress() & "$" & sizePart & "$")
                     '添加批处理
-                    If ifRtryC Then
+                    If useFtpFallback Then
                         ' The item holds the record index, the source picture URL and the FTP
                         ' target. The target is the remote root plus the thumbnail address with
                         ' one leading "/" or "\" removed, so the join does not double the
@@ -110,7 +109,7 @@ Partial Module Runing
                     CList.AddRange(CommandTest.ToArray) '列表移动
                     CommandTest.Clear() '当前列表清空
                     MainCommand.Add(CList) '需要上传的用一个大数组包含
-                    If ifRtryC Then
+                    If useFtpFallback Then
                         Dim BList As New Generic.List(Of String())
                         BList.AddRange(AddImgsToRecord.ToArray) '列表移动
                         AddImgsToRecord.Clear() '当前列表清空
@@ -122,7 +121,7 @@ Partial Module Runing
                     CList.AddRange(CommandTest.GetRange(0, DownImageQuantity).ToArray) '列表移动
                     CommandTest.RemoveRange(0, DownImageQuantity) '移出已取的部分
                     MainCommand.Add(CList) '需要上传的用一个大数组包含
-                    If ifRtryC Then
+                    If useFtpFallback Then
                         Dim BList As New Generic.List(Of String())
                         BList.AddRange(AddImgsToRecord.GetRange(0, DownImageQuantity).ToArray) '列表移动
                         AddImgsToRecord.RemoveRange(0, DownImageQuantity) '移出已取的部分
@@ -138,9 +137,9 @@ Partial Module Runing
                 那个上传账号.SendCommand(StringTable.io(-1793860779) & String.Join(vbTab, MainCommand(i).ToArray) & StringTable.io(-1793907555), ErrInfo0)
                 ' Both an empty reply and the one listed reply count as a failed submission.
                 ' Either one switches this batch to local download and FTP upload, when it is armed.
-                If ifRtryC AndAlso (ErrInfo0.Length = 0 OrElse ErrInfo0 = StringTable.io(-1793860819)) Then
+                If useFtpFallback AndAlso (ErrInfo0.Length = 0 OrElse ErrInfo0 = StringTable.io(-1793860819)) Then
                     Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & " 图片提交申请上传失败，将尝试本地上传")
-                    RtryNumber = -1
+                    progressLine = -1
                     '首先创建临时图片文件夹位置
                     If Not System.IO.Directory.Exists(Application.StartupPath & "\Mytemp\") Then
                         System.IO.Directory.CreateDirectory(Application.StartupPath & "\Mytemp\")
@@ -172,7 +171,7 @@ Partial Module Runing
                             AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.PicDownloadFailed) '无法获取图片
                             AcqR.ErrRecords.Add(AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))))
                             ErrNumber = ErrNumber + 1
-                            RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                            progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), progressLine))
                         Else
                             ' The resize keeps the aspect ratio and never enlarges. Width limit
                             ' 200 on an 800x600 image gives 200x150. Height limit 150 on the same
@@ -194,12 +193,12 @@ Partial Module Runing
                                     NewSize.Y = ImgUrl.Height
                                 End If
                             End If
-                            Dim imdm As Bitmap = New Bitmap(ImgUrl, NewSize.X, NewSize.Y)
+                            Dim thumbnail As Bitmap = New Bitmap(ImgUrl, NewSize.X, NewSize.Y)
                             ' Only the file name is kept locally, e.g. "345.jpg". Files from
                             ' different folders with the same id would share one temp path.
                             tmpLocUrl = Application.StartupPath & "\Mytemp\" & Path.GetFileName(AddImgsToRecord2(i)(j)(2))
-                            imdm.Save(tmpLocUrl)
-                            imdm.Dispose()
+                            thumbnail.Save(tmpLocUrl)
+                            thumbnail.Dispose()
                             ImgUrl.Dispose()
                             Try
                                 Dim WebClient1 As New UploadClient
@@ -208,12 +207,12 @@ Partial Module Runing
                                 WebClient1.UploadFile(AddImgsToRecord2(i)(j)(2), tmpLocUrl) '上传图片了
                                 WebClient1.Dispose()
                                 SuccNumber = SuccNumber + 1
-                                RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                                progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), progressLine))
                             Catch ex As Exception
                                 AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.PicUploadFailed)
                                 AcqR.ErrRecords.Add(AcqR.Records(CInt(AddImgsToRecord2(i)(j)(0))))
                                 ErrNumber = ErrNumber + 1
-                                RtryNumber = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), RtryNumber))
+                                progressLine = CInt(Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & "帖子：" & AcqR.Task.Line & StringTable.io(-1793860914) & SuccNumber & StringTable.io(-1793860903) & ErrNumber & StringTable.io(-1793860956), progressLine))
                             End Try
                         End If
                     Next
@@ -333,8 +332,8 @@ Partial Module Runing
                     ' The panel is shown before the worker starts. The fetch runs off the UI
                     ' thread and hands its result back through Invoke.
                     _collector.GetThreadLabel().Visible = True
-                    Dim Ml As New System.Threading.Thread(New System.Threading.ParameterizedThreadStart(AddressOf 获取网站分类))
-                    Ml.Start(_collector.GetChapterTree().SelectedNode.Text)
+                    Dim fetchThread As New System.Threading.Thread(New System.Threading.ParameterizedThreadStart(AddressOf 获取网站分类))
+                    fetchThread.Start(_collector.GetChapterTree().SelectedNode.Text)
                 End If
             End If
         End If
@@ -346,31 +345,31 @@ Partial Module Runing
     ''' <param name="Domn"></param>
     ''' <remarks></remarks>
     Public Sub 获取网站分类(ByVal Domn As String)
-        Dim TmpWebType As 公共.Website = Nothing
+        Dim fetchedSite As 公共.Website = Nothing
         Dim ErrInfo0$ = String.Empty
-        Dim tm1 As DataTable = GetCategory(Domn, TmpWebType, ErrInfo0)
+        Dim categoryTable As DataTable = GetCategory(Domn, fetchedSite, ErrInfo0)
         If ErrInfo0.Length = 0 Then
             If _categoryCache Is Nothing Then _categoryCache = New Dictionary(Of String, CategoryCache)
             ' The first fetched table stays in the session cache. Later fetches only refresh
             ' _categories.
             If Not _categoryCache.ContainsKey(Domn) Then
-                _categoryCache.Add(Domn, New CategoryCache With {.Table = tm1, .Site = TmpWebType})
+                _categoryCache.Add(Domn, New CategoryCache With {.Table = categoryTable, .Site = fetchedSite})
             End If
             '处理缓存情况
             If Not _categories.MyDomainCategory.ContainsKey(Domn) Then
                 ' A new entry stores the CMS type. An existing entry only has its table replaced
                 ' and keeps its stored type.
-                _categories.MyDomainCategory.Add(Domn, New Categorys.DomCat(tm1, TmpWebType.aki))
+                _categories.MyDomainCategory.Add(Domn, New Categorys.DomCat(categoryTable, fetchedSite.aki))
                 _categories.Save2()
             Else
-                _categories.MyDomainCategory(Domn).Dtb = tm1
+                _categories.MyDomainCategory(Domn).Dtb = categoryTable
                 _categories.Save2()
             End If
             ' An empty table is still saved and passed on, with a message attached.
-            If tm1.Rows.Count = 0 Then ErrInfo0 = "未能获取不到该类信息,程序将不会巨自动更新该分类信息。"
+            If categoryTable.Rows.Count = 0 Then ErrInfo0 = "未能获取不到该类信息,程序将不会巨自动更新该分类信息。"
         End If
         ' The result is passed to the form even when ErrInfo0 is set. Invoke blocks this worker
         ' until the form has loaded it.
-        _collector.Invoke(New CategoryLoadHandler(AddressOf 加载网站分类), tm1, TmpWebType, ErrInfo0)
+        _collector.Invoke(New CategoryLoadHandler(AddressOf 加载网站分类), categoryTable, fetchedSite, ErrInfo0)
     End Sub
 End Module
