@@ -14,7 +14,7 @@ Partial Public Module Runing
     ''' This flag stops the non-numeric price message from repeating. It is cleared after every
     ''' accepted price and after every entry.
     ''' </summary>
-    Private _eventsWired As Boolean
+    Private _guangPriceWarned As Boolean
 #End Region
 
     ''' <summary>
@@ -186,15 +186,15 @@ Partial Public Module Runing
                                                     If Not IsNumeric(price) Then
                                                         price = "0"
                                                         If result.Task.GetOnlyShopping Then
-                                                            If Not _eventsWired Then
+                                                            If Not _guangPriceWarned Then
                                                                 Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), New Object() {TimeOfDay.TimeOfDay.ToString & ResourceText.GetText(-1793912630) & CStr(AT.Line) & ResourceText.GetText(-1793907900)})
                                                             End If
-                                                            _eventsWired = True
+                                                            _guangPriceWarned = True
                                                             Continue For
                                                         End If
                                                     End If
                                                     stepIndex = 10
-                                                    _eventsWired = False
+                                                    _guangPriceWarned = False
                                                     If AT.GetPriceRange <> PointF.Empty Then
                                                         ' Both ends of the range are inclusive: X is the
                                                         ' minimum and Y the maximum. For example, with X =
@@ -294,7 +294,7 @@ Partial Public Module Runing
                                     End If
                                 Catch ex As Exception
                                 End Try
-                                _eventsWired = False
+                                _guangPriceWarned = False
                             Next
                         Catch ex As Exception
                         End Try
