@@ -9,7 +9,7 @@ Partial Public Module Runing
     ''' <summary>
     ''' This flag is shared by every call in the module.
     ''' </summary>
-    Private _gridWired As Boolean
+    Private _meilishuoPriceWarned As Boolean
 
 #Region "     采集内容    "
     Public Function GetData_Meilishuo(ByVal AT As AcquisitionTask) As AcquisitionResult
@@ -93,17 +93,17 @@ Rty1:
                                     ' Without GetOnlyShopping, an item whose price is not
                                     ' numeric is kept with price 0.
                                     If AR.Task.GetOnlyShopping Then
-                                        ' _gridWired logs only the first of a run of items
+                                        ' _meilishuoPriceWarned logs only the first of a run of items
                                         ' without a price. It is cleared by the next priced
                                         ' item and after every page request.
-                                        If _gridWired = False Then
+                                        If _meilishuoPriceWarned = False Then
                                             Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第某件商品未正确获取到价格"})
                                         End If
-                                        _gridWired = True
+                                        _meilishuoPriceWarned = True
                                         Continue For
                                     End If
                                 End If
-                                _gridWired = False
+                                _meilishuoPriceWarned = False
                                 '文章赋值
 
                                 Dim PicSource As String = hashtable1("c")
@@ -171,7 +171,7 @@ Rty1:
                     ' Without a page limit a list that cannot be read or parsed ends the run too.
                     If AT.GetPage.Y <= 0 Then Exit Do
                 End Try
-                _gridWired = False
+                _meilishuoPriceWarned = False
                 ' 行 walks tagid 0 to 7 for each page. After 7 it resets and 列 moves to the
                 ' next page. With X=1 and Y=3 that is pages 0, 1 and 2, eight requests each,
                 ' 24 in all.
