@@ -11,17 +11,17 @@ Partial Public Module Runing
             Mform.BeginInvoke(New ChangeStateTaskHandler(AddressOf UpdateTaskStatus), e)
         Else
             RaiseEvent MissionChange(False, e)
-            Dim abcd As Boolean = False
+            Dim anyActive As Boolean = False
             For Each kv As KeyValuePair(Of String, AcquisitionTask) In Missions
                 ' Collecting, queued and scheduled count as active. Any other state lets the
                 ' button go back to "开始采集", the text OnStartClick reads as idle, or to
                 ' "等待开始" while the schedule's timer is armed.
                 If kv.Value.GetState() = MissionState.采集中 OrElse kv.Value.GetState() = MissionState.排队中 OrElse kv.Value.GetState() = MissionState.定时执行 Then
-                    abcd = True
+                    anyActive = True
                     Exit For
                 End If
             Next
-            If abcd = False Then
+            If anyActive = False Then
                 开始采集Button.Text = If(_collector.GetTimer().Enabled, "等待开始", "开始采集")
                 开始采集Button.Image = LocalizedResources.LoadBitmap29()
                 Mform.StartCheckToolStripMenuItem.Text = "开始检测"
@@ -100,8 +100,7 @@ Partial Public Module Runing
             For asx As Integer = 0 To taobaoke.Count - 1
                 e.Records.Remove(taobaoke(asx))
             Next
-            Dim asd As System.Diagnostics.Process = (System.Diagnostics.Process.GetCurrentProcess())
-            asd.MinWorkingSet = New IntPtr(5)
+            System.Diagnostics.Process.GetCurrentProcess().MinWorkingSet = New IntPtr(5)
             RunAcquisition(e)
         Catch ex As Threading.ThreadAbortException
         Catch ex As Exception
@@ -116,7 +115,6 @@ Partial Public Module Runing
     ''' </summary>
     Private Sub RunAcquisition(e As Object)
         Dim sublog As Integer = 0
-        Dim mx As String
 
         Try
             Dim poesjk As AcquisitionResult = e
@@ -285,7 +283,6 @@ Partial Public Module Runing
             sublog = 13
             Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & "——" & poesjk.Task.Line & "上传完毕,进入下一轮的采集~ _(:з」∠)_~~")
             poesjk.Task.FinishRun()
-            mx = String.Empty
         Catch ex As Threading.ThreadAbortException
             ' A run ended by StopRunTasks does not go through FinishRun.
         Catch ex As Exception
