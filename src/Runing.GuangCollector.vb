@@ -218,7 +218,7 @@ Partial Public Module Runing
                                                             .SetSendDate(Now.ToShortDateString)
                                                         End If
                                                         .SetLink(CStr(CType(subItems(k), Hashtable)(ResourceText.GetText(-1793907917))))
-                                                        .SetLink(GetString(record.GetLink))
+                                                        .SetLink(DecodeUnicodeEscapes(record.GetLink))
                                                         .SetPicAddress(picFolder)
                                                         .SetPicFtpUrl(AT.GetUploadRules.MediasDir)
                                                         .SetPicUrl(CStr(CType(subItems(k), Hashtable)(ResourceText.GetText(-1793907963))))

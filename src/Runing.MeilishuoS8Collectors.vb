@@ -202,7 +202,7 @@ Rty1:
         Return AR
     End Function
 
-    Public Function GetString(ByVal str As String) As String
+    Public Function DecodeUnicodeEscapes(ByVal str As String) As String
         Dim ReturnValue As String = String.Empty
         If str.Length >= 2 AndAlso str.Substring(0, 2) = "\u" Then
             Try
@@ -232,7 +232,7 @@ Rty1:
             End If
         End If
         If str.Length > 0 Then
-            ReturnValue = ReturnValue + GetString(str)
+            ReturnValue = ReturnValue + DecodeUnicodeEscapes(str)
         End If
         Return ReturnValue
     End Function

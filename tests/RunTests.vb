@@ -150,7 +150,7 @@ Public Class RunTests
         FreshStart(Dede)
         Assert.Contains("nav f-menu", Runing.ReadUrl("HTTP://www.qiying666.com/category/", Nothing, Nothing))
         Assert.Contains("nav f-menu", Runing.ReadUrl("www.qiying666.com/category/", Nothing, Nothing, Nothing, True, True, "q=连衣裙"))
-        Assert.Equal("中a", Runing.GetString("\u4e2da"))
+        Assert.Equal("中a", Runing.DecodeUnicodeEscapes("\u4e2da"))
     End Sub
 
     <Fact>
