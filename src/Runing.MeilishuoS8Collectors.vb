@@ -38,9 +38,7 @@ Partial Public Module Runing
 
             Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第" & (列 + 1).ToString & "列"})
             Dim 网址信息 As New List(Of String)
-            Dim 页内容正则 As String() = New String(AT.GetCompleteResultId.Count - 1) {}
-            AT.GetCompleteResultId.CopyTo(页内容正则)
-            网址信息.AddRange(页内容正则)
+            网址信息.AddRange(AT.GetCompleteResultId)
 
             Dim 已采集 As New List(Of String)
             Do
