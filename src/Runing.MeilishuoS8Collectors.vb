@@ -78,16 +78,16 @@ Partial Public Module Runing
                                         ' substrings of the title. One hit is enough, and an
                                         ' empty keyword setting keeps every item.
                                         If title.Contains(tval(i)) Then
-                                            GoTo Rty1
+                                            GoTo KeywordMatched
                                         End If
                                     Next
                                     Continue For
                                 End If
-Rty1:
+KeywordMatched:
 
-                                Dim QuantumValue As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_price")
-                                If Not IsNumeric(QuantumValue) Then
-                                    QuantumValue = 0
+                                Dim price As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_price")
+                                If Not IsNumeric(price) Then
+                                    price = 0
                                     ' Without GetOnlyShopping, an item whose price is not
                                     ' numeric is kept with price 0.
                                     If AR.Task.GetOnlyShopping Then
@@ -149,7 +149,7 @@ Rty1:
                                     .SetSynopsis(Address)
                                     .SetTitle(title)
                                     .SetResult(AR)
-                                    .SetPrice(CSng(QuantumValue))
+                                    .SetPrice(CSng(price))
                                     .SetId(u)
                                 End With
                                 ' Within one run, items are also deduplicated by title. A
