@@ -153,8 +153,8 @@ Partial Public Module Runing
                     Continue For
                 End If
                 If AcqR.Records(i).GetId().Length > 0 Then
-                    Dim temp As String = URLEncode("http://ml.meilijie.com/url.php?mlj_pid=" & AcqR.UploadRule.Pid & "&url=" & AcqR.Records(i).GetTitle(), String.Empty, Nothing)
-                    If temp.Length = 0 Then
+                    Dim linkPageUrl As String = URLEncode("http://ml.meilijie.com/url.php?mlj_pid=" & AcqR.UploadRule.Pid & "&url=" & AcqR.Records(i).GetTitle(), String.Empty, Nothing)
+                    If linkPageUrl.Length = 0 Then
                         AcqR.Records(i).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.淘客链接获取失败)
                         AcqR.ErrRecords.Add(AcqR.Records(i))
                         ' The remaining count is Records.Count - i, so it includes the current
@@ -166,7 +166,7 @@ Partial Public Module Runing
                     ' SetLink is not called, and k counts the failures. Invoke waits for the UI
                     ' thread, unlike the BeginInvoke logging elsewhere.
                     If AcqR.UploadRule.IsTDJPid Then
-                        If Not ProveTaokeLink(temp, AcqR.Records(i).GetId()) Then
+                        If Not ProveTaokeLink(linkPageUrl, AcqR.Records(i).GetId()) Then
                             AcqR.Records(i).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.淘客链接获取失败)
                             AcqR.ErrRecords.Add(AcqR.Records(i))
                             k += 1
@@ -174,14 +174,14 @@ Partial Public Module Runing
                             Continue For
                         End If
                     Else
-                        Dim S8TC As String = S8GetTaokeLink(temp, AcqR.Records(i).GetId())
-                        If S8TC.Length = 0 Then
+                        Dim affiliateLink As String = S8GetTaokeLink(linkPageUrl, AcqR.Records(i).GetId())
+                        If affiliateLink.Length = 0 Then
                             AcqR.Records(i).SetAcquisitionInfo(AcquisitionResult.AcquisitionErrInfo.淘客链接获取失败)
                             AcqR.ErrRecords.Add(AcqR.Records(i))
                             Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & " " & AcqR.Records(i).GetId() & " 淘客链接获取失败 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取"})
                             Continue For
                         Else
-                            AcqR.Records(i).SetLink(S8TC)
+                            AcqR.Records(i).SetLink(affiliateLink)
                             GetItemInfo(AcqR.Task.WebInterface, AcqR.Records(i).GetLink(), AcqR.Records(i))
                             Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), {TimeOfDay.TimeOfDay.ToString & " 第" & AcqR.Task.Line & "行 " & AcqR.Records(i).GetId() & " 淘客链接获取成功 ----还有" & AcqR.Records.Count - i & "条宝贝未完成获取"})
                         End If
