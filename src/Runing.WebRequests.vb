@@ -183,10 +183,8 @@ Partial Public Module Runing
     End Function
     ''URL编码转换为汉字
     Public Function DeConvertStr(ByVal Str As String) As String
-        Dim DeStr As String = String.Empty
         ' Decoding always uses GB2312, whatever encoding URLEncode used, and "+" becomes a space.
-        DeStr = System.Web.HttpUtility.UrlDecode(Str, Encoding.GetEncoding("GB2312"))
-        Return DeStr
+        Return System.Web.HttpUtility.UrlDecode(Str, Encoding.GetEncoding("GB2312"))
     End Function
     Private Function CreateWebRequest(ByVal uri As System.Uri) As System.Net.HttpWebRequest
         Dim req As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(uri), System.Net.HttpWebRequest)
