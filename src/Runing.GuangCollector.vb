@@ -343,7 +343,7 @@ Partial Public Module Runing
                     ' Text before the first '&' in a segment is kept. Anything between that '&'
                     ' and the '#' is discarded.
                     If T2(0).Length > 0 Then
-                        ConvertUnicode += T2(0).ToString
+                        ConvertUnicode += T2(0)
                     End If
                     T(i) = T(i).Substring(T(i).IndexOf("#") + 1)
                     If IsNumeric(T(i)) Then
