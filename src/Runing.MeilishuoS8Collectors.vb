@@ -105,10 +105,10 @@ KeywordMatched:
                                 '文章赋值
 
                                 Dim PicSource As String = hashtable1("c")
-                                Dim Content As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_pic1")
-                                Dim Address As String = hashtable1("product_city")
+                                Dim productPic As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_pic1")
+                                Dim productCity As String = hashtable1("product_city")
                                 Dim PicUrl As String = hashtable1("share_link")
-                                Dim Summary As String = hashtable1("brand_name")
+                                Dim brandName As String = hashtable1("brand_name")
 
                                 '-----------------------------------------------------------------
 
@@ -140,13 +140,13 @@ KeywordMatched:
                                 '-----------------------------------------------------------------
                                 Dim rec As New AcquisitionResult.Record
                                 With rec
-                                    .SetNick(Content)
-                                    .SetSendDate(Summary)
+                                    .SetNick(productPic)
+                                    .SetSendDate(brandName)
                                     .SetLink(PicSource)
                                     .SetPicAddress(Files)
                                     .SetPicFtpUrl(AT.GetUploadRules.MediasDir)
                                     .SetPicUrl(PicUrl)
-                                    .SetSynopsis(Address)
+                                    .SetSynopsis(productCity)
                                     .SetTitle(title)
                                     .SetResult(AR)
                                     .SetPrice(CSng(price))
