@@ -307,19 +307,19 @@ KeywordMatched:
                     If AT.GetPicLocation.Length > 0 Then
                         Files = AT.GetPicLocation & IIf((AT.GetPicLocation.Substring(AT.GetPicLocation.Length - 1, 1) <> Path.DirectorySeparatorChar), Path.DirectorySeparatorChar, String.Empty) & PHPDateFormat(AT.GetUploadRules.AddonSavetype, DateTime.Now) & Path.DirectorySeparatorChar
                     End If
-                    Dim M0 As New AcquisitionResult.Record
-                    With M0
+                    Dim record As New AcquisitionResult.Record
+                    With record
                         .SetNick(nd.SelectSingleNode("PageTitle").InnerText)
                         .SetSendDate(Now)
                         Dim t As XmlNode = nd.SelectSingleNode("ComLinks")
                         .SetLink(t.Attributes("ComLinksURL").Value)
                         .SetTitle(t.InnerText.Trim)
                         .SetPicUrl(nd.SelectSingleNode("PicInfo").Attributes("PicText").Value)
-                        Dim Summary1 As String = Path.GetExtension(.GetPicUrl)
+                        Dim picExtension As String = Path.GetExtension(.GetPicUrl)
                         ' This cuts the picture URL after the first occurrence of its last
                         ' extension. "a/b.jpg_120x120.jpg" becomes "a/b.jpg". With no
                         ' extension, IndexOf("") is 0 and the URL is left as is.
-                        If .GetPicUrl.IndexOf(Summary1) > 0 Then .SetPicUrl(.GetPicUrl.Substring(0, .GetPicUrl.IndexOf(Summary1) + Summary1.Length))
+                        If .GetPicUrl.IndexOf(picExtension) > 0 Then .SetPicUrl(.GetPicUrl.Substring(0, .GetPicUrl.IndexOf(picExtension) + picExtension.Length))
                         .SetSynopsis(.GetTitle)
                         .SetPrice(CSng(nd.SelectSingleNode("TagPrice").InnerText.Replace("淘宝价：", String.Empty)))
                         .SetId(URL1)
@@ -338,8 +338,8 @@ KeywordMatched:
                         End If
 
                     End With
-                    Acq.Records.Add(M0)
-                    Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第获取文章 " & M0.GetTitle})
+                    Acq.Records.Add(record)
+                    Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第获取文章 " & record.GetTitle})
                 Next
                 ' Without a NextPageUrl node the loop stops before 页数 pages are read.
                 Dim nr As XmlNode = xml.SelectSingleNode("/S8_Search/PageInfo/NextPageUrl")
