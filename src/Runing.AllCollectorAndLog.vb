@@ -13,8 +13,8 @@ Partial Public Module Runing
 			Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 账户未登录!")
 			Return Nothing
 		End If
-		Dim UserSetingOK As String = ReadUrl("net.php?types=selectuser", Nothing, Nothing, Nothing, True, False, Nothing)
-		If UserSetingOK.Length = 0 Then
+		Dim itemLinkPatterns As String = ReadUrl("net.php?types=selectuser", Nothing, Nothing, Nothing, True, False, Nothing)
+		If itemLinkPatterns.Length = 0 Then
 			Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 没有设置采集规则或用户名，密码!")
 			Return Nothing
 		End If
@@ -58,8 +58,8 @@ Partial Public Module Runing
 					' Each "|"-separated part of the user setting is one regex. Group 1 is the product
 					' link and group 2 the item id; when group 1 is empty, groups 3 and 4 are used
 					' instead.
-					Dim regStr() As String = UserSetingOK.Split("|")
-					Dim GetItemID As New Dictionary(Of String, String)
+					Dim regStr() As String = itemLinkPatterns.Split("|")
+					Dim linksById As New Dictionary(Of String, String)
 					For i = 0 To UBound(regStr)
 						Dim mc As MatchCollection = Regex.Matches(pageString, regStr(i))
 						For Each m1 As Match In mc
@@ -82,11 +82,11 @@ Partial Public Module Runing
 							' Ids already taken are skipped. Within a page, only the first link found
 							' for an id is kept.
 							If buyList.Contains(itemid) Then Continue For
-							If GetItemID.ContainsKey(itemid) = False Then GetItemID.Add(itemid, url)
+							If linksById.ContainsKey(itemid) = False Then linksById.Add(itemid, url)
 						Next
 					Next
 
-					For Each baike In GetItemID
+					For Each baike In linksById
 						Dim Record As AcquisitionResult.Record = GetDataFromTbPage(web, baike.Value)
 
 						If Record IsNot Nothing Then
@@ -352,19 +352,19 @@ Partial Public Module Runing
 			End If
 		Next
 		If dw.Count > 5 Then
-			Dim newtesg As New List(Of String)
+			Dim pickedTags As New List(Of String)
 			Randomize()
 			For i = 0 To 4
 				' Int(Count * Rnd()) lies in 0..Count-1. Removing the pick keeps the five chosen
 				' tags distinct.
 				Dim id As Integer = Int((dw.Count - 1 - 0 + 1) * Rnd() + 0)
-				newtesg.Add(dw(id))
+				pickedTags.Add(dw(id))
 				dw.RemoveAt(id)
 			Next
-			For i = 0 To newtesg.Count - 1
-				child.GetResult().Tags.Add(newtesg(i), 1)
+			For i = 0 To pickedTags.Count - 1
+				child.GetResult().Tags.Add(pickedTags(i), 1)
 			Next
-			wb = Join(newtesg.ToArray, ",")
+			wb = Join(pickedTags.ToArray, ",")
 		Else
 			For i = 0 To dw.Count - 1
 				child.GetResult().Tags.Add(dw(i), 1)
