@@ -86,20 +86,20 @@ Partial Public Module Runing
 						Next
 					Next
 
-					For Each baike In linksById
-						Dim Record As AcquisitionResult.Record = GetDataFromTbPage(web, baike.Value)
+					For Each idAndLink In linksById
+						Dim Record As AcquisitionResult.Record = GetDataFromTbPage(web, idAndLink.Value)
 
 						If Record IsNot Nothing Then
 							Record.SetPicAddress(Savepic)
 							Record.SetPicFtpUrl(AT.GetUploadRules().MediasDir)
 							Record.SetResult(AR)
-							Record.SetId(baike.Key)
+							Record.SetId(idAndLink.Key)
 							Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取数据成功：" & Record.GetTitle())
 							AR.Records.Add(Record)
 							' The id is added at once so later pages in this run skip the same item.
 							buyList.Add(Record.GetId())
 						Else
-							Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取宝贝数据失败：" & baike.Value & " 可能宝贝已下架！")
+							Mform.BeginInvoke(New LogCallback(AddressOf ReportLine), TimeOfDay.TimeOfDay.ToString & " #" & AT.Line & " 获取宝贝数据失败：" & idAndLink.Value & " 可能宝贝已下架！")
 						End If
 					Next
 				Catch ex As Exception
