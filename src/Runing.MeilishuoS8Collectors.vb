@@ -9,7 +9,7 @@ Partial Public Module Runing
     ''' <summary>
     ''' This flag is shared by every call in the module.
     ''' </summary>
-    Private _gridWired As Boolean
+    Private _meilishuoPriceWarned As Boolean
 
 #Region "     采集内容    "
     Public Function GetData_Meilishuo(ByVal AT As AcquisitionTask) As AcquisitionResult
@@ -38,9 +38,7 @@ Partial Public Module Runing
 
             Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第" & (列 + 1).ToString & "列"})
             Dim 网址信息 As New List(Of String)
-            Dim 页内容正则 As String() = New String(AT.GetCompleteResultId.Count - 1) {}
-            AT.GetCompleteResultId.CopyTo(页内容正则)
-            网址信息.AddRange(页内容正则)
+            网址信息.AddRange(AT.GetCompleteResultId)
 
             Dim 已采集 As New List(Of String)
             Do
@@ -80,37 +78,37 @@ Partial Public Module Runing
                                         ' substrings of the title. One hit is enough, and an
                                         ' empty keyword setting keeps every item.
                                         If title.Contains(tval(i)) Then
-                                            GoTo Rty1
+                                            GoTo KeywordMatched
                                         End If
                                     Next
                                     Continue For
                                 End If
-Rty1:
+KeywordMatched:
 
-                                Dim QuantumValue As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_price")
-                                If Not IsNumeric(QuantumValue) Then
-                                    QuantumValue = 0
+                                Dim price As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_price")
+                                If Not IsNumeric(price) Then
+                                    price = 0
                                     ' Without GetOnlyShopping, an item whose price is not
                                     ' numeric is kept with price 0.
                                     If AR.Task.GetOnlyShopping Then
-                                        ' _gridWired logs only the first of a run of items
+                                        ' _meilishuoPriceWarned logs only the first of a run of items
                                         ' without a price. It is cleared by the next priced
                                         ' item and after every page request.
-                                        If _gridWired = False Then
+                                        If _meilishuoPriceWarned = False Then
                                             Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第某件商品未正确获取到价格"})
                                         End If
-                                        _gridWired = True
+                                        _meilishuoPriceWarned = True
                                         Continue For
                                     End If
                                 End If
-                                _gridWired = False
+                                _meilishuoPriceWarned = False
                                 '文章赋值
 
                                 Dim PicSource As String = hashtable1("c")
-                                Dim Content As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_pic1")
-                                Dim Address As String = hashtable1("product_city")
+                                Dim productPic As String = DirectCast(hashtable1("goodsinfo"), Hashtable)("product_pic1")
+                                Dim productCity As String = hashtable1("product_city")
                                 Dim PicUrl As String = hashtable1("share_link")
-                                Dim Summary As String = hashtable1("brand_name")
+                                Dim brandName As String = hashtable1("brand_name")
 
                                 '-----------------------------------------------------------------
 
@@ -142,16 +140,16 @@ Rty1:
                                 '-----------------------------------------------------------------
                                 Dim rec As New AcquisitionResult.Record
                                 With rec
-                                    .SetNick(Content)
-                                    .SetSendDate(Summary)
+                                    .SetNick(productPic)
+                                    .SetSendDate(brandName)
                                     .SetLink(PicSource)
                                     .SetPicAddress(Files)
                                     .SetPicFtpUrl(AT.GetUploadRules.MediasDir)
                                     .SetPicUrl(PicUrl)
-                                    .SetSynopsis(Address)
+                                    .SetSynopsis(productCity)
                                     .SetTitle(title)
                                     .SetResult(AR)
-                                    .SetPrice(CSng(QuantumValue))
+                                    .SetPrice(CSng(price))
                                     .SetId(u)
                                 End With
                                 ' Within one run, items are also deduplicated by title. A
@@ -171,7 +169,7 @@ Rty1:
                     ' Without a page limit a list that cannot be read or parsed ends the run too.
                     If AT.GetPage.Y <= 0 Then Exit Do
                 End Try
-                _gridWired = False
+                _meilishuoPriceWarned = False
                 ' 行 walks tagid 0 to 7 for each page. After 7 it resets and 列 moves to the
                 ' next page. With X=1 and Y=3 that is pages 0, 1 and 2, eight requests each,
                 ' 24 in all.
@@ -202,7 +200,7 @@ Rty1:
         Return AR
     End Function
 
-    Public Function GetString(ByVal str As String) As String
+    Public Function DecodeUnicodeEscapes(ByVal str As String) As String
         Dim ReturnValue As String = String.Empty
         If str.Length >= 2 AndAlso str.Substring(0, 2) = "\u" Then
             Try
@@ -232,7 +230,7 @@ Rty1:
             End If
         End If
         If str.Length > 0 Then
-            ReturnValue = ReturnValue + GetString(str)
+            ReturnValue = ReturnValue + DecodeUnicodeEscapes(str)
         End If
         Return ReturnValue
     End Function
@@ -309,19 +307,19 @@ Rty1:
                     If AT.GetPicLocation.Length > 0 Then
                         Files = AT.GetPicLocation & IIf((AT.GetPicLocation.Substring(AT.GetPicLocation.Length - 1, 1) <> Path.DirectorySeparatorChar), Path.DirectorySeparatorChar, String.Empty) & PHPDateFormat(AT.GetUploadRules.AddonSavetype, DateTime.Now) & Path.DirectorySeparatorChar
                     End If
-                    Dim M0 As New AcquisitionResult.Record
-                    With M0
+                    Dim record As New AcquisitionResult.Record
+                    With record
                         .SetNick(nd.SelectSingleNode("PageTitle").InnerText)
                         .SetSendDate(Now)
                         Dim t As XmlNode = nd.SelectSingleNode("ComLinks")
                         .SetLink(t.Attributes("ComLinksURL").Value)
                         .SetTitle(t.InnerText.Trim)
                         .SetPicUrl(nd.SelectSingleNode("PicInfo").Attributes("PicText").Value)
-                        Dim Summary1 As String = Path.GetExtension(.GetPicUrl)
+                        Dim picExtension As String = Path.GetExtension(.GetPicUrl)
                         ' This cuts the picture URL after the first occurrence of its last
                         ' extension. "a/b.jpg_120x120.jpg" becomes "a/b.jpg". With no
                         ' extension, IndexOf("") is 0 and the URL is left as is.
-                        If .GetPicUrl.IndexOf(Summary1) > 0 Then .SetPicUrl(.GetPicUrl.Substring(0, .GetPicUrl.IndexOf(Summary1) + Summary1.Length))
+                        If .GetPicUrl.IndexOf(picExtension) > 0 Then .SetPicUrl(.GetPicUrl.Substring(0, .GetPicUrl.IndexOf(picExtension) + picExtension.Length))
                         .SetSynopsis(.GetTitle)
                         .SetPrice(CSng(nd.SelectSingleNode("TagPrice").InnerText.Replace("淘宝价：", String.Empty)))
                         .SetId(URL1)
@@ -340,8 +338,8 @@ Rty1:
                         End If
 
                     End With
-                    Acq.Records.Add(M0)
-                    Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第获取文章 " & M0.GetTitle})
+                    Acq.Records.Add(record)
+                    Mform.BeginInvoke(New LogCallback(AddressOf Form1.添加任务), New Object() {TimeOfDay.TimeOfDay.ToString & vbTab & "开始采集第" & AT.Line & "个节点的第获取文章 " & record.GetTitle})
                 Next
                 ' Without a NextPageUrl node the loop stops before 页数 pages are read.
                 Dim nr As XmlNode = xml.SelectSingleNode("/S8_Search/PageInfo/NextPageUrl")
