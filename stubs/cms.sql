@@ -54,7 +54,7 @@ CREATE TABLE dede_scores (
   integral VARCHAR(100) NOT NULL DEFAULT ''
 ) ENGINE=InnoDB DEFAULT CHARSET=utf8mb4;
 
--- Publishing parameters that AddMission (Runing.15.vb) reads with
+-- Publishing parameters that AddMission (Runing.AddTask.vb) reads with
 -- "SELECT * FROM <prefix>_pur WHERE ptype='...'":
 --   system type 1: ptype '哇嘎2.0'  rows pname '起始符' / '终止符', value in tag
 --                  (image folder start, and its PHP date format: MediasDir / AddonSavetype);
