@@ -32,7 +32,7 @@ Partial Public Module Runing
                 ' Every row's Tag must hold an AcquisitionTask.
                 If _chooseAllChecked Then EditChooseMissions.Add(_collector.GetPageGrid().Rows(i).Tag)
             Next
-            If ForceEditMessage AndAlso _collector.GetExportSplitButton().Tag IsNot Nothing Then EditMessions()
+            If ForceEditMessage AndAlso _collector.GetExportSplitButton().Tag IsNot Nothing Then EditMissions()
         End If
     End Sub
     Private Sub OnCellContentClick(ByVal e As Object, ByVal as_ As System.Windows.Forms.DataGridViewCellEventArgs)
@@ -52,7 +52,7 @@ Partial Public Module Runing
                     EditChooseMissions.Add(_collector.GetPageGrid().Rows(i).Tag)
                 End If
             Next
-            If ForceEditMessage AndAlso _collector.GetExportSplitButton().Tag IsNot Nothing Then EditMessions()
+            If ForceEditMessage AndAlso _collector.GetExportSplitButton().Tag IsNot Nothing Then EditMissions()
         End If
     End Sub
     ''' <summary>

@@ -66,7 +66,7 @@ Partial Public Module Runing
     ''' later task is compared with what is already shown, and a differing value is blanked or set
     ''' to check state 2, so only values shared by all selected tasks stay visible.
     ''' </summary>
-    Public Sub EditMessions()
+    Public Sub EditMissions()
         Dim notFirst As Boolean
         ' UserEdit is True only while this method fills the controls and is set back to False at
         ' the end.

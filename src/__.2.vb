@@ -11,9 +11,9 @@ Partial Public Class 采集
             GetExportSplitButton().Tag = 0
             GetFileMenuItem().Visible = True
             GetViewMenuItem().Visible = False
-            ' Recorded edits are cleared before EditMessions runs.
+            ' Recorded edits are cleared before EditMissions runs.
             Runing.EditValue.Clear()
-            Runing.EditMessions()
+            Runing.EditMissions()
         End If
     End Sub
 

@@ -257,7 +257,7 @@ Partial Public Class 采集
         ' The change list is emptied before editing starts, so only settings changed during this
         ' session are recorded.
         Runing.EditValue.Clear()
-        Runing.EditMessions()
+        Runing.EditMissions()
     End Sub
 
 
