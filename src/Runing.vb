@@ -139,7 +139,7 @@ Partial Public Module Runing
             If 开始采集Button.Text = "等待开始" Then
                 If MessageBox.Show("任务处于等待开始时间中，确定停止此任务吗？", "等待开始", MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation) = Windows.Forms.DialogResult.Yes Then
                     _collector.GetDepthCheckBox().Checked = False
-                    StopTimeing()
+                    StopTiming()
                 Else
                     Exit Sub
                 End If
@@ -153,7 +153,7 @@ Partial Public Module Runing
         End If
     End Sub
 
-    Public Sub StopTimeing()
+    Public Sub StopTiming()
         _collector.GetTimer().Stop()
         ' The status reads as at the start again, as before RefreshSchedule armed the timer.
         Mform.GetTaskStatusLabel().Image = Nothing

@@ -401,7 +401,7 @@ Partial Public Class 采集
             Else
                 ' GetItemRectangle throws when the remembered index no longer exists, for example
                 ' after items were removed. So the unmarking redraw is wrapped in Try.
-                Runing.StopTimeing()
+                Runing.StopTiming()
                 If GetHistoryListBox().Tag IsNot Nothing Then
                     任务列表定时Now = GetHistoryListBox().Tag
                     GetHistoryListBox().Tag = Nothing

@@ -482,7 +482,7 @@ Partial Public Class 采集
         Else
             ' GetItemRectangle throws for an index no longer in the list, for example after rows
             ' were removed. A failed redraw here is ignored.
-            Runing.StopTimeing()
+            Runing.StopTiming()
             If GetDepthListBox().Tag IsNot Nothing Then
                 Dim ios As Integer = GetDepthListBox().Tag
                 GetDepthListBox().Tag = Nothing
