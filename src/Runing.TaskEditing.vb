@@ -105,8 +105,8 @@ Partial Public Module Runing
                     ' Applies the thumbnail case named by LitPicName only when that name exists in
                     ' AppInfo.ThumbnailCases; X goes to the retry box and Y to the max price box.
                     If AppInfo.ThumbnailCases.ContainsKey(our.GetUploadRules().LitPicName) Then
-                        Dim cuus As Point = AppInfo.ThumbnailCases(our.GetUploadRules().LitPicName).GetScreenInfo()
-                        If notFirst AndAlso .GetRetryUpDown().Value <> cuus.X Then
+                        Dim thumbSize As Point = AppInfo.ThumbnailCases(our.GetUploadRules().LitPicName).GetScreenInfo()
+                        If notFirst AndAlso .GetRetryUpDown().Value <> thumbSize.X Then
                             .GetRetryUpDown().ResetText()
                             ' The "最低价" marker makes only the first matching task write these
                             ' boxes; later tasks only compare.
@@ -116,10 +116,10 @@ Partial Public Module Runing
                                 If .GetDelayUpDown().Value = 0 Then
                                     .GetRetryUpDown().Value = 1
                                 End If
-                                .GetRetryUpDown().Value = cuus.X
+                                .GetRetryUpDown().Value = thumbSize.X
                             End If
                         End If
-                        If notFirst AndAlso .GetDelayUpDown().Value <> cuus.Y Then
+                        If notFirst AndAlso .GetDelayUpDown().Value <> thumbSize.Y Then
                             .GetDelayUpDown().ResetText()
 
                             If Not userarr.Contains("最低价") Then userarr.Add("最低价")
@@ -129,7 +129,7 @@ Partial Public Module Runing
                                 If .GetRetryUpDown().Value = 0 Then
                                     .GetDelayUpDown().Value = 1
                                 End If
-                                .GetDelayUpDown().Value = cuus.Y
+                                .GetDelayUpDown().Value = thumbSize.Y
                             End If
                         End If
                     End If
@@ -155,9 +155,9 @@ Partial Public Module Runing
                             If Not userarr.Contains("补充分类") Then
                                 ' The type is a full tree path; if no node matches, the selection
                                 ' is cleared and a warning is shown.
-                                Dim twwsss = FindNode(our.GetUploadRules().TypeName, .GetRuleTree().Nodes)
-                                If twwsss IsNot Nothing Then
-                                    .GetRuleTree().SelectedNode = twwsss
+                                Dim ruleNode = FindNode(our.GetUploadRules().TypeName, .GetRuleTree().Nodes)
+                                If ruleNode IsNot Nothing Then
+                                    .GetRuleTree().SelectedNode = ruleNode
                                     If Not userarr.Contains("补充分类") Then userarr.Add("补充分类")
                                 Else
                                     .GetRuleTree().SelectedNode = Nothing
@@ -185,9 +185,9 @@ Partial Public Module Runing
 
                         End Select
                         If .GetSiteTree().Nodes.Count > 0 Then
-                            Dim tsststs = FindNode(our.GetCaseName(), .GetSiteTree().Nodes)
-                            If tsststs IsNot Nothing Then
-                                .GetSiteTree().SelectedNode = tsststs
+                            Dim siteNode = FindNode(our.GetCaseName(), .GetSiteTree().Nodes)
+                            If siteNode IsNot Nothing Then
+                                .GetSiteTree().SelectedNode = siteNode
                             Else
                                 .GetSiteTree().SelectedNode = Nothing
                             End If
