@@ -21,16 +21,16 @@ Partial Public Module Runing
 
             ' A rename is only possible when exactly one task is selected.
             If EditChooseMissions.Count = 1 Then
-                Dim Newasdr As String = _collector.GetConfigTextBox().Text.Trim()
-                If EditChooseMissions(0).GetCaption() <> Newasdr Then
-                    If Missions.ContainsKey(Newasdr) Then
+                Dim newCaption As String = _collector.GetConfigTextBox().Text.Trim()
+                If EditChooseMissions(0).GetCaption() <> newCaption Then
+                    If Missions.ContainsKey(newCaption) Then
                         Dim r = MessageBox.Show("已存在任务名为 " & _collector.GetConfigTextBox().Text.Trim & " 的任务，是否替换此任务？", "任务名重复", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
                         ' Answering No returns before any field is written or saved.
                         If r = System.Windows.Forms.DialogResult.No Then
                             _collector.GetConfigTextBox().Focus()
                             Exit Sub
                         Else
-                            Dim nTask As AcquisitionTask = Missions(Newasdr)
+                            Dim nTask As AcquisitionTask = Missions(newCaption)
                             ' The task with the clashing name is replaced, so it must not be
                             ' collecting. A running task cancels the whole edit.
                             If nTask.GetState() = MissionState.采集中 Then
@@ -40,7 +40,7 @@ Partial Public Module Runing
                         End If
                     End If
                     tmpkey = EditChooseMissions(0).GetCaption()
-                    tmpkey2 = Newasdr
+                    tmpkey2 = newCaption
                     tmp = EditChooseMissions(0)
                     tmp.SetCaption(tmpkey2)
                 End If
