@@ -124,7 +124,7 @@ Partial Public Module Runing
                 UpdateSQLList.Add(New ImportRow(Join(UpdateSql.ToArray, "¤"), Join(PostTimeSql.ToArray, "¤")))
                 Record.SetTotalId(RecordAddNum)
                 If UseTag Then
-                    AcqR.Tags.acl(Record.GetTag, RecordAddNum)
+                    AcqR.Tags.AddTag(Record.GetTag, RecordAddNum)
                 End If
                 Mform.Invoke(New ProgressCallback(AddressOf ReportLineAt), TimeOfDay.TimeOfDay.ToString & StringTable.io(-1793903284) & Format(ErrRecord / TotalRecord, "0%"), UploadIndex)
             Next
@@ -137,8 +137,8 @@ Partial Public Module Runing
                     Dim TaglistResultString As New List(Of String)
                     For Each TagsValue As KeyValuePair(Of String, AcquisitionResult.TagEntry) In AcqR.Tags.TagValues
                         TaglistResultString.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793862841) & SqlText(TagsValue.Value.TagName) & StringTable.io(-1793862851) & TableConfig.afo() & StringTable.io(-1793862918) & SqlText(TagsValue.Value.TagName) & StringTable.io(-1793893746))
-                        For i = 0 To TagsValue.Value.acr().Count - 1
-                            TaglistResultString.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793862954) & TableConfig.afo() & StringTable.io(-1793862918) & SqlText(TagsValue.Value.TagName) & StringTable.io(-1793863066) & TagsValue.Value.acr()(i) & StringTable.io(-1793863048))
+                        For i = 0 To TagsValue.Value.ArticleIds().Count - 1
+                            TaglistResultString.Add(StringTable.io(-1793893539) & TableConfig.afo() & StringTable.io(-1793862954) & TableConfig.afo() & StringTable.io(-1793862918) & SqlText(TagsValue.Value.TagName) & StringTable.io(-1793863066) & TagsValue.Value.ArticleIds()(i) & StringTable.io(-1793863048))
                         Next
                     Next
 

@@ -17,7 +17,7 @@ Partial Public Module Runing
 
             Public Sub New(ByVal 标签内容 As String)
                 TagName = 标签内容
-                acr(New List(Of Integer))
+                ArticleIds(New List(Of Integer))
             End Sub
         End Class
 

@@ -366,30 +366,24 @@ Partial Module Runing
                 For Each tag As String In tags.Split(","c)
                     If tag.Trim.Length = 0 Then Continue For
                     Add(tag.Trim, 1)
-                    TagValues(tag.Trim).acr().Add(articleId)
+                    TagValues(tag.Trim).ArticleIds().Add(articleId)
                 Next
-            End Sub
-            Public Sub acl(ByVal tags As String, ByVal articleId As Integer)
-                AddTag(tags, articleId)
             End Sub
         End Class
 
         Partial Public Class TagEntry
             ''' <summary>The ids of the articles that carry this tag.</summary>
-            Public Function acr() As List(Of Integer)
+            Public Function ArticleIds() As List(Of Integer)
                 Return _tagIds
             End Function
-            Public Sub acr(ByVal value As List(Of Integer))
+            Public Sub ArticleIds(ByVal value As List(Of Integer))
                 _tagIds = value
             End Sub
             Public Function Ids() As List(Of Integer)
-                Return acr()
+                Return ArticleIds()
             End Function
             Public Function RecordIds() As List(Of Integer)
-                Return acr()
-            End Function
-            Public Function ArticleIds() As List(Of Integer)
-                Return acr()
+                Return ArticleIds()
             End Function
         End Class
     End Class
