@@ -51,7 +51,7 @@ Partial Public Module Runing
                     Dim htmlstr As String
                     htmlstr = ReadUrl(网址, Nothing, Nothing, System.Text.Encoding.UTF8, False, False, Nothing)
                     Dim h As New JsonParser(htmlstr)
-                    Dim ht As Hashtable = h.eq
+                    Dim ht As Hashtable = h.DeserializeObject
 
                     Dim AllData As ArrayList = ht("cd")
                     ' An empty "cd" list ends the whole collection, not just the current
@@ -66,7 +66,7 @@ Partial Public Module Runing
                             Dim infoMatch = Regex.Match(htmlstr, "var GOODS_ACTIVITY_INFO = (.+?);")
                             Dim json As String = infoMatch.Groups(1).Value
                             Dim h1 As New JsonParser(json)
-                            Dim hashtable1 As Hashtable = h1.eq
+                            Dim hashtable1 As Hashtable = h1.DeserializeObject
 
                             If hashtable1 Is Nothing OrElse hashtable1.Count = 0 Then
                                 Continue For

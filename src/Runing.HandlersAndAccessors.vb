@@ -82,7 +82,7 @@ Partial Module Runing
         End Function
 
         ''' <summary>The root object; Nothing when the root is no object.</summary>
-        Public Function eq() As Hashtable
+        Public Function DeserializeObject() As Hashtable
             Return TryCast(Deserialize(), Hashtable)
         End Function
 
