@@ -124,7 +124,7 @@ Partial Public Module Runing
                     .Source(String.Empty)
                     .Click(_collector.点击数下限NumericUpDown.Value & "-" & _collector.点击数上限NumericUpDown.Value)
                     sd = 11
-                    .Arcrank(CStr(0))
+                    .Arcrank("0")
                     .Typeid(url)
                     .TypeName(urlname)
                     .Typeid2(original)

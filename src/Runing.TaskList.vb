@@ -143,9 +143,9 @@ Partial Public Module Runing
 
                         Case StringTable.GetString(-1793858343)
                             ' Stored as the text "min-max", for example "10-500".
-                            ob.GetUploadRules().Click(CStr(_collector.点击数下限NumericUpDown.Value) & "-" & CStr(_collector.点击数上限NumericUpDown.Value))
+                            ob.GetUploadRules().Click(_collector.点击数下限NumericUpDown.Value & "-" & _collector.点击数上限NumericUpDown.Value)
                         Case StringTable.GetString(-1793858392)
-                            ob.GetUploadRules().LikeNum(CStr(_collector.喜欢数下限NumericUpDown.Value) & "-" & CStr(_collector.喜欢数上限NumericUpDown.Value))
+                            ob.GetUploadRules().LikeNum(_collector.喜欢数下限NumericUpDown.Value & "-" & _collector.喜欢数上限NumericUpDown.Value)
 
                     End Select
 

@@ -83,7 +83,7 @@ Partial Public Module Runing
                         ' The extra second makes the timer fire just after the target rather than
                         ' just before it. For example, at 10:00:00 with a target of 10:05:30 this
                         ' gives (330 + 1) * 1000 = 331000 ms.
-                        lngDiff = CLng(DateDiff(DateInterval.Second, CurTime, CurTime.Add(GetAcqTime().Item(index).TimeOfDay - CurTime.TimeOfDay)) + 1) * 1000 '+1 To Avoid too fast
+                        lngDiff = (DateDiff(DateInterval.Second, CurTime, CurTime.Add(GetAcqTime().Item(index).TimeOfDay - CurTime.TimeOfDay)) + 1) * 1000 '+1 To Avoid too fast
                         GetTimeRun().Stop()
                         GetTimeRun().Interval = lngDiff
                         GetTimeRun().Start()
@@ -96,7 +96,7 @@ Partial Public Module Runing
                 ' within the Integer Interval for any gap up to a day.
                 Dim NextRunDate As Date = (Date.Now.AddDays(1).Date + GetAcqTime().Item(0).TimeOfDay)
                 Dim lngDiff2 As Long
-                lngDiff2 = CLng(DateDiff(DateInterval.Second, Now, Date.Now.Add(NextRunDate - Now)) * 1000)
+                lngDiff2 = DateDiff(DateInterval.Second, Now, Date.Now.Add(NextRunDate - Now)) * 1000
                 GetTimeRun().Stop()
                 GetTimeRun().Interval = lngDiff2
                 GetTimeRun().Start()
@@ -116,7 +116,7 @@ Partial Public Module Runing
             ' The UI log goes through BeginInvoke because this may be called off the form's
             ' thread.
             RunThread.Abort()
-            Mform.BeginInvoke(New LogCallback(AddressOf ReportStepFive), TimeOfDay.TimeOfDay.ToString & "|" & CStr(Line) & "号任务进程被强制中断！")
+            Mform.BeginInvoke(New LogCallback(AddressOf ReportStepFive), TimeOfDay.TimeOfDay.ToString & "|" & Line & "号任务进程被强制中断！")
         End Sub
         ''' <summary>
         ''' 检查并且执行任务
@@ -184,7 +184,7 @@ Partial Public Module Runing
             SetTaskFileName(FileName)
             SetUrl(ProcSetXML("Set")("Url").InnerText)
             ' The keyword is kept only when Url is not blank.
-            SetKeyword(CStr(IIf(ProcSetXML("Set")("Url").InnerText.Trim() = String.Empty, String.Empty, ProcSetXML("Set")("Keyword").InnerText)))
+            SetKeyword(IIf(ProcSetXML("Set")("Url").InnerText.Trim() = String.Empty, String.Empty, ProcSetXML("Set")("Keyword").InnerText))
             SetDataLocation(ProcSetXML("Set")("DataLocation").InnerText)
             SetExecute(True)
             SetOnlyShopping(CBool(ProcSetXML("Set")("OnlyShopping").InnerText))
