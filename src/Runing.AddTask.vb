@@ -64,8 +64,7 @@ Partial Public Module Runing
 
             sd = 1
             Dim site As String = _collector.GetChapterTree().SelectedNode.Text
-            Dim scode As String = _collector.GetChapterTree().SelectedNode.Text
-            Dim web As New 公共.Website(scode, String.Empty, Nothing)
+            Dim web As New 公共.Website(site, String.Empty, Nothing)
             If Not web.HasImplement Then
                 MessageBox.Show(site & "　该网站规则还没有实现采集！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
