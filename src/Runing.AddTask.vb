@@ -74,8 +74,6 @@ Partial Public Module Runing
             sd = 6
             Dim url As String = _collector.GetKeywordTextBox().Tag
             Dim urlname As String = _collector.GetKeywordTextBox().Text
-            Dim original As String = "new"
-            Dim filelen As String = String.Empty
             sd = 7
             Dim rule As UpRules = New UpRules("")
             ' A Tag of "new" means no rule was chosen, and the task is refused.
@@ -126,8 +124,8 @@ Partial Public Module Runing
                     .Arcrank("0")
                     .Typeid(url)
                     .TypeName(urlname)
-                    .Typeid2(original)
-                    .TypeName2(filelen)
+                    .Typeid2("new")
+                    .TypeName2(String.Empty)
                     .AppKey(String.Empty)
                     .AppSecret(String.Empty)
                     .Pid(String.Empty)
