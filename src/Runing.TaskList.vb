@@ -24,9 +24,8 @@ Partial Public Module Runing
                 Dim newCaption As String = _collector.GetConfigTextBox().Text.Trim()
                 If EditChooseMissions(0).GetCaption() <> newCaption Then
                     If Missions.ContainsKey(newCaption) Then
-                        Dim r = MessageBox.Show("已存在任务名为 " & _collector.GetConfigTextBox().Text.Trim & " 的任务，是否替换此任务？", "任务名重复", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
                         ' Answering No returns before any field is written or saved.
-                        If r = System.Windows.Forms.DialogResult.No Then
+                        If MessageBox.Show("已存在任务名为 " & _collector.GetConfigTextBox().Text.Trim & " 的任务，是否替换此任务？", "任务名重复", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = System.Windows.Forms.DialogResult.No Then
                             _collector.GetConfigTextBox().Focus()
                             Exit Sub
                         Else
