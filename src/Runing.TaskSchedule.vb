@@ -272,7 +272,6 @@ Partial Public Module Runing
             ' GetXmlDoc is only current after SaveToXml has rebuilt it.
             SaveToXml()
             Dim CurrentFilename As String
-            Dim XmlText As String = GetXmlDoc().ToString()
             Dim TaskPath As String
             ' A task that has never been saved is written to StartupPath\Task\<Caption>.XML, and
             ' that path then becomes its task file name.
