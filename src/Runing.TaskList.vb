@@ -161,9 +161,9 @@ Partial Public Module Runing
                 Dim Ntmp As AcquisitionTask = Missions(tmpkey)
                 Ntmp.SetCaption(tmpkey)
                 If Missions.ContainsKey(tmpkey2) Then Missions(tmpkey2).GetTimeRun().Dispose()
-                Dim hh As String = Ntmp.GetTaskFileName().Replace(IO.Path.GetExtension(Ntmp.GetTaskFileName()), ".ietask")
+                Dim ietaskFile As String = Ntmp.GetTaskFileName().Replace(IO.Path.GetExtension(Ntmp.GetTaskFileName()), ".ietask")
                 IO.File.Delete(Ntmp.GetTaskFileName())
-                IO.File.Delete(hh)
+                IO.File.Delete(ietaskFile)
                 Missions.Remove(tmpkey)
                 ' Drops the task the user agreed to replace. Removing a key that is not there does
                 ' nothing.
@@ -209,9 +209,9 @@ Partial Public Module Runing
                             MessageBox.Show("不能删除 " & Mis.GetCaption() & " 任务，任务状态为 采集中", "警告", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Else
                             Mis.GetTimeRun().Dispose()
-                            Dim h As String = Mis.GetTaskFileName().Replace(IO.Path.GetExtension(Mis.GetTaskFileName()), ".ietask")
+                            Dim ietaskFile As String = Mis.GetTaskFileName().Replace(IO.Path.GetExtension(Mis.GetTaskFileName()), ".ietask")
                             IO.File.Delete(Mis.GetTaskFileName())
-                            IO.File.Delete(h)
+                            IO.File.Delete(ietaskFile)
                             Missions.Remove(Mis.GetCaption())
                         End If
 
