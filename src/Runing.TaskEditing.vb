@@ -92,15 +92,15 @@ Partial Public Module Runing
                     If notFirst AndAlso our.GetUploadRules().Click <> clickstr Then
                         .点击数下限NumericUpDown.ResetText() : .点击数上限NumericUpDown.ResetText()
                     Else
-                        Dim sspli() As String = our.GetUploadRules().Click.Split("-"c)
-                        .点击数下限NumericUpDown.Value = CInt(sspli(0)) : .点击数上限NumericUpDown.Value = CInt(sspli(1))
+                        Dim bounds() As String = our.GetUploadRules().Click.Split("-"c)
+                        .点击数下限NumericUpDown.Value = CInt(bounds(0)) : .点击数上限NumericUpDown.Value = CInt(bounds(1))
                     End If
                     clickstr = .喜欢数下限NumericUpDown.Value & "-" & .喜欢数上限NumericUpDown.Value
                     If notFirst AndAlso our.GetUploadRules().LikeNum <> clickstr Then
                         .喜欢数下限NumericUpDown.ResetText() : .喜欢数上限NumericUpDown.ResetText()
                     Else
-                        Dim sspli() As String = our.GetUploadRules().LikeNum.Split("-"c)
-                        .喜欢数下限NumericUpDown.Value = CInt(sspli(0)) : .喜欢数上限NumericUpDown.Value = CInt(sspli(1))
+                        Dim bounds() As String = our.GetUploadRules().LikeNum.Split("-"c)
+                        .喜欢数下限NumericUpDown.Value = CInt(bounds(0)) : .喜欢数上限NumericUpDown.Value = CInt(bounds(1))
                     End If
                     ' Applies the thumbnail case named by LitPicName only when that name exists in
                     ' AppInfo.ThumbnailCases; X goes to the retry box and Y to the max price box.
