@@ -70,7 +70,7 @@ Partial Public Module Runing
                 Return
             End If
 
-            Dim newtab As String = String.Empty
+            Dim purQuery As String = String.Empty
             sd = 6
             Dim url As String = _collector.GetKeywordTextBox().Tag
             Dim urlname As String = _collector.GetKeywordTextBox().Text
@@ -134,16 +134,16 @@ Partial Public Module Runing
                         Case 1
                             ' If a row is missing, Select(...)(0) and Rows(0) throw. The catch
                             ' block then reports step 11.
-                            newtab = "FROM_" & web.DbOperation() & "_pur WHERE ptype='哇嘎2.0'"
-                            Dim Str1Ds As DataTable = web.DbOperation(newtab, String.Empty, False)
+                            purQuery = "FROM_" & web.DbOperation() & "_pur WHERE ptype='哇嘎2.0'"
+                            Dim Str1Ds As DataTable = web.DbOperation(purQuery, String.Empty, False)
                             If Str1Ds Is Nothing Then
                                 MessageBox.Show("pur 表不存在，请联系我们，谢谢！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Return
                             End If
                             .MediasDir(Str1Ds.Select("pname='起始符'")(0)("tag") & "seed=")
                             .AddonSavetype(Str1Ds.Select("pname='终止符'")(0)("tag"))
-                            newtab = "FROM_" & web.DbOperation() & "_pur WHERE ptype='获取站点'"
-                            Str1Ds = web.DbOperation(newtab, String.Empty, False)
+                            purQuery = "FROM_" & web.DbOperation() & "_pur WHERE ptype='获取站点'"
+                            Str1Ds = web.DbOperation(purQuery, String.Empty, False)
                             If Str1Ds Is Nothing Then
                                 MessageBox.Show("pur 表不存在，请联系我们，谢谢！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Return
@@ -153,8 +153,8 @@ Partial Public Module Runing
                         ' Types 2 and 6 leave MediasDir and AddonSavetype unset.
                         Case 2
                         Case 3
-                            newtab = "FROM_" & web.DbOperation() & "_pur WHERE ptype='网站搜集优酷网'"
-                            Dim Str1Ds As DataTable = web.DbOperation(newtab, String.Empty, False)
+                            purQuery = "FROM_" & web.DbOperation() & "_pur WHERE ptype='网站搜集优酷网'"
+                            Dim Str1Ds As DataTable = web.DbOperation(purQuery, String.Empty, False)
                             If Str1Ds Is Nothing Then
                                 MessageBox.Show("pur 表不存在，请联系我们，谢谢！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Return
