@@ -38,8 +38,7 @@ Partial Public Module Runing
     ''' Same conversion for an already parsed array; every element must be a Hashtable, and an empty
     ''' list returns Nothing.
     ''' </summary>
-    Public Function JsonToDataTable(ByVal JsonStr As ArrayList) As DataTable
-        Dim jsonarr As ArrayList = JsonStr
+    Public Function JsonToDataTable(ByVal jsonarr As ArrayList) As DataTable
         Dim Dttable As DataTable
         If jsonarr.Count = 0 Then Return Nothing
         Dttable = New DataTable()
