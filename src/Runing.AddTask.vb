@@ -64,19 +64,16 @@ Partial Public Module Runing
 
             sd = 1
             Dim site As String = _collector.GetChapterTree().SelectedNode.Text
-            Dim scode As String = _collector.GetChapterTree().SelectedNode.Text
-            Dim web As New 公共.Website(scode, String.Empty, Nothing)
+            Dim web As New 公共.Website(site, String.Empty, Nothing)
             If Not web.HasImplement Then
                 MessageBox.Show(site & "　该网站规则还没有实现采集！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
             End If
 
-            Dim newtab As String = String.Empty
+            Dim purQuery As String = String.Empty
             sd = 6
             Dim url As String = _collector.GetKeywordTextBox().Tag
             Dim urlname As String = _collector.GetKeywordTextBox().Text
-            Dim original As String = "new"
-            Dim filelen As String = String.Empty
             sd = 7
             Dim rule As UpRules = New UpRules("")
             ' A Tag of "new" means no rule was chosen, and the task is refused.
@@ -124,11 +121,11 @@ Partial Public Module Runing
                     .Source(String.Empty)
                     .Click(_collector.点击数下限NumericUpDown.Value & "-" & _collector.点击数上限NumericUpDown.Value)
                     sd = 11
-                    .Arcrank(CStr(0))
+                    .Arcrank("0")
                     .Typeid(url)
                     .TypeName(urlname)
-                    .Typeid2(original)
-                    .TypeName2(filelen)
+                    .Typeid2("new")
+                    .TypeName2(String.Empty)
                     .AppKey(String.Empty)
                     .AppSecret(String.Empty)
                     .Pid(String.Empty)
@@ -137,16 +134,16 @@ Partial Public Module Runing
                         Case 1
                             ' If a row is missing, Select(...)(0) and Rows(0) throw. The catch
                             ' block then reports step 11.
-                            newtab = "FROM_" & web.DbOperation() & "_pur WHERE ptype='哇嘎2.0'"
-                            Dim Str1Ds As DataTable = web.DbOperation(newtab, String.Empty, False)
+                            purQuery = "FROM_" & web.DbOperation() & "_pur WHERE ptype='哇嘎2.0'"
+                            Dim Str1Ds As DataTable = web.DbOperation(purQuery, String.Empty, False)
                             If Str1Ds Is Nothing Then
                                 MessageBox.Show("pur 表不存在，请联系我们，谢谢！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Return
                             End If
                             .MediasDir(Str1Ds.Select("pname='起始符'")(0)("tag") & "seed=")
                             .AddonSavetype(Str1Ds.Select("pname='终止符'")(0)("tag"))
-                            newtab = "FROM_" & web.DbOperation() & "_pur WHERE ptype='获取站点'"
-                            Str1Ds = web.DbOperation(newtab, String.Empty, False)
+                            purQuery = "FROM_" & web.DbOperation() & "_pur WHERE ptype='获取站点'"
+                            Str1Ds = web.DbOperation(purQuery, String.Empty, False)
                             If Str1Ds Is Nothing Then
                                 MessageBox.Show("pur 表不存在，请联系我们，谢谢！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Return
@@ -156,8 +153,8 @@ Partial Public Module Runing
                         ' Types 2 and 6 leave MediasDir and AddonSavetype unset.
                         Case 2
                         Case 3
-                            newtab = "FROM_" & web.DbOperation() & "_pur WHERE ptype='网站搜集优酷网'"
-                            Dim Str1Ds As DataTable = web.DbOperation(newtab, String.Empty, False)
+                            purQuery = "FROM_" & web.DbOperation() & "_pur WHERE ptype='网站搜集优酷网'"
+                            Dim Str1Ds As DataTable = web.DbOperation(purQuery, String.Empty, False)
                             If Str1Ds Is Nothing Then
                                 MessageBox.Show("pur 表不存在，请联系我们，谢谢！", "温馨提示", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                                 Return

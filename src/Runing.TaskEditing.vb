@@ -38,8 +38,7 @@ Partial Public Module Runing
     ''' Same conversion for an already parsed array; every element must be a Hashtable, and an empty
     ''' list returns Nothing.
     ''' </summary>
-    Public Function JsonToDataTable(ByVal JsonStr As ArrayList) As DataTable
-        Dim jsonarr As ArrayList = JsonStr
+    Public Function JsonToDataTable(ByVal jsonarr As ArrayList) As DataTable
         Dim Dttable As DataTable
         If jsonarr.Count = 0 Then Return Nothing
         Dttable = New DataTable()
@@ -66,7 +65,7 @@ Partial Public Module Runing
     ''' later task is compared with what is already shown, and a differing value is blanked or set
     ''' to check state 2, so only values shared by all selected tasks stay visible.
     ''' </summary>
-    Public Sub EditMessions()
+    Public Sub EditMissions()
         Dim notFirst As Boolean
         ' UserEdit is True only while this method fills the controls and is set back to False at
         ' the end.
@@ -92,21 +91,21 @@ Partial Public Module Runing
                     If notFirst AndAlso our.GetUploadRules().Click <> clickstr Then
                         .点击数下限NumericUpDown.ResetText() : .点击数上限NumericUpDown.ResetText()
                     Else
-                        Dim sspli() As String = our.GetUploadRules().Click.Split("-"c)
-                        .点击数下限NumericUpDown.Value = CInt(sspli(0)) : .点击数上限NumericUpDown.Value = CInt(sspli(1))
+                        Dim bounds() As String = our.GetUploadRules().Click.Split("-"c)
+                        .点击数下限NumericUpDown.Value = CInt(bounds(0)) : .点击数上限NumericUpDown.Value = CInt(bounds(1))
                     End If
                     clickstr = .喜欢数下限NumericUpDown.Value & "-" & .喜欢数上限NumericUpDown.Value
                     If notFirst AndAlso our.GetUploadRules().LikeNum <> clickstr Then
                         .喜欢数下限NumericUpDown.ResetText() : .喜欢数上限NumericUpDown.ResetText()
                     Else
-                        Dim sspli() As String = our.GetUploadRules().LikeNum.Split("-"c)
-                        .喜欢数下限NumericUpDown.Value = CInt(sspli(0)) : .喜欢数上限NumericUpDown.Value = CInt(sspli(1))
+                        Dim bounds() As String = our.GetUploadRules().LikeNum.Split("-"c)
+                        .喜欢数下限NumericUpDown.Value = CInt(bounds(0)) : .喜欢数上限NumericUpDown.Value = CInt(bounds(1))
                     End If
                     ' Applies the thumbnail case named by LitPicName only when that name exists in
                     ' AppInfo.ThumbnailCases; X goes to the retry box and Y to the max price box.
                     If AppInfo.ThumbnailCases.ContainsKey(our.GetUploadRules().LitPicName) Then
-                        Dim cuus As Point = AppInfo.ThumbnailCases(our.GetUploadRules().LitPicName).GetScreenInfo()
-                        If notFirst AndAlso .GetRetryUpDown().Value <> cuus.X Then
+                        Dim thumbSize As Point = AppInfo.ThumbnailCases(our.GetUploadRules().LitPicName).GetScreenInfo()
+                        If notFirst AndAlso .GetRetryUpDown().Value <> thumbSize.X Then
                             .GetRetryUpDown().ResetText()
                             ' The "最低价" marker makes only the first matching task write these
                             ' boxes; later tasks only compare.
@@ -116,10 +115,10 @@ Partial Public Module Runing
                                 If .GetDelayUpDown().Value = 0 Then
                                     .GetRetryUpDown().Value = 1
                                 End If
-                                .GetRetryUpDown().Value = cuus.X
+                                .GetRetryUpDown().Value = thumbSize.X
                             End If
                         End If
-                        If notFirst AndAlso .GetDelayUpDown().Value <> cuus.Y Then
+                        If notFirst AndAlso .GetDelayUpDown().Value <> thumbSize.Y Then
                             .GetDelayUpDown().ResetText()
 
                             If Not userarr.Contains("最低价") Then userarr.Add("最低价")
@@ -129,7 +128,7 @@ Partial Public Module Runing
                                 If .GetRetryUpDown().Value = 0 Then
                                     .GetDelayUpDown().Value = 1
                                 End If
-                                .GetDelayUpDown().Value = cuus.Y
+                                .GetDelayUpDown().Value = thumbSize.Y
                             End If
                         End If
                     End If
@@ -155,9 +154,9 @@ Partial Public Module Runing
                             If Not userarr.Contains("补充分类") Then
                                 ' The type is a full tree path; if no node matches, the selection
                                 ' is cleared and a warning is shown.
-                                Dim twwsss = FindNode(our.GetUploadRules().TypeName, .GetRuleTree().Nodes)
-                                If twwsss IsNot Nothing Then
-                                    .GetRuleTree().SelectedNode = twwsss
+                                Dim ruleNode = FindNode(our.GetUploadRules().TypeName, .GetRuleTree().Nodes)
+                                If ruleNode IsNot Nothing Then
+                                    .GetRuleTree().SelectedNode = ruleNode
                                     If Not userarr.Contains("补充分类") Then userarr.Add("补充分类")
                                 Else
                                     .GetRuleTree().SelectedNode = Nothing
@@ -185,9 +184,9 @@ Partial Public Module Runing
 
                         End Select
                         If .GetSiteTree().Nodes.Count > 0 Then
-                            Dim tsststs = FindNode(our.GetCaseName(), .GetSiteTree().Nodes)
-                            If tsststs IsNot Nothing Then
-                                .GetSiteTree().SelectedNode = tsststs
+                            Dim siteNode = FindNode(our.GetCaseName(), .GetSiteTree().Nodes)
+                            If siteNode IsNot Nothing Then
+                                .GetSiteTree().SelectedNode = siteNode
                             Else
                                 .GetSiteTree().SelectedNode = Nothing
                             End If

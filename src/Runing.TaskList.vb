@@ -21,16 +21,15 @@ Partial Public Module Runing
 
             ' A rename is only possible when exactly one task is selected.
             If EditChooseMissions.Count = 1 Then
-                Dim Newasdr As String = _collector.GetConfigTextBox().Text.Trim()
-                If EditChooseMissions(0).GetCaption() <> Newasdr Then
-                    If Missions.ContainsKey(Newasdr) Then
-                        Dim r = MessageBox.Show("已存在任务名为 " & _collector.GetConfigTextBox().Text.Trim & " 的任务，是否替换此任务？", "任务名重复", MessageBoxButtons.YesNo, MessageBoxIcon.Warning)
+                Dim newCaption As String = _collector.GetConfigTextBox().Text.Trim()
+                If EditChooseMissions(0).GetCaption() <> newCaption Then
+                    If Missions.ContainsKey(newCaption) Then
                         ' Answering No returns before any field is written or saved.
-                        If r = System.Windows.Forms.DialogResult.No Then
+                        If MessageBox.Show("已存在任务名为 " & _collector.GetConfigTextBox().Text.Trim & " 的任务，是否替换此任务？", "任务名重复", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = System.Windows.Forms.DialogResult.No Then
                             _collector.GetConfigTextBox().Focus()
                             Exit Sub
                         Else
-                            Dim nTask As AcquisitionTask = Missions(Newasdr)
+                            Dim nTask As AcquisitionTask = Missions(newCaption)
                             ' The task with the clashing name is replaced, so it must not be
                             ' collecting. A running task cancels the whole edit.
                             If nTask.GetState() = MissionState.采集中 Then
@@ -40,7 +39,7 @@ Partial Public Module Runing
                         End If
                     End If
                     tmpkey = EditChooseMissions(0).GetCaption()
-                    tmpkey2 = Newasdr
+                    tmpkey2 = newCaption
                     tmp = EditChooseMissions(0)
                     tmp.SetCaption(tmpkey2)
                 End If
@@ -143,9 +142,9 @@ Partial Public Module Runing
 
                         Case StringTable.GetString(-1793858343)
                             ' Stored as the text "min-max", for example "10-500".
-                            ob.GetUploadRules().Click(CStr(_collector.点击数下限NumericUpDown.Value) & "-" & CStr(_collector.点击数上限NumericUpDown.Value))
+                            ob.GetUploadRules().Click(_collector.点击数下限NumericUpDown.Value & "-" & _collector.点击数上限NumericUpDown.Value)
                         Case StringTable.GetString(-1793858392)
-                            ob.GetUploadRules().LikeNum(CStr(_collector.喜欢数下限NumericUpDown.Value) & "-" & CStr(_collector.喜欢数上限NumericUpDown.Value))
+                            ob.GetUploadRules().LikeNum(_collector.喜欢数下限NumericUpDown.Value & "-" & _collector.喜欢数上限NumericUpDown.Value)
 
                     End Select
 
@@ -162,9 +161,9 @@ Partial Public Module Runing
                 Dim Ntmp As AcquisitionTask = Missions(tmpkey)
                 Ntmp.SetCaption(tmpkey)
                 If Missions.ContainsKey(tmpkey2) Then Missions(tmpkey2).GetTimeRun().Dispose()
-                Dim hh As String = Ntmp.GetTaskFileName().Replace(IO.Path.GetExtension(Ntmp.GetTaskFileName()), ".ietask")
+                Dim ietaskFile As String = Ntmp.GetTaskFileName().Replace(IO.Path.GetExtension(Ntmp.GetTaskFileName()), ".ietask")
                 IO.File.Delete(Ntmp.GetTaskFileName())
-                IO.File.Delete(hh)
+                IO.File.Delete(ietaskFile)
                 Missions.Remove(tmpkey)
                 ' Drops the task the user agreed to replace. Removing a key that is not there does
                 ' nothing.
@@ -210,9 +209,9 @@ Partial Public Module Runing
                             MessageBox.Show("不能删除 " & Mis.GetCaption() & " 任务，任务状态为 采集中", "警告", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         Else
                             Mis.GetTimeRun().Dispose()
-                            Dim h As String = Mis.GetTaskFileName().Replace(IO.Path.GetExtension(Mis.GetTaskFileName()), ".ietask")
+                            Dim ietaskFile As String = Mis.GetTaskFileName().Replace(IO.Path.GetExtension(Mis.GetTaskFileName()), ".ietask")
                             IO.File.Delete(Mis.GetTaskFileName())
-                            IO.File.Delete(h)
+                            IO.File.Delete(ietaskFile)
                             Missions.Remove(Mis.GetCaption())
                         End If
 
