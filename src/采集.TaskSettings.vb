@@ -42,7 +42,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub UpdateNormalModeState(ByVal sender As Object) Handles 下载图片CheckBox.CheckStateChanged
+    Private Sub OnDownloadImageChanged(ByVal sender As Object) Handles 下载图片CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858268)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858268))
@@ -53,7 +53,7 @@ Partial Public Class 采集
         GetQuaternarySource().Enabled = GetPrimarySource().GetCheckState() = TristateCheckBox.BoxState.Norma
     End Sub
 
-    Private Sub OnGridLoad(ByVal sender As Object) Handles 伪原创CheckBox.CheckStateChanged
+    Private Sub OnPseudoOriginalChanged(ByVal sender As Object) Handles 伪原创CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858251)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858251))
@@ -61,7 +61,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnCloseRequested(ByVal sender As Object) Handles 添加标签CheckBox.CheckStateChanged
+    Private Sub OnAddTagChanged(ByVal sender As Object) Handles 添加标签CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858298)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858298))
@@ -69,7 +69,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnPrintRequested(ByVal sender As Object) Handles 伪静态图片CheckBox.CheckStateChanged
+    Private Sub OnPseudoStaticImageChanged(ByVal sender As Object) Handles 伪静态图片CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858283)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858283))
@@ -77,7 +77,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub UpdateCheckedModeState(ByVal sender As Object) Handles 缩略图MyCheckBox.CheckStateChanged
+    Private Sub OnThumbnailChanged(ByVal sender As Object) Handles 缩略图MyCheckBox.CheckStateChanged
         ' The thread panel is usable only while the fifth source is Checked.
         GetThreadPanel().Enabled = GetFifthSource().GetCheckState() = TristateCheckBox.BoxState.Checked
 
@@ -88,7 +88,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnPrimaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图宽NumericUpDown.ValueChanged
+    Private Sub OnThumbnailWidthChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图宽NumericUpDown.ValueChanged
         ' Setting the other count to zero keeps only one of the two counts above zero. That change
         ' raises the other handler, but a zero value stops the exchange there.
         If GetRetryUpDown().Value > 0 Then
@@ -102,7 +102,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnSecondaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图高NumericUpDown.ValueChanged
+    Private Sub OnThumbnailHeightChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图高NumericUpDown.ValueChanged
         If GetDelayUpDown().Value > 0 Then
             GetRetryUpDown().Value = 0
         End If
@@ -214,7 +214,7 @@ Partial Public Class 采集
     End Sub
 #End Region
 
-    Private Sub OnListOptionAChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 点击数上限NumericUpDown.ValueChanged, 点击数下限NumericUpDown.ValueChanged
+    Private Sub OnClickCountRangeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 点击数上限NumericUpDown.ValueChanged, 点击数下限NumericUpDown.ValueChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858343)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858343))
@@ -222,7 +222,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnListOptionBChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 喜欢数下限NumericUpDown.ValueChanged, 喜欢数上限NumericUpDown.ValueChanged
+    Private Sub OnLikeCountRangeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 喜欢数下限NumericUpDown.ValueChanged, 喜欢数上限NumericUpDown.ValueChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858392)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858392))
@@ -307,19 +307,19 @@ Partial Public Class 采集
 
     End Sub
 
-    Private Sub ToggleSecondaryPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.Click
+    Private Sub ToggleSchedulePanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.Click
         GetDepthPanel().Visible = Not GetDepthPanel().Visible
 
     End Sub
 
     '设置鼠标经过的效果
 
-    Private Sub UpdateSecondaryIconOn(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseEnter
+    Private Sub UpdateScheduleIconOn(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseEnter
         GetDividerLabel().Image = IIf(GetDepthPanel().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
 
     End Sub
 
-    Private Sub UpdateSecondaryIconOff(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseLeave
+    Private Sub UpdateScheduleIconOff(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseLeave
         GetDividerLabel().Image = IIf(GetDepthPanel().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
 
     End Sub
@@ -378,7 +378,7 @@ Partial Public Class 采集
         RefreshSchedule(Nothing, Nothing)
     End Sub
 
-    Private Sub DrawUrlItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles 时间表ListBox.DrawItem
+    Private Sub DrawScheduleItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles 时间表ListBox.DrawItem
 
         e.DrawBackground()
         If e.Index >= 0 Then
@@ -415,7 +415,7 @@ Partial Public Class 采集
                 Dim ii As Integer = GetDepthListBox().Tag
                 GetDepthListBox().Tag = Nothing
                 If GetDepthListBox().Items.Count > ii Then
-                    DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ii), ii, DrawItemState.None))
+                    DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ii), ii, DrawItemState.None))
                 End If
             End If
 
@@ -426,7 +426,7 @@ Partial Public Class 采集
                 ' in ascending time order, as GenerateTimeSlots builds it.
                 If CDate(GetDepthListBox().Items(ios)).TimeOfDay > Now.AddSeconds(1).TimeOfDay Then
                     GetDepthListBox().Tag = ios
-                    DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+                    DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
 
 
                     Dim currTime As DateTime = Now
@@ -457,7 +457,7 @@ Partial Public Class 采集
             If GetDepthListBox().Items.Count > 0 Then
                 GetDepthListBox().Tag = 0
 
-                DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(0), 0, DrawItemState.None))
+                DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(0), 0, DrawItemState.None))
 
 
                 Dim currTime As DateTime = Now
@@ -488,7 +488,7 @@ Partial Public Class 采集
                 GetDepthListBox().Tag = Nothing
                 If GetDepthListBox().Items.Count > 0 Then
                     Try
-                        DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+                        DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
 
                     Catch ex As Exception
 
@@ -504,7 +504,7 @@ Partial Public Class 采集
 
 #End Region
 
-    Private Sub UpdateClearButtonState(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除ContextMenuStrip.Opening
+    Private Sub UpdateClearMenuEnabled(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除ContextMenuStrip.Opening
         清除RToolStripMenuItem.Enabled = GetDepthListBox().SelectedIndex >= 0
     End Sub
 
@@ -519,7 +519,7 @@ Partial Public Class 采集
         RefreshSchedule(Nothing, Nothing)
     End Sub
 
-    Private Sub RemoveAllSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除RToolStripMenuItem.Click
+    Private Sub RemoveSelectedSlots(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除RToolStripMenuItem.Click
 
         ' Each removal shifts the remaining indices down, so the first selected index is removed
         ' until none is selected.
