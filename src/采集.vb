@@ -12,7 +12,7 @@ Partial Public Class 采集
     ''' for deletion and nothing is fetched. Otherwise the categories for that node are reloaded on
     ''' a background thread.
     ''' </summary>
-    Private Sub HandleCollectClick(sender As Object, e As EventArgs) Handles 重新获取RToolStripMenuItem.Click
+    Private Sub OnRefetchClick(sender As Object, e As EventArgs) Handles 重新获取RToolStripMenuItem.Click
         '先清除节点
         GetRuleTree().Nodes.Clear()
         Dim NowData As New List(Of String)
@@ -51,7 +51,7 @@ Partial Public Class 采集
     End Sub
 
     ''' <summary>
-    ''' HandleCollectClick reads SelectedNode.Text without a null check, so this item is enabled
+    ''' OnRefetchClick reads SelectedNode.Text without a null check, so this item is enabled
     ''' only while a storage node is selected.
     ''' </summary>
     Private Shared Sub FetchCategories(ByVal 参数 As Object)
@@ -156,7 +156,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub DrawSelectedTreeNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles 网站列表TreeView.DrawNode
+    Private Sub DrawTaskTreeNode(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawTreeNodeEventArgs) Handles 网站列表TreeView.DrawNode
 
         If Not e.Bounds = Nothing Then
             Dim offset As Integer = (e.Node.Level * 19)
