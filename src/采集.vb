@@ -15,13 +15,13 @@ Partial Public Class 采集
     Private Sub OnRefetchClick(sender As Object, e As EventArgs) Handles 重新获取RToolStripMenuItem.Click
         '先清除节点
         GetRuleTree().Nodes.Clear()
-        Dim NowData As New List(Of String)
+        Dim databaseNames As New List(Of String)
         ' Splitting on commas gives one entry per name. An empty 公共.Databases yields a single
         ' empty entry, not an empty list.
-        NowData.AddRange(公共.Databases.Split(CChar(",")))
-        Dim aaaa As String
-        aaaa = 我的网站TreeView.SelectedNode.Text
-        If aaaa = "新建仓库任务" AndAlso CInt(公共.DataBasesCount) > 0 Then
+        databaseNames.AddRange(公共.Databases.Split(","c))
+        Dim selectedName As String
+        selectedName = 我的网站TreeView.SelectedNode.Text
+        If selectedName = "新建仓库任务" AndAlso CInt(公共.DataBasesCount) > 0 Then
             If MessageBox.Show("你确定要删除仓库「" & 我的网站TreeView.SelectedNode.Text & "」吗？", "重要询问", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
                 Runing.AppInfo.DataBases.Remove(我的网站TreeView.SelectedNode.Text)
                 Runing.AppInfo.Save()
@@ -29,8 +29,8 @@ Partial Public Class 采集
             End If
             我的网站TreeView.SelectedNode = Nothing
         Else
-            If aaaa <> "新建仓库任务" Then
-                If NowData.Contains(aaaa) = False Then
+            If selectedName <> "新建仓库任务" Then
+                If databaseNames.Contains(selectedName) = False Then
                     If MessageBox.Show("你确定要删除仓库「" & 我的网站TreeView.SelectedNode.Text & "」吗？", "重要询问", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.Yes Then
                         Runing.AppInfo.DataBases.Remove(我的网站TreeView.SelectedNode.Text)
                         Runing.AppInfo.Save()
@@ -54,8 +54,8 @@ Partial Public Class 采集
     ''' OnRefetchClick reads SelectedNode.Text without a null check, so this item is enabled
     ''' only while a storage node is selected.
     ''' </summary>
-    Private Shared Sub FetchCategories(ByVal 参数 As Object)
-        Runing.获取网站分类(CStr(参数))
+    Private Shared Sub FetchCategories(ByVal nodeText As Object)
+        Runing.获取网站分类(CStr(nodeText))
     End Sub
 
     Private Sub UpdateRetryMenuEnabled(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles ContextMenuStrip3.Opening
@@ -64,13 +64,9 @@ Partial Public Class 采集
 
     Private Sub OnSiteNodeSelected(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles 采集栏目TreeView.AfterSelect
         '修改仓库
-        Dim ccddd As Boolean
         ' With site index 2, root nodes act only as groups: selecting one expands it and clears
         ' both path fields instead of choosing it.
         If 采集网站ComboBox.SelectedIndex = 2 AndAlso e.Node.Parent Is Nothing Then
-            ccddd = True
-        End If
-        If ccddd Then
             e.Node.Expand()
             GetSiteTree().SelectedNode = Nothing
             GetFilterTextBox().Text = String.Empty
@@ -205,8 +201,7 @@ Partial Public Class 采集
         Dim node = 网站列表TreeView.Nodes(DirectCast(e.Row.Tag, Runing.AcquisitionTask).GetUploadRules().Database())
         ' The full-width strip of that one node is repainted. Update paints it at once, so the
         ' marker follows the row selection.
-        Dim re1 As New Rectangle(0, node.Bounds.Y, 网站列表TreeView.Width, node.Bounds.Height)
-        网站列表TreeView.Invalidate(re1)
+        网站列表TreeView.Invalidate(New Rectangle(0, node.Bounds.Y, 网站列表TreeView.Width, node.Bounds.Height))
         网站列表TreeView.Update()
     End Sub
 
