@@ -344,31 +344,31 @@ Partial Public Class 采集
     Private Sub GenerateTimeSlots(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         If GetLowerRadioButton().Checked Then
-            Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
+            Dim interval As Integer = Convert.ToInt32(GetDepthUpDown().Value)
             ' With 30 to 999 minutes the divisor is never zero. The count is rounded up, so 100
-            ' minutes gives ceiling(14.4) = 15, cc = 14, and 15 slots from 00:00 to 23:20. The
+            ' minutes gives ceiling(14.4) = 15, lastSlot = 14, and 15 slots from 00:00 to 23:20. The
             ' last slot is always before 24:00.
-            Dim cc As Integer = Math.Ceiling(1440 / ss) - 1
-            Dim cv As DateTime = Date.Parse("00:00")
+            Dim lastSlot As Integer = Math.Ceiling(1440 / interval) - 1
+            Dim slotTime As DateTime = Date.Parse("00:00")
 
             GetDepthListBox().Items.Clear()
-            For id As Integer = 0 To cc
-                GetDepthListBox().Items.Add(Format(cv, "HH:mm"))
-                cv = cv.AddMinutes(ss)
+            For id As Integer = 0 To lastSlot
+                GetDepthListBox().Items.Add(Format(slotTime, "HH:mm"))
+                slotTime = slotTime.AddMinutes(interval)
 
             Next
 
         ElseIf GetUpperRadioButton().Checked Then
-            Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
+            Dim interval As Integer = Convert.ToInt32(GetDepthUpDown().Value)
             ' Same rounding in hours, with 1 to 24 hours. For example, 7 gives ceiling(3.43) = 4,
-            ' cc = 3, and slots 00:00, 07:00, 14:00, 21:00. 24 gives a single slot at 00:00.
-            Dim cc As Integer = Math.Ceiling(24 / ss) - 1
-            Dim cv As DateTime = Date.Parse("00:00")
+            ' lastSlot = 3, and slots 00:00, 07:00, 14:00, 21:00. 24 gives a single slot at 00:00.
+            Dim lastSlot As Integer = Math.Ceiling(24 / interval) - 1
+            Dim slotTime As DateTime = Date.Parse("00:00")
 
             GetDepthListBox().Items.Clear()
-            For id As Integer = 0 To cc
-                GetDepthListBox().Items.Add(Format(cv, "HH:mm"))
-                cv = cv.AddHours(ss)
+            For id As Integer = 0 To lastSlot
+                GetDepthListBox().Items.Add(Format(slotTime, "HH:mm"))
+                slotTime = slotTime.AddHours(interval)
 
             Next
 
@@ -412,38 +412,38 @@ Partial Public Class 采集
             ' the old row, if still in the list, is painted without its icon before a new slot is
             ' marked.
             If GetDepthListBox().Tag IsNot Nothing Then
-                Dim ii As Integer = GetDepthListBox().Tag
+                Dim markedSlot As Integer = GetDepthListBox().Tag
                 GetDepthListBox().Tag = Nothing
-                If GetDepthListBox().Items.Count > ii Then
-                    DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ii), ii, DrawItemState.None))
+                If GetDepthListBox().Items.Count > markedSlot Then
+                    DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(markedSlot), markedSlot, DrawItemState.None))
                 End If
             End If
 
 
-            Dim items As Integer = GetDepthListBox().Items.Count - 1
-            For ios As Integer = 0 To items
+            Dim lastIndex As Integer = GetDepthListBox().Items.Count - 1
+            For slot As Integer = 0 To lastIndex
                 ' This takes the first slot later than now plus one second, so the list must stay
                 ' in ascending time order, as GenerateTimeSlots builds it.
-                If CDate(GetDepthListBox().Items(ios)).TimeOfDay > Now.AddSeconds(1).TimeOfDay Then
-                    GetDepthListBox().Tag = ios
-                    DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+                If CDate(GetDepthListBox().Items(slot)).TimeOfDay > Now.AddSeconds(1).TimeOfDay Then
+                    GetDepthListBox().Tag = slot
+                    DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(slot), slot, DrawItemState.None))
 
 
                     Dim currTime As DateTime = Now
-                    Dim updateTime As DateTime = currTime.Add(CDate(GetDepthListBox().Items(ios)).TimeOfDay - currTime.TimeOfDay)
+                    Dim updateTime As DateTime = currTime.Add(CDate(GetDepthListBox().Items(slot)).TimeOfDay - currTime.TimeOfDay)
 
                     ' The timer fires one second after the slot. For example, if it is now
                     ' 13:59:30 and the slot is 14:00, that is 31 s, so 31000 ms. On the next
                     ' refresh the slot just reached is then no longer later than now + 1 s, and
                     ' the following slot is chosen.
-                    Dim ddcr As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
+                    Dim intervalMs As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
                     GetTimer().Stop()
-                    GetTimer().Interval = ddcr
+                    GetTimer().Interval = intervalMs
                     GetTimer().Start()
 
                     Runing.Mform.GetTaskStatusLabel().Image = LocalizedResources.LoadBitmap31()
                     Runing.Mform.GetTaskStatusLabel().Text = "已開啟定時"
-                    Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetDepthListBox().Items(ios)
+                    Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetDepthListBox().Items(slot)
 
                     Runing.Mform.GetTaskStatusMenuItem().Text = "已開啟定時"
                     Runing.Mform.开始采集Button.Text = "等待开始"
@@ -463,9 +463,9 @@ Partial Public Class 采集
                 Dim currTime As DateTime = Now
                 Dim updateTime As DateTime = CDate(currTime.AddDays(1).Date & " " & GetDepthListBox().Items(0))
 
-                Dim ddcr As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
+                Dim intervalMs As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
                 GetTimer().Stop()
-                GetTimer().Interval = ddcr
+                GetTimer().Interval = intervalMs
                 GetTimer().Start()
 
                 Runing.Mform.GetTaskStatusLabel().Image = LocalizedResources.LoadBitmap31()
@@ -484,11 +484,11 @@ Partial Public Class 采集
             ' were removed. A failed redraw here is ignored.
             Runing.StopTimeing()
             If GetDepthListBox().Tag IsNot Nothing Then
-                Dim ios As Integer = GetDepthListBox().Tag
+                Dim markedSlot As Integer = GetDepthListBox().Tag
                 GetDepthListBox().Tag = Nothing
                 If GetDepthListBox().Items.Count > 0 Then
                     Try
-                        DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+                        DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(markedSlot), markedSlot, DrawItemState.None))
 
                     Catch ex As Exception
 
