@@ -12,16 +12,16 @@ Partial Public Class 采集
             Dim lines = value.Split(vbCrLf)
             For Each line As String In lines
                 If line.Trim.Length = 0 Then Continue For
-                Dim RS As String = line.Trim
-                If Not System.Text.RegularExpressions.Regex.IsMatch(RS, "^\w+://") Then RS = "http://" & RS
+                Dim url As String = line.Trim
+                If Not System.Text.RegularExpressions.Regex.IsMatch(url, "^\w+://") Then url = "http://" & url
                 ' An unparsable line throws here and is skipped, so the rest of the drop is
                 ' still read.
                 Try
-                    Dim parsedUri As New Uri(RS)
+                    Dim parsedUri As New Uri(url)
                     If parsedUri.HostNameType = UriHostNameType.Unknown Then Continue For
                     ' Exact string match, so each address is added once.
-                    If GetKeywordListBox().Items.Contains(RS) = False Then
-                        GetKeywordListBox().Items.Add(RS)
+                    If GetKeywordListBox().Items.Contains(url) = False Then
+                        GetKeywordListBox().Items.Add(url)
                     End If
                     Me.结束页码NumericUpDown.Value = GetKeywordListBox().Items.Count
                     ' The link setting is marked only when UserEdit is False, and EditValue
@@ -42,13 +42,13 @@ Partial Public Class 采集
                 Dim lines = 公共.ReadFileContent(file).Split(vbCrLf)
                 For Each line As String In lines
                     If line.Trim.Length = 0 Then Continue For
-                    Dim RS As String = line.Trim
-                    If Not System.Text.RegularExpressions.Regex.IsMatch(RS, "^\w+://") Then RS = "http://" & RS
+                    Dim url As String = line.Trim
+                    If Not System.Text.RegularExpressions.Regex.IsMatch(url, "^\w+://") Then url = "http://" & url
                     Try
-                        Dim parsedUri As New Uri(RS)
+                        Dim parsedUri As New Uri(url)
                         If parsedUri.HostNameType = UriHostNameType.Unknown Then Continue For
-                        If GetKeywordListBox().Items.Contains(RS) = False Then
-                            GetKeywordListBox().Items.Add(RS)
+                        If GetKeywordListBox().Items.Contains(url) = False Then
+                            GetKeywordListBox().Items.Add(url)
                             added = True
                         End If
                     Catch ex As Exception
