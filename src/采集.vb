@@ -45,8 +45,8 @@ Partial Public Class 采集
             GetThreadLabel().Visible = True
             ' FetchCategories runs off the UI thread and receives the node text as an Object,
             ' captured now, before the selection can change.
-            Dim p As New Thread(AddressOf FetchCategories)
-            p.Start(我的网站TreeView.SelectedNode.Text)
+            Dim loader As New Thread(AddressOf FetchCategories)
+            loader.Start(我的网站TreeView.SelectedNode.Text)
         End If
     End Sub
 
