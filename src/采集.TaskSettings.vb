@@ -42,7 +42,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub UpdateNormalModeState(ByVal sender As Object) Handles 下载图片CheckBox.CheckStateChanged
+    Private Sub OnDownloadImageChanged(ByVal sender As Object) Handles 下载图片CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858268)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858268))
@@ -53,7 +53,7 @@ Partial Public Class 采集
         GetQuaternarySource().Enabled = GetPrimarySource().GetCheckState() = TristateCheckBox.BoxState.Norma
     End Sub
 
-    Private Sub OnGridLoad(ByVal sender As Object) Handles 伪原创CheckBox.CheckStateChanged
+    Private Sub OnPseudoOriginalChanged(ByVal sender As Object) Handles 伪原创CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858251)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858251))
@@ -61,7 +61,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnCloseRequested(ByVal sender As Object) Handles 添加标签CheckBox.CheckStateChanged
+    Private Sub OnAddTagChanged(ByVal sender As Object) Handles 添加标签CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858298)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858298))
@@ -69,7 +69,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnPrintRequested(ByVal sender As Object) Handles 伪静态图片CheckBox.CheckStateChanged
+    Private Sub OnPseudoStaticImageChanged(ByVal sender As Object) Handles 伪静态图片CheckBox.CheckStateChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858283)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858283))
@@ -77,7 +77,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub UpdateCheckedModeState(ByVal sender As Object) Handles 缩略图MyCheckBox.CheckStateChanged
+    Private Sub OnThumbnailChanged(ByVal sender As Object) Handles 缩略图MyCheckBox.CheckStateChanged
         ' The thread panel is usable only while the fifth source is Checked.
         GetThreadPanel().Enabled = GetFifthSource().GetCheckState() = TristateCheckBox.BoxState.Checked
 
@@ -88,7 +88,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnPrimaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图宽NumericUpDown.ValueChanged
+    Private Sub OnThumbnailWidthChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图宽NumericUpDown.ValueChanged
         ' Setting the other count to zero keeps only one of the two counts above zero. That change
         ' raises the other handler, but a zero value stops the exchange there.
         If GetRetryUpDown().Value > 0 Then
@@ -102,7 +102,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnSecondaryCountChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图高NumericUpDown.ValueChanged
+    Private Sub OnThumbnailHeightChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 缩略图高NumericUpDown.ValueChanged
         If GetDelayUpDown().Value > 0 Then
             GetRetryUpDown().Value = 0
         End If
@@ -214,7 +214,7 @@ Partial Public Class 采集
     End Sub
 #End Region
 
-    Private Sub OnListOptionAChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 点击数上限NumericUpDown.ValueChanged, 点击数下限NumericUpDown.ValueChanged
+    Private Sub OnClickCountRangeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 点击数上限NumericUpDown.ValueChanged, 点击数下限NumericUpDown.ValueChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858343)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858343))
@@ -222,7 +222,7 @@ Partial Public Class 采集
         End If
     End Sub
 
-    Private Sub OnListOptionBChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 喜欢数下限NumericUpDown.ValueChanged, 喜欢数上限NumericUpDown.ValueChanged
+    Private Sub OnLikeCountRangeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 喜欢数下限NumericUpDown.ValueChanged, 喜欢数上限NumericUpDown.ValueChanged
         If Not Runing.UserEdit AndAlso Not Runing.EditValue.Contains(StringTable.GetString(-1793858392)) Then
             '记录用户编辑信息
             Runing.EditValue.Add(StringTable.GetString(-1793858392))
@@ -307,19 +307,19 @@ Partial Public Class 采集
 
     End Sub
 
-    Private Sub ToggleSecondaryPanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.Click
+    Private Sub ToggleSchedulePanel(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.Click
         GetDepthPanel().Visible = Not GetDepthPanel().Visible
 
     End Sub
 
     '设置鼠标经过的效果
 
-    Private Sub UpdateSecondaryIconOn(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseEnter
+    Private Sub UpdateScheduleIconOn(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseEnter
         GetDividerLabel().Image = IIf(GetDepthPanel().Visible, LocalizedResources.LoadBitmap23(), LocalizedResources.LoadBitmap39())
 
     End Sub
 
-    Private Sub UpdateSecondaryIconOff(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseLeave
+    Private Sub UpdateScheduleIconOff(ByVal sender As Object, ByVal e As System.EventArgs) Handles Label11.MouseLeave
         GetDividerLabel().Image = IIf(GetDepthPanel().Visible, LocalizedResources.LoadBitmap22(), LocalizedResources.LoadBitmap38())
 
     End Sub
@@ -344,31 +344,31 @@ Partial Public Class 采集
     Private Sub GenerateTimeSlots(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         If GetLowerRadioButton().Checked Then
-            Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
+            Dim interval As Integer = Convert.ToInt32(GetDepthUpDown().Value)
             ' With 30 to 999 minutes the divisor is never zero. The count is rounded up, so 100
-            ' minutes gives ceiling(14.4) = 15, cc = 14, and 15 slots from 00:00 to 23:20. The
+            ' minutes gives ceiling(14.4) = 15, lastSlot = 14, and 15 slots from 00:00 to 23:20. The
             ' last slot is always before 24:00.
-            Dim cc As Integer = Math.Ceiling(1440 / ss) - 1
-            Dim cv As DateTime = Date.Parse("00:00")
+            Dim lastSlot As Integer = Math.Ceiling(1440 / interval) - 1
+            Dim slotTime As DateTime = Date.Parse("00:00")
 
             GetDepthListBox().Items.Clear()
-            For id As Integer = 0 To cc
-                GetDepthListBox().Items.Add(Format(cv, "HH:mm"))
-                cv = cv.AddMinutes(ss)
+            For id As Integer = 0 To lastSlot
+                GetDepthListBox().Items.Add(Format(slotTime, "HH:mm"))
+                slotTime = slotTime.AddMinutes(interval)
 
             Next
 
         ElseIf GetUpperRadioButton().Checked Then
-            Dim ss As Integer = Convert.ToInt32(GetDepthUpDown().Value)
+            Dim interval As Integer = Convert.ToInt32(GetDepthUpDown().Value)
             ' Same rounding in hours, with 1 to 24 hours. For example, 7 gives ceiling(3.43) = 4,
-            ' cc = 3, and slots 00:00, 07:00, 14:00, 21:00. 24 gives a single slot at 00:00.
-            Dim cc As Integer = Math.Ceiling(24 / ss) - 1
-            Dim cv As DateTime = Date.Parse("00:00")
+            ' lastSlot = 3, and slots 00:00, 07:00, 14:00, 21:00. 24 gives a single slot at 00:00.
+            Dim lastSlot As Integer = Math.Ceiling(24 / interval) - 1
+            Dim slotTime As DateTime = Date.Parse("00:00")
 
             GetDepthListBox().Items.Clear()
-            For id As Integer = 0 To cc
-                GetDepthListBox().Items.Add(Format(cv, "HH:mm"))
-                cv = cv.AddHours(ss)
+            For id As Integer = 0 To lastSlot
+                GetDepthListBox().Items.Add(Format(slotTime, "HH:mm"))
+                slotTime = slotTime.AddHours(interval)
 
             Next
 
@@ -378,7 +378,7 @@ Partial Public Class 采集
         RefreshSchedule(Nothing, Nothing)
     End Sub
 
-    Private Sub DrawUrlItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles 时间表ListBox.DrawItem
+    Private Sub DrawScheduleItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles 时间表ListBox.DrawItem
 
         e.DrawBackground()
         If e.Index >= 0 Then
@@ -412,38 +412,38 @@ Partial Public Class 采集
             ' the old row, if still in the list, is painted without its icon before a new slot is
             ' marked.
             If GetDepthListBox().Tag IsNot Nothing Then
-                Dim ii As Integer = GetDepthListBox().Tag
+                Dim markedSlot As Integer = GetDepthListBox().Tag
                 GetDepthListBox().Tag = Nothing
-                If GetDepthListBox().Items.Count > ii Then
-                    DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ii), ii, DrawItemState.None))
+                If GetDepthListBox().Items.Count > markedSlot Then
+                    DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(markedSlot), markedSlot, DrawItemState.None))
                 End If
             End If
 
 
-            Dim items As Integer = GetDepthListBox().Items.Count - 1
-            For ios As Integer = 0 To items
+            Dim lastIndex As Integer = GetDepthListBox().Items.Count - 1
+            For slot As Integer = 0 To lastIndex
                 ' This takes the first slot later than now plus one second, so the list must stay
                 ' in ascending time order, as GenerateTimeSlots builds it.
-                If CDate(GetDepthListBox().Items(ios)).TimeOfDay > Now.AddSeconds(1).TimeOfDay Then
-                    GetDepthListBox().Tag = ios
-                    DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+                If CDate(GetDepthListBox().Items(slot)).TimeOfDay > Now.AddSeconds(1).TimeOfDay Then
+                    GetDepthListBox().Tag = slot
+                    DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(slot), slot, DrawItemState.None))
 
 
                     Dim currTime As DateTime = Now
-                    Dim updateTime As DateTime = currTime.Add(CDate(GetDepthListBox().Items(ios)).TimeOfDay - currTime.TimeOfDay)
+                    Dim updateTime As DateTime = currTime.Add(CDate(GetDepthListBox().Items(slot)).TimeOfDay - currTime.TimeOfDay)
 
                     ' The timer fires one second after the slot. For example, if it is now
                     ' 13:59:30 and the slot is 14:00, that is 31 s, so 31000 ms. On the next
                     ' refresh the slot just reached is then no longer later than now + 1 s, and
                     ' the following slot is chosen.
-                    Dim ddcr As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
+                    Dim intervalMs As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
                     GetTimer().Stop()
-                    GetTimer().Interval = ddcr
+                    GetTimer().Interval = intervalMs
                     GetTimer().Start()
 
                     Runing.Mform.GetTaskStatusLabel().Image = LocalizedResources.LoadBitmap31()
                     Runing.Mform.GetTaskStatusLabel().Text = "已開啟定時"
-                    Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetDepthListBox().Items(ios)
+                    Runing.Mform.GetTaskStatusLabel().ToolTipText = "下一次采集任务會在" & GetDepthListBox().Items(slot)
 
                     Runing.Mform.GetTaskStatusMenuItem().Text = "已開啟定時"
                     Runing.Mform.开始采集Button.Text = "等待开始"
@@ -457,15 +457,15 @@ Partial Public Class 采集
             If GetDepthListBox().Items.Count > 0 Then
                 GetDepthListBox().Tag = 0
 
-                DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(0), 0, DrawItemState.None))
+                DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(0), 0, DrawItemState.None))
 
 
                 Dim currTime As DateTime = Now
                 Dim updateTime As DateTime = CDate(currTime.AddDays(1).Date & " " & GetDepthListBox().Items(0))
 
-                Dim ddcr As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
+                Dim intervalMs As Integer = (DateDiff(DateInterval.Second, currTime, updateTime) + 1) * 1000
                 GetTimer().Stop()
-                GetTimer().Interval = ddcr
+                GetTimer().Interval = intervalMs
                 GetTimer().Start()
 
                 Runing.Mform.GetTaskStatusLabel().Image = LocalizedResources.LoadBitmap31()
@@ -484,11 +484,11 @@ Partial Public Class 采集
             ' were removed. A failed redraw here is ignored.
             Runing.StopTiming()
             If GetDepthListBox().Tag IsNot Nothing Then
-                Dim ios As Integer = GetDepthListBox().Tag
+                Dim markedSlot As Integer = GetDepthListBox().Tag
                 GetDepthListBox().Tag = Nothing
                 If GetDepthListBox().Items.Count > 0 Then
                     Try
-                        DrawUrlItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(ios), ios, DrawItemState.None))
+                        DrawScheduleItem(GetDepthListBox(), New DrawItemEventArgs(GetDepthListBox().CreateGraphics, GetDepthListBox().Font, GetDepthListBox().GetItemRectangle(markedSlot), markedSlot, DrawItemState.None))
 
                     Catch ex As Exception
 
@@ -504,7 +504,7 @@ Partial Public Class 采集
 
 #End Region
 
-    Private Sub UpdateClearButtonState(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除ContextMenuStrip.Opening
+    Private Sub UpdateClearMenuEnabled(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除ContextMenuStrip.Opening
         清除RToolStripMenuItem.Enabled = GetDepthListBox().SelectedIndex >= 0
     End Sub
 
@@ -519,7 +519,7 @@ Partial Public Class 采集
         RefreshSchedule(Nothing, Nothing)
     End Sub
 
-    Private Sub RemoveAllSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除RToolStripMenuItem.Click
+    Private Sub RemoveSelectedSlots(ByVal sender As Object, ByVal e As System.EventArgs) Handles 清除RToolStripMenuItem.Click
 
         ' Each removal shifts the remaining indices down, so the first selected index is removed
         ' until none is selected.
