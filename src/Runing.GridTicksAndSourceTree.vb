@@ -8,13 +8,13 @@ Partial Public Module Runing
         If _collector.GetPageGrid().Rows.Count = 0 OrElse _collector.GetPageGrid().CurrentRow Is Nothing Then Exit Sub
         ' The flag starts True and is flipped before use, so the first click on the column-0
         ' header clears every tick and the next one sets them all.
-        Static _menuWired As Boolean = True
+        Static _allTicked As Boolean = True
         If as_.ColumnIndex = 0 AndAlso as_.RowIndex < 0 Then
-            _menuWired = Not _menuWired
+            _allTicked = Not _allTicked
             _collector.GetPageGrid().CurrentRow.Cells(1).Selected = True
             For i As Integer = 0 To _collector.GetPageGrid().Rows.Count - 1
-                _collector.GetPageGrid().Rows(i).Cells(_collector.GetSeqColumn().Name).Value = _menuWired
-                DirectCast(_collector.GetPageGrid().Rows(i).Tag, AcquisitionTask).SetExecute(_menuWired)
+                _collector.GetPageGrid().Rows(i).Cells(_collector.GetSeqColumn().Name).Value = _allTicked
+                DirectCast(_collector.GetPageGrid().Rows(i).Tag, AcquisitionTask).SetExecute(_allTicked)
             Next
         ElseIf as_.ColumnIndex = 7 AndAlso as_.RowIndex < 0 Then
             ' This flag starts False, so the first click on the column-7 header ticks every row
