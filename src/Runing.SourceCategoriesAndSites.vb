@@ -81,15 +81,15 @@ Partial Public Module Runing
                 Dim ahMatche As MatchCollection = Regex.Matches(SoHTML, "<dl[\S\s\t]+?</dl>")
                 For Each Achmatch As Match In ahMatche
                     Dim ClassDictionary As New Dictionary(Of String, Dictionary(Of String, String))
-                    Dim Eememt As Match = Regex.Match(Achmatch.Value, "<dd[\S\s\t]+?</dd>")
-                    Dim sCurlUrlName As String = CurlUrlName & Regex.Match(Eememt.Value, "href=""(.+?)"">").Groups(1).Value
-                    Dim ClassName As String = Regex.Match(Eememt.Value, ">(.+?)</a>").Groups(1).Value
+                    Dim ddMatch As Match = Regex.Match(Achmatch.Value, "<dd[\S\s\t]+?</dd>")
+                    Dim sCurlUrlName As String = CurlUrlName & Regex.Match(ddMatch.Value, "href=""(.+?)"">").Groups(1).Value
+                    Dim ClassName As String = Regex.Match(ddMatch.Value, ">(.+?)</a>").Groups(1).Value
                     Dim DataSourceUrl As New Dictionary(Of String, String)
                     Dim Achdt As String = Regex.Match(Achmatch.Value, "<dt[\S\s\t]+?</dt>").Value
                     ' When the <dd> link has no text, the name comes from the span after
                     ' "<b>:</b>", and the <dt> link is not added as an entry.
                     If ClassName.Length = 0 Then
-                        ClassName = Regex.Match(Eememt.Value, "<b>:</b>([\f\n\r\t\v\S\s\t]+?)</span>").Groups(1).Value.Trim
+                        ClassName = Regex.Match(ddMatch.Value, "<b>:</b>([\f\n\r\t\v\S\s\t]+?)</span>").Groups(1).Value.Trim
                     Else
                         Dim imatchstr As String = Regex.Match(Achdt, "<a href=""[\S\s\t]+?</a>").Value
                         Dim iHref As String = New Uri(New Uri(CurlUrlName), Regex.Match(Achdt, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
@@ -100,7 +100,7 @@ Partial Public Module Runing
                     End If
                     Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & ClassName, False, -1, -1)
 
-                    Dim itdMatches As MatchCollection = Regex.Matches(Eememt.Value, "<a href=""[\S\s\t]+?</dd>")
+                    Dim itdMatches As MatchCollection = Regex.Matches(ddMatch.Value, "<a href=""[\S\s\t]+?</dd>")
                     For Each itdmatch As Match In itdMatches
                         Dim iDataSourceUrl As New Dictionary(Of String, String)
                         Dim Horurl = New Uri(New Uri(CurlUrlName), Regex.Match(itdmatch.Value, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
@@ -188,10 +188,10 @@ Partial Public Module Runing
                                 ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                 ClassDictionary.Add(Ys.InnerText, ClassDictionary1S)
                             Next
-                            Dim pinleiRihgt As XmlNode = pinleiNoder(pn).SelectSingleNode("div[@class=""pinlei_right fl""]")
-                            If Not pinleiRihgt Is Nothing Then
+                            Dim pinleiRight As XmlNode = pinleiNoder(pn).SelectSingleNode("div[@class=""pinlei_right fl""]")
+                            If Not pinleiRight Is Nothing Then
                                 ' Only the current left block's divs with the right block's class name.
-                                Dim Divs As XmlNodeList = pinleiNoder(pn).SelectNodes("div[@class=""" & pinleiRihgt.Attributes("class").Value & """]")
+                                Dim Divs As XmlNodeList = pinleiNoder(pn).SelectNodes("div[@class=""" & pinleiRight.Attributes("class").Value & """]")
                                 For d As Integer = 0 To Divs.Count - 1
                                     Dim ClassDictionary1R As XmlNodeList = Divs(d).SelectNodes("div/a")
                                     For cc As Integer = 0 To ClassDictionary1R.Count - 1
@@ -262,13 +262,13 @@ Partial Public Module Runing
                         Dim Titlexmlnode As XmlNode = ClassNode.SelectSingleNode("dl/dt")
                         If Not Titlexmlnode Is Nothing Then
                             Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & Titlexmlnode.InnerText, False, -1, -1)
-                            Dim ClassNmaeXmlNodeList As XmlNodeList = ClassNode.SelectNodes("dl/dd/a")
+                            Dim ClassNameXmlNodeList As XmlNodeList = ClassNode.SelectNodes("dl/dd/a")
                             Dim ClassDictionary1 As New Dictionary(Of String, String)
                             ' This site's leaves store the raw cat-param string instead of a pair
                             ' of URLs, so this tree has one level fewer. The dt's own value is
                             ' stored under the 其他 key next to its children.
                             ClassDictionary1.Add("其他", Titlexmlnode.Attributes("cat-param").Value)
-                            For Each TitleClass As XmlNode In ClassNmaeXmlNodeList
+                            For Each TitleClass As XmlNode In ClassNameXmlNodeList
                                 Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & TitleClass.InnerText, False, -1, -1)
                                 ClassDictionary1.Add(TitleClass.InnerText, TitleClass.Attributes("cat-param").Value)
                             Next
