@@ -152,21 +152,21 @@ Partial Public Module Runing
             Try
                 Dim NavMenuItem As XmlNodeList = Doc2.SelectNodes("//div[@class=""g-navmenu-item""]")
                 For i As Integer = 0 To NavMenuItem.Count - 1
-                    Dim Avarchar As String = NavMenuItem(i).Attributes("cat-param").Value
+                    Dim CategoryUrl As String = NavMenuItem(i).Attributes("cat-param").Value
                     Dim ClassContent As New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String)))
                     Dim ClassDictionary As New Dictionary(Of String, Dictionary(Of String, String))
                     Dim ClassDictionary1 As New Dictionary(Of String, String)
                     ' The text before the first "/" is kept and "index.htm" is appended, so
                     ' "abc/def" becomes "abcindex.htm". If there is no "/", IndexOf returns -1 and
                     ' Substring throws, which the Catch below turns into a failed run.
-                    ClassDictionary1.Add("来源网址", Avarchar.Substring(0, Avarchar.IndexOf("/")) & "index.htm")
+                    ClassDictionary1.Add("来源网址", CategoryUrl.Substring(0, CategoryUrl.IndexOf("/")) & "index.htm")
                     ' Here both keys hold the same value, with no page token.
-                    ClassDictionary1.Add("绝对路径", Avarchar.Substring(0, Avarchar.IndexOf("/")) & "index.htm")
+                    ClassDictionary1.Add("绝对路径", CategoryUrl.Substring(0, CategoryUrl.IndexOf("/")) & "index.htm")
                     ' Every category level gets an entry keyed 其他 that holds the category's own
                     ' link beside its children.
                     ClassDictionary.Add("其他", ClassDictionary1)
                     ClassContent.Add("其他", ClassDictionary)
-                    Dim Doc3 As XmlDocument = 公共.GetXmlDocument(Avarchar, Encoding.UTF8, Nothing, Nothing)
+                    Dim Doc3 As XmlDocument = 公共.GetXmlDocument(CategoryUrl, Encoding.UTF8, Nothing, Nothing)
                     ' A nav item whose page fails to load is skipped silently and does not count
                     ' as a failure.
                     If Not Doc3 Is Nothing Then
@@ -193,11 +193,11 @@ Partial Public Module Runing
                                 ' Only the current left block's divs with the right block's class name.
                                 Dim Divs As XmlNodeList = pinleiNoder(pn).SelectNodes("div[@class=""" & pinleiRight.Attributes("class").Value & """]")
                                 For d As Integer = 0 To Divs.Count - 1
-                                    Dim ClassDictionary1R As XmlNodeList = Divs(d).SelectNodes("div/a")
-                                    For cc As Integer = 0 To ClassDictionary1R.Count - 1
+                                    Dim RightLinks As XmlNodeList = Divs(d).SelectNodes("div/a")
+                                    For cc As Integer = 0 To RightLinks.Count - 1
                                         Dim ClassDictionary1S As New Dictionary(Of String, String)
-                                        Dim Ys As XmlNode = ClassDictionary1R(cc)
-                                        Dim Yname As String = CurlUrlName & ClassDictionary1R(cc).Attributes("cat-param").Value
+                                        Dim Ys As XmlNode = RightLinks(cc)
+                                        Dim Yname As String = CurlUrlName & RightLinks(cc).Attributes("cat-param").Value
                                         ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                         ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                         ClassDictionary.Add(Ys.InnerText, ClassDictionary1S)
