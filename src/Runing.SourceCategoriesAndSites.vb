@@ -252,13 +252,13 @@ Partial Public Module Runing
             Try
             Dim NavMenuItem As XmlNodeList = Doc2.SelectNodes("//div[@class=""nav f-menu""]/div")
             For Each NavNode As XmlNode In NavMenuItem
-                Dim AvarcharXmlNode As XmlNode = NavNode.SelectSingleNode("a")
-                If Not AvarcharXmlNode Is Nothing Then
-                    Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & AvarcharXmlNode.InnerText, False, -1, -1)
+                Dim TopLink As XmlNode = NavNode.SelectSingleNode("a")
+                If Not TopLink Is Nothing Then
+                    Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & TopLink.InnerText, False, -1, -1)
                     Dim DicDictionary1 As New Dictionary(Of String, Dictionary(Of String, String))
-                    Dim CategoryName As XmlNodeList = NavNode.SelectNodes("ul/li/a")
+                    Dim CategoryLinks As XmlNodeList = NavNode.SelectNodes("ul/li/a")
 
-                    For Each ClassNode As XmlNode In CategoryName
+                    For Each ClassNode As XmlNode In CategoryLinks
                         Dim Titlexmlnode As XmlNode = ClassNode.SelectSingleNode("dl/dt")
                         If Not Titlexmlnode Is Nothing Then
                             Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & Titlexmlnode.InnerText, False, -1, -1)
@@ -275,7 +275,7 @@ Partial Public Module Runing
                             DicDictionary1.Add(Titlexmlnode.InnerText, ClassDictionary1)
                         End If
                     Next
-                    AitaobaoClassify.Add(AvarcharXmlNode.InnerText, DicDictionary1)
+                    AitaobaoClassify.Add(TopLink.InnerText, DicDictionary1)
                 End If
             Next
                 _categories.AitaobaoClassify = AitaobaoClassify
