@@ -165,8 +165,7 @@ Partial Public Module Runing
         ' does not launch another thread.
         GuangClassify = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String))))
         Dim str1, urls, str As String
-        Dim matchs, matchs2 As MatchCollection
-        Dim i As Integer
+        Dim matchs As MatchCollection
         Dim dpv As Dictionary(Of String, String)
         Dim hc As Dictionary(Of String, Dictionary(Of String, String))
         Dim st As String
@@ -181,11 +180,8 @@ Partial Public Module Runing
         str1 = Regex.Match(str, "<div class=""cm-classification fn-clear"">.*?</div>\s+?</div>\s+?</div>").Groups(0).Value
         If str1.Length = 0 Then Throw New Net.WebException(urls)
         If str1 IsNot Nothing Then
-            ' Headings and lists are paired by position: the i-th heading link goes with the i-th
-            ' list, and i advances once per heading. The heading's text keys the category.
+            ' The heading's text keys the category.
             matchs = Regex.Matches(str1, "<h2><a.*?href=""(.*?)"">(.*?)</a></h2>")
-            matchs2 = Regex.Matches(str1, "<ul>.*?</ul>")
-            i = 0
             For Each tmps In matchs
                 st = tmps.Groups(2).Value
                 Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "已读取商品类别:" & st, False, -1, -1)
@@ -244,7 +240,6 @@ Partial Public Module Runing
                     Next
                 End If
                 GuangClassify.Add(st, hb)
-                i += 1
             Next
         End If
             _categories.GuangClassify = GuangClassify
