@@ -148,7 +148,6 @@ Partial Public Module Runing
                 Next
                 tree.Nodes.Add(treeNode1)
             Next
-            tree = Nothing
         Else
             _collector.GetStartButton().Enabled = True
         End If
@@ -221,8 +220,6 @@ Partial Public Module Runing
                                 ' unique within a group.
                                 classify1.Add(indexs.InnerText, ci)
                             Next
-                        Else
-                            c2 = c0.ChildNodes(1)
                         End If
                         If classify1.Count > 0 Then hb.Add(c1.InnerText, classify1)
                     Next
@@ -281,7 +278,6 @@ Partial Public Module Runing
                 Next
                 tree.Nodes.Add(treeNode1)
             Next
-            tree = Nothing
         Else : _collector.GetStartButton().Enabled = True
         End If
         _collector.GetProgressLabel().Visible = False
