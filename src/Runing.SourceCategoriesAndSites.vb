@@ -327,9 +327,9 @@ Partial Public Module Runing
     ''' </summary>
     Public Sub UpDomainNameInfo()
         _collector.GetChapterTree().Nodes.Clear()
-        For Each appiMy As KeyValuePair(Of String, ApplicationData.DataBaseConfig) In AppInfo.DataBases
-            Dim AppINTNode As TreeNode = _collector.GetChapterTree().Nodes.Add(appiMy.Key)
-            AppINTNode.Name = appiMy.Key
+        For Each siteEntry As KeyValuePair(Of String, ApplicationData.DataBaseConfig) In AppInfo.DataBases
+            Dim siteNode As TreeNode = _collector.GetChapterTree().Nodes.Add(siteEntry.Key)
+            siteNode.Name = siteEntry.Key
         Next
     End Sub
 End Module
