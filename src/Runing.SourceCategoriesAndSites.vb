@@ -19,12 +19,12 @@ Partial Public Module Runing
         Dim NavRegStr = "<a href=""/classified/women/clothing/(.+?)"">(.+?)</a>"
         ' Group 1 is the slug appended to CurlUrlName to fetch the sub-page. Group 2 is the
         ' display name used as the top-level key.
-        Dim Matche2S As MatchCollection = Regex.Matches(HtmlCode, NavRegStr)
+        Dim NavMatches As MatchCollection = Regex.Matches(HtmlCode, NavRegStr)
         MeilishuoClassify = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String))))
         ' A page that fails to load or has another layout ends in the Catch below.
         Try
-        If Matche2S.Count = 0 Then Throw New Net.WebException(CurlUrlName)
-        For Each Match1 As Match In Matche2S
+        If NavMatches.Count = 0 Then Throw New Net.WebException(CurlUrlName)
+        For Each Match1 As Match In NavMatches
             Dim DicDictionary1 As New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String)))
             Dim myList1HTML As String = ReadUrl(CurlUrlName & Match1.Groups(1).Value, Nothing, Nothing, Encoding.UTF8, True, False, Nothing)
             ' Two page layouts are handled: a level-2 filter block made of <dl> groups, or a nav
