@@ -8,13 +8,13 @@ Partial Public Module Runing
         If _collector.GetPageGrid().Rows.Count = 0 OrElse _collector.GetPageGrid().CurrentRow Is Nothing Then Exit Sub
         ' The flag starts True and is flipped before use, so the first click on the column-0
         ' header clears every tick and the next one sets them all.
-        Static _menuWired As Boolean = True
+        Static _allTicked As Boolean = True
         If as_.ColumnIndex = 0 AndAlso as_.RowIndex < 0 Then
-            _menuWired = Not _menuWired
+            _allTicked = Not _allTicked
             _collector.GetPageGrid().CurrentRow.Cells(1).Selected = True
             For i As Integer = 0 To _collector.GetPageGrid().Rows.Count - 1
-                _collector.GetPageGrid().Rows(i).Cells(_collector.GetSeqColumn().Name).Value = _menuWired
-                DirectCast(_collector.GetPageGrid().Rows(i).Tag, AcquisitionTask).SetExecute(_menuWired)
+                _collector.GetPageGrid().Rows(i).Cells(_collector.GetSeqColumn().Name).Value = _allTicked
+                DirectCast(_collector.GetPageGrid().Rows(i).Tag, AcquisitionTask).SetExecute(_allTicked)
             Next
         ElseIf as_.ColumnIndex = 7 AndAlso as_.RowIndex < 0 Then
             ' This flag starts False, so the first click on the column-7 header ticks every row
@@ -148,7 +148,6 @@ Partial Public Module Runing
                 Next
                 tree.Nodes.Add(treeNode1)
             Next
-            tree = Nothing
         Else
             _collector.GetStartButton().Enabled = True
         End If
@@ -165,8 +164,7 @@ Partial Public Module Runing
         ' does not launch another thread.
         GuangClassify = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String))))
         Dim str1, urls, str As String
-        Dim matchs, matchs2 As MatchCollection
-        Dim i As Integer
+        Dim matchs As MatchCollection
         Dim dpv As Dictionary(Of String, String)
         Dim hc As Dictionary(Of String, Dictionary(Of String, String))
         Dim st As String
@@ -181,11 +179,8 @@ Partial Public Module Runing
         str1 = Regex.Match(str, "<div class=""cm-classification fn-clear"">.*?</div>\s+?</div>\s+?</div>").Groups(0).Value
         If str1.Length = 0 Then Throw New Net.WebException(urls)
         If str1 IsNot Nothing Then
-            ' Headings and lists are paired by position: the i-th heading link goes with the i-th
-            ' list, and i advances once per heading. The heading's text keys the category.
+            ' The heading's text keys the category.
             matchs = Regex.Matches(str1, "<h2><a.*?href=""(.*?)"">(.*?)</a></h2>")
-            matchs2 = Regex.Matches(str1, "<ul>.*?</ul>")
-            i = 0
             For Each tmps In matchs
                 st = tmps.Groups(2).Value
                 Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "已读取商品类别:" & st, False, -1, -1)
@@ -225,8 +220,6 @@ Partial Public Module Runing
                                 ' unique within a group.
                                 classify1.Add(indexs.InnerText, ci)
                             Next
-                        Else
-                            c2 = c0.ChildNodes(1)
                         End If
                         If classify1.Count > 0 Then hb.Add(c1.InnerText, classify1)
                     Next
@@ -244,7 +237,6 @@ Partial Public Module Runing
                     Next
                 End If
                 GuangClassify.Add(st, hb)
-                i += 1
             Next
         End If
             _categories.GuangClassify = GuangClassify
@@ -286,7 +278,6 @@ Partial Public Module Runing
                 Next
                 tree.Nodes.Add(treeNode1)
             Next
-            tree = Nothing
         Else : _collector.GetStartButton().Enabled = True
         End If
         _collector.GetProgressLabel().Visible = False

@@ -19,12 +19,12 @@ Partial Public Module Runing
         Dim NavRegStr = "<a href=""/classified/women/clothing/(.+?)"">(.+?)</a>"
         ' Group 1 is the slug appended to CurlUrlName to fetch the sub-page. Group 2 is the
         ' display name used as the top-level key.
-        Dim Matche2S As MatchCollection = Regex.Matches(HtmlCode, NavRegStr)
+        Dim NavMatches As MatchCollection = Regex.Matches(HtmlCode, NavRegStr)
         MeilishuoClassify = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String))))
         ' A page that fails to load or has another layout ends in the Catch below.
         Try
-        If Matche2S.Count = 0 Then Throw New Net.WebException(CurlUrlName)
-        For Each Match1 As Match In Matche2S
+        If NavMatches.Count = 0 Then Throw New Net.WebException(CurlUrlName)
+        For Each Match1 As Match In NavMatches
             Dim DicDictionary1 As New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String)))
             Dim myList1HTML As String = ReadUrl(CurlUrlName & Match1.Groups(1).Value, Nothing, Nothing, Encoding.UTF8, True, False, Nothing)
             ' Two page layouts are handled: a level-2 filter block made of <dl> groups, or a nav
@@ -81,15 +81,15 @@ Partial Public Module Runing
                 Dim ahMatche As MatchCollection = Regex.Matches(SoHTML, "<dl[\S\s\t]+?</dl>")
                 For Each Achmatch As Match In ahMatche
                     Dim ClassDictionary As New Dictionary(Of String, Dictionary(Of String, String))
-                    Dim Eememt As Match = Regex.Match(Achmatch.Value, "<dd[\S\s\t]+?</dd>")
-                    Dim sCurlUrlName As String = CurlUrlName & Regex.Match(Eememt.Value, "href=""(.+?)"">").Groups(1).Value
-                    Dim ClassName As String = Regex.Match(Eememt.Value, ">(.+?)</a>").Groups(1).Value
+                    Dim ddMatch As Match = Regex.Match(Achmatch.Value, "<dd[\S\s\t]+?</dd>")
+                    Dim sCurlUrlName As String = CurlUrlName & Regex.Match(ddMatch.Value, "href=""(.+?)"">").Groups(1).Value
+                    Dim ClassName As String = Regex.Match(ddMatch.Value, ">(.+?)</a>").Groups(1).Value
                     Dim DataSourceUrl As New Dictionary(Of String, String)
                     Dim Achdt As String = Regex.Match(Achmatch.Value, "<dt[\S\s\t]+?</dt>").Value
                     ' When the <dd> link has no text, the name comes from the span after
                     ' "<b>:</b>", and the <dt> link is not added as an entry.
                     If ClassName.Length = 0 Then
-                        ClassName = Regex.Match(Eememt.Value, "<b>:</b>([\f\n\r\t\v\S\s\t]+?)</span>").Groups(1).Value.Trim
+                        ClassName = Regex.Match(ddMatch.Value, "<b>:</b>([\f\n\r\t\v\S\s\t]+?)</span>").Groups(1).Value.Trim
                     Else
                         Dim imatchstr As String = Regex.Match(Achdt, "<a href=""[\S\s\t]+?</a>").Value
                         Dim iHref As String = New Uri(New Uri(CurlUrlName), Regex.Match(Achdt, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
@@ -100,7 +100,7 @@ Partial Public Module Runing
                     End If
                     Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & ClassName, False, -1, -1)
 
-                    Dim itdMatches As MatchCollection = Regex.Matches(Eememt.Value, "<a href=""[\S\s\t]+?</dd>")
+                    Dim itdMatches As MatchCollection = Regex.Matches(ddMatch.Value, "<a href=""[\S\s\t]+?</dd>")
                     For Each itdmatch As Match In itdMatches
                         Dim iDataSourceUrl As New Dictionary(Of String, String)
                         Dim Horurl = New Uri(New Uri(CurlUrlName), Regex.Match(itdmatch.Value, "href=""(.+?)"">").Groups(1).Value).AbsoluteUri
@@ -152,21 +152,21 @@ Partial Public Module Runing
             Try
                 Dim NavMenuItem As XmlNodeList = Doc2.SelectNodes("//div[@class=""g-navmenu-item""]")
                 For i As Integer = 0 To NavMenuItem.Count - 1
-                    Dim Avarchar As String = NavMenuItem(i).Attributes("cat-param").Value
+                    Dim CategoryUrl As String = NavMenuItem(i).Attributes("cat-param").Value
                     Dim ClassContent As New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, String)))
                     Dim ClassDictionary As New Dictionary(Of String, Dictionary(Of String, String))
                     Dim ClassDictionary1 As New Dictionary(Of String, String)
                     ' The text before the first "/" is kept and "index.htm" is appended, so
                     ' "abc/def" becomes "abcindex.htm". If there is no "/", IndexOf returns -1 and
                     ' Substring throws, which the Catch below turns into a failed run.
-                    ClassDictionary1.Add("来源网址", Avarchar.Substring(0, Avarchar.IndexOf("/")) & "index.htm")
+                    ClassDictionary1.Add("来源网址", CategoryUrl.Substring(0, CategoryUrl.IndexOf("/")) & "index.htm")
                     ' Here both keys hold the same value, with no page token.
-                    ClassDictionary1.Add("绝对路径", Avarchar.Substring(0, Avarchar.IndexOf("/")) & "index.htm")
+                    ClassDictionary1.Add("绝对路径", CategoryUrl.Substring(0, CategoryUrl.IndexOf("/")) & "index.htm")
                     ' Every category level gets an entry keyed 其他 that holds the category's own
                     ' link beside its children.
                     ClassDictionary.Add("其他", ClassDictionary1)
                     ClassContent.Add("其他", ClassDictionary)
-                    Dim Doc3 As XmlDocument = 公共.GetXmlDocument(Avarchar, Encoding.UTF8, Nothing, Nothing)
+                    Dim Doc3 As XmlDocument = 公共.GetXmlDocument(CategoryUrl, Encoding.UTF8, Nothing, Nothing)
                     ' A nav item whose page fails to load is skipped silently and does not count
                     ' as a failure.
                     If Not Doc3 Is Nothing Then
@@ -188,16 +188,16 @@ Partial Public Module Runing
                                 ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                 ClassDictionary.Add(Ys.InnerText, ClassDictionary1S)
                             Next
-                            Dim pinleiRihgt As XmlNode = pinleiNoder(pn).SelectSingleNode("div[@class=""pinlei_right fl""]")
-                            If Not pinleiRihgt Is Nothing Then
+                            Dim pinleiRight As XmlNode = pinleiNoder(pn).SelectSingleNode("div[@class=""pinlei_right fl""]")
+                            If Not pinleiRight Is Nothing Then
                                 ' Only the current left block's divs with the right block's class name.
-                                Dim Divs As XmlNodeList = pinleiNoder(pn).SelectNodes("div[@class=""" & pinleiRihgt.Attributes("class").Value & """]")
+                                Dim Divs As XmlNodeList = pinleiNoder(pn).SelectNodes("div[@class=""" & pinleiRight.Attributes("class").Value & """]")
                                 For d As Integer = 0 To Divs.Count - 1
-                                    Dim ClassDictionary1R As XmlNodeList = Divs(d).SelectNodes("div/a")
-                                    For cc As Integer = 0 To ClassDictionary1R.Count - 1
+                                    Dim RightLinks As XmlNodeList = Divs(d).SelectNodes("div/a")
+                                    For cc As Integer = 0 To RightLinks.Count - 1
                                         Dim ClassDictionary1S As New Dictionary(Of String, String)
-                                        Dim Ys As XmlNode = ClassDictionary1R(cc)
-                                        Dim Yname As String = CurlUrlName & ClassDictionary1R(cc).Attributes("cat-param").Value
+                                        Dim Ys As XmlNode = RightLinks(cc)
+                                        Dim Yname As String = CurlUrlName & RightLinks(cc).Attributes("cat-param").Value
                                         ClassDictionary1S.Add("来源网址", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                         ClassDictionary1S.Add("绝对路径", Yname.Substring(0, Yname.IndexOf("/", CurlUrlName.Length)) & "index.htm")
                                         ClassDictionary.Add(Ys.InnerText, ClassDictionary1S)
@@ -252,30 +252,30 @@ Partial Public Module Runing
             Try
             Dim NavMenuItem As XmlNodeList = Doc2.SelectNodes("//div[@class=""nav f-menu""]/div")
             For Each NavNode As XmlNode In NavMenuItem
-                Dim AvarcharXmlNode As XmlNode = NavNode.SelectSingleNode("a")
-                If Not AvarcharXmlNode Is Nothing Then
-                    Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & AvarcharXmlNode.InnerText, False, -1, -1)
+                Dim TopLink As XmlNode = NavNode.SelectSingleNode("a")
+                If Not TopLink Is Nothing Then
+                    Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & TopLink.InnerText, False, -1, -1)
                     Dim DicDictionary1 As New Dictionary(Of String, Dictionary(Of String, String))
-                    Dim CategoryName As XmlNodeList = NavNode.SelectNodes("ul/li/a")
+                    Dim CategoryLinks As XmlNodeList = NavNode.SelectNodes("ul/li/a")
 
-                    For Each ClassNode As XmlNode In CategoryName
+                    For Each ClassNode As XmlNode In CategoryLinks
                         Dim Titlexmlnode As XmlNode = ClassNode.SelectSingleNode("dl/dt")
                         If Not Titlexmlnode Is Nothing Then
                             Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & Titlexmlnode.InnerText, False, -1, -1)
-                            Dim ClassNmaeXmlNodeList As XmlNodeList = ClassNode.SelectNodes("dl/dd/a")
+                            Dim ClassNameXmlNodeList As XmlNodeList = ClassNode.SelectNodes("dl/dd/a")
                             Dim ClassDictionary1 As New Dictionary(Of String, String)
                             ' This site's leaves store the raw cat-param string instead of a pair
                             ' of URLs, so this tree has one level fewer. The dt's own value is
                             ' stored under the 其他 key next to its children.
                             ClassDictionary1.Add("其他", Titlexmlnode.Attributes("cat-param").Value)
-                            For Each TitleClass As XmlNode In ClassNmaeXmlNodeList
+                            For Each TitleClass As XmlNode In ClassNameXmlNodeList
                                 Mform.BeginInvoke(New SettingsHandler(AddressOf UpdateProgress), True, "开始采集栏目:" & TitleClass.InnerText, False, -1, -1)
                                 ClassDictionary1.Add(TitleClass.InnerText, TitleClass.Attributes("cat-param").Value)
                             Next
                             DicDictionary1.Add(Titlexmlnode.InnerText, ClassDictionary1)
                         End If
                     Next
-                    AitaobaoClassify.Add(AvarcharXmlNode.InnerText, DicDictionary1)
+                    AitaobaoClassify.Add(TopLink.InnerText, DicDictionary1)
                 End If
             Next
                 _categories.AitaobaoClassify = AitaobaoClassify
@@ -327,9 +327,9 @@ Partial Public Module Runing
     ''' </summary>
     Public Sub UpDomainNameInfo()
         _collector.GetChapterTree().Nodes.Clear()
-        For Each appiMy As KeyValuePair(Of String, ApplicationData.DataBaseConfig) In AppInfo.DataBases
-            Dim AppINTNode As TreeNode = _collector.GetChapterTree().Nodes.Add(appiMy.Key)
-            AppINTNode.Name = appiMy.Key
+        For Each siteEntry As KeyValuePair(Of String, ApplicationData.DataBaseConfig) In AppInfo.DataBases
+            Dim siteNode As TreeNode = _collector.GetChapterTree().Nodes.Add(siteEntry.Key)
+            siteNode.Name = siteEntry.Key
         Next
     End Sub
 End Module
