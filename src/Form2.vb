@@ -13,7 +13,7 @@ Public Partial Class Form2
     ''' <summary>
     ''' Stop flag: the UI thread sets it and the collection worker reads it.
     ''' </summary>
-    Dim cjzt As Boolean
+    Dim stopRequested As Boolean
     Dim net As 公共.Website
     Dim updir As String
     Dim upnodeid As String
@@ -106,13 +106,13 @@ Public Partial Class Form2
             开始采词Button.Text = "停止采词"
             ' Cleared before the worker starts, so a stop from an earlier run does not end this
             ' one at once.
-            cjzt = False
+            stopRequested = False
             Dim 采集线程 As New Threading.Thread(AddressOf 开始采集)
             采集线程.Start(NumericUpDown1.Value)
         Else
             ' The button offers a new start only when ReFresh reports that this worker has ended.
             开始采词Button.Enabled = False
-            cjzt = True
+            stopRequested = True
         End If
 
     End Sub
@@ -139,7 +139,7 @@ Public Partial Class Form2
             ' the node's full path.
             qccj.Add(sites(i), New Hashtable())
             搜索(tn.Nodes, qccj(sites(i)), sites(i), 1, 页数, cookie, SiteMap)
-            If cjzt Then
+            If stopRequested Then
                 Exit For
             End If
         Next
@@ -174,7 +174,7 @@ Public Partial Class Form2
 
     '递归采集
     Private Sub 搜索(ByRef 节点 As TreeNodeCollection, ByRef 临时qccj As Hashtable, ByVal 标题 As String, ByVal 页码 As Integer, ByVal 最大页码 As Integer, ByVal cookie As CookieContainer, ByRef 采集的列表 As List(Of String))
-        If cjzt Then Exit Sub
+        If stopRequested Then Exit Sub
         Dim 新节点 As TreeNode
         Dim info As String = "http://www.google.com/complete/search?q=" & 标题
         Try
@@ -211,7 +211,7 @@ Public Partial Class Form2
                         搜索(新节点.Nodes, i.Value, i.Key, 页码 + 1, 最大页码, cookie, 采集的列表)
                         ' The stop flag is checked after each child, so a stop request skips the
                         ' remaining siblings at every level.
-                        If cjzt Then Exit Sub
+                        If stopRequested Then Exit Sub
                     Next
                 End If
             End If
