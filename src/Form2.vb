@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 Imports System.IO
 Public Partial Class Form2
     Dim sites As String()
-    Dim qccj As Hashtable
+    Dim termTree As Hashtable
     ''' <summary>
     ''' Every term collected in this run, seeds and suggestions alike. It is used for de-duplication
     ''' and for counts.
@@ -96,7 +96,7 @@ Public Partial Class Form2
     Private Sub 开始采词Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 开始采词Button.Click
         If 开始采词Button.Text = "开始采词" Then
             已采词TreeView.Nodes.Clear()
-            qccj = New Hashtable
+            termTree = New Hashtable
             ' Empty entries from ";;" are kept and counted in the total.
             sites = TextBox1.Text.Trim.Split(";")
             GroupBox2.Text = "站点(共" & sites.Length & "个)"
@@ -122,7 +122,7 @@ Public Partial Class Form2
         Dim sites As String() = Me.sites
         Dim cookie As CookieContainer = Runing.GetCookie
         SiteMap = New List(Of String)
-        qccj = New Hashtable
+        termTree = New Hashtable
         For i As Integer = 0 To UBound(sites)
             ' SiteMap also holds every suggestion collected so far, so a later seed that already
             ' appeared as a suggestion is skipped like a duplicate seed.
@@ -134,11 +134,11 @@ Public Partial Class Form2
             ' Invoke waits for the UI thread and returns the node, which becomes the parent for
             ' the recursion. The tree itself is only touched on the UI thread.
             Dim tn As TreeNode = Me.Invoke(New AddNodeCallback(AddressOf TreeView1_创建节点), New Object() {Nothing, sites(i)})
-            ' qccj mirrors the tree. Each key is a term and its value is a Hashtable of that
+            ' termTree mirrors the tree. Each key is a term and its value is a Hashtable of that
             ' term's children, starting from one table per seed. The drag-drop pruning walks it by
             ' the node's full path.
-            qccj.Add(sites(i), New Hashtable())
-            搜索(tn.Nodes, qccj(sites(i)), sites(i), 1, 页数, cookie, SiteMap)
+            termTree.Add(sites(i), New Hashtable())
+            搜索(tn.Nodes, termTree(sites(i)), sites(i), 1, 页数, cookie, SiteMap)
             If stopRequested Then
                 Exit For
             End If
@@ -173,7 +173,7 @@ Public Partial Class Form2
     End Sub
 
     '递归采集
-    Private Sub 搜索(ByRef 节点 As TreeNodeCollection, ByRef 临时qccj As Hashtable, ByVal 标题 As String, ByVal 页码 As Integer, ByVal 最大页码 As Integer, ByVal cookie As CookieContainer, ByRef 采集的列表 As List(Of String))
+    Private Sub 搜索(ByRef 节点 As TreeNodeCollection, ByRef subtree As Hashtable, ByVal 标题 As String, ByVal 页码 As Integer, ByVal 最大页码 As Integer, ByVal cookie As CookieContainer, ByRef 采集的列表 As List(Of String))
         If stopRequested Then Exit Sub
         Dim 新节点 As TreeNode
         Dim info As String = "http://www.google.com/complete/search?q=" & 标题
@@ -196,7 +196,7 @@ Public Partial Class Form2
                         If 页码 = 最大页码 Then
                             新节点 = Me.Invoke(New AddNodeCallback(AddressOf TreeView1_创建节点), New Object() {节点, 节点标题})
                         End If
-                        临时qccj.Add(节点标题, New Hashtable)
+                        subtree.Add(节点标题, New Hashtable)
                     End If
                 Next
 
@@ -206,7 +206,7 @@ Public Partial Class Form2
                 If 页码 <> 最大页码 Then
                     ' Hashtable enumeration is not insertion order, so sibling order in the tree
                     ' can differ from the suggestion order.
-                    For Each i As DictionaryEntry In 临时qccj
+                    For Each i As DictionaryEntry In subtree
                         新节点 = Me.Invoke(New AddNodeCallback(AddressOf TreeView1_创建节点), New Object() {节点, i.Key})
                         搜索(新节点.Nodes, i.Value, i.Key, 页码 + 1, 最大页码, cookie, 采集的列表)
                         ' The stop flag is checked after each child, so a stop request skips the
@@ -223,10 +223,10 @@ Public Partial Class Form2
         ' Only between runs: the worker walks and fills these tables and SiteMap while it runs.
         If 已采词TreeView.SelectedNode IsNot Nothing AndAlso 开始采词Button.Text = "开始采词" Then
             ' Dropping a dragged tree node on the form prunes it. The node's full path walks the
-            ' nested tables: "a\b\c" gives qccj("a")("b").Remove("c"). The first element keys qccj
+            ' nested tables: "a\b\c" gives termTree("a")("b").Remove("c"). The first element keys termTree
             ' and the last is removed from its parent table.
             Dim 路径 As String() = 已采词TreeView.SelectedNode.FullPath.Split(CChar(已采词TreeView.PathSeparator))
-            Dim 表 As Hashtable = qccj(路径(0))
+            Dim 表 As Hashtable = termTree(路径(0))
             For i As Integer = 1 To UBound(路径) - 1
                 表 = 表(路径(i))
             Next
