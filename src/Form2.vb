@@ -256,9 +256,9 @@ Public Partial Class Form2
     End Sub
 
     Private Sub 已采词TreeView_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles 已采词TreeView.MouseDown
-        Dim sss As TreeNode = Me.已采词TreeView.HitTest(e.Location).Node()
-        If sss IsNot Nothing Then
-            Me.已采词TreeView.SelectedNode = sss
+        Dim hitNode As TreeNode = Me.已采词TreeView.HitTest(e.Location).Node()
+        If hitNode IsNot Nothing Then
+            Me.已采词TreeView.SelectedNode = hitNode
             ' The node is selected first because the drop handler reads SelectedNode, not the
             ' dragged data. DoDragDrop blocks until the drag ends.
             Me.已采词TreeView.DoDragDrop(Me.已采词TreeView.SelectedNode, DragDropEffects.Move)
