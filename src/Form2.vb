@@ -527,11 +527,11 @@ Public Partial Class Form2
         Dim t_title As String = nd.Text
         Dim t_url As String = "自动采集"
         Dim ct As String = String.Empty
-        Dim gz As New Runing.UpRules("自动采集规则")
+        Dim uploadRules As New Runing.UpRules("自动采集规则")
         ' A node tagged "自动采集" is refused. Any other tag becomes the rule's type id.
         If tag <> "自动采集" Then
 
-            With gz
+            With uploadRules
                 .Database(upct)
                 .SystemType(net.生成系统类型)
                 .LitPicName("自动采集")
@@ -606,7 +606,7 @@ Public Partial Class Form2
             .SetDataLocation(System.Windows.Forms.Application.StartupPath & "\_data\Misson\")
             .SetExecute(True)
             .SetPicLocation(String.Empty)
-            .SetUploadRules(gz)
+            .SetUploadRules(uploadRules)
             .SetRateRnd(True)
         End With
 
