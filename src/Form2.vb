@@ -20,7 +20,7 @@ Public Partial Class Form2
     ''' <summary>
     ''' The selected database name, copied into each task's upload rules.
     ''' </summary>
-    Dim upct As String
+    Dim databaseName As String
     Public Sub New()
 
         ' 此调用是 Windows 窗体设计器所必需的。
@@ -470,7 +470,7 @@ Public Partial Class Form2
     End Sub
     Private Sub 站点名称ComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 站点名称ComboBox.SelectedIndexChanged
         If 站点名称ComboBox.SelectedItem IsNot Nothing Then
-            upct = 站点名称ComboBox.SelectedItem
+            databaseName = 站点名称ComboBox.SelectedItem
             ' The next 获取栏目 reaches the newly chosen site; until then no tree of the old one is offered.
             net = Nothing
             TreeView1.Nodes.Clear()
@@ -532,7 +532,7 @@ Public Partial Class Form2
         If tag <> "自动采集" Then
 
             With uploadRules
-                .Database(upct)
+                .Database(databaseName)
                 .SystemType(net.生成系统类型)
                 .LitPicName("自动采集")
                 .WaterMarkName(String.Empty)
