@@ -153,14 +153,14 @@ Public Partial Class Form2
         ' number of seeds.
         If 节点 Is Nothing Then
             采词进度ProgressBar.Value += 1
-            Dim ListViewItem As TreeNode = 已采词TreeView.Nodes.Add(标题)
-            ListViewItem.EnsureVisible()
-            Return ListViewItem
+            Dim newNode As TreeNode = 已采词TreeView.Nodes.Add(标题)
+            newNode.EnsureVisible()
+            Return newNode
         Else
 
-            Dim ListViewItem As TreeNode = 节点.Add(标题)
-            ListViewItem.EnsureVisible()
-            Return ListViewItem
+            Dim newNode As TreeNode = 节点.Add(标题)
+            newNode.EnsureVisible()
+            Return newNode
         End If
     End Function
     Public Delegate Sub UiRefreshCallback()
