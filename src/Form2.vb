@@ -176,9 +176,9 @@ Public Partial Class Form2
     Private Sub 搜索(ByRef 节点 As TreeNodeCollection, ByRef subtree As Hashtable, ByVal 标题 As String, ByVal 页码 As Integer, ByVal 最大页码 As Integer, ByVal cookie As CookieContainer, ByRef 采集的列表 As List(Of String))
         If stopRequested Then Exit Sub
         Dim 新节点 As TreeNode
-        Dim info As String = "http://www.google.com/complete/search?q=" & 标题
+        Dim url As String = "http://www.google.com/complete/search?q=" & 标题
         Try
-            Dim html As String = Runing.ReadUrl(info, cookie, Nothing, Nothing, True, False, Nothing)
+            Dim html As String = Runing.ReadUrl(url, cookie, Nothing, Nothing, True, False, Nothing)
             Dim r As Match = Regex.Match(html, "\[.*\]", RegexOptions.Singleline)
             If r.Value.Length > 0 Then
                 Dim 节点标题 As String
