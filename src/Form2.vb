@@ -499,17 +499,17 @@ Public Partial Class Form2
             Runing.AppInfo.ThumbnailCases.Add("自动采集", New Runing.ApplicationData.ThumbnailCase("自动采集", New Point(230, 0)))
             Runing.AppInfo.Save()
         End If
-        Dim addm As New Threading.Thread(AddressOf tr_add)
-        addm.Start(TreeView1.Nodes)
+        Dim taskThread As New Threading.Thread(AddressOf AddCheckedTasks)
+        taskThread.Start(TreeView1.Nodes)
     End Sub
-    Private Sub tr_add(ByVal nd As TreeNodeCollection, Optional ByVal 层级 As Integer = 0)
+    Private Sub AddCheckedTasks(ByVal nd As TreeNodeCollection, Optional ByVal 层级 As Integer = 0)
         For Each t As TreeNode In nd
             If t.Checked Then
                 addnds(t)
             End If
             ' Children are visited whether or not their parent is checked.
             If t.Nodes.Count > 0 Then
-                tr_add(t.Nodes, 层级 + 1)
+                AddCheckedTasks(t.Nodes, 层级 + 1)
             End If
         Next
         If 层级 = 0 Then
