@@ -505,7 +505,7 @@ Public Partial Class Form2
     Private Sub AddCheckedTasks(ByVal nd As TreeNodeCollection, Optional ByVal 层级 As Integer = 0)
         For Each t As TreeNode In nd
             If t.Checked Then
-                addnds(t)
+                AddTask(t)
             End If
             ' Children are visited whether or not their parent is checked.
             If t.Nodes.Count > 0 Then
@@ -522,7 +522,7 @@ Public Partial Class Form2
     ''' </summary>
     ''' <param name="nd"></param>
     ''' <remarks></remarks>
-    Private Sub addnds(ByVal nd As TreeNode)
+    Private Sub AddTask(ByVal nd As TreeNode)
         Dim tag As String = nd.Tag
         Dim t_title As String = nd.Text
         Dim t_url As String = "自动采集"
