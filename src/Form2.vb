@@ -358,7 +358,7 @@ Public Partial Class Form2
         Next
         ' Only the outermost call posts completion, after the whole tree has been written.
         If 层级 = 0 Then
-            Me.BeginInvoke(New MethodInvoker(AddressOf end_finsh))
+            Me.BeginInvoke(New MethodInvoker(AddressOf CategoriesAdded))
         End If
     End Sub
 
@@ -400,7 +400,7 @@ Public Partial Class Form2
             End If
         Next
         If 层级 = 0 Then
-            Me.BeginInvoke(New MethodInvoker(AddressOf end_finsh))
+            Me.BeginInvoke(New MethodInvoker(AddressOf CategoriesAdded))
         End If
     End Sub
 
@@ -416,7 +416,7 @@ Public Partial Class Form2
     Private Sub update()
         ProgressBar1.Value += 1
     End Sub
-    Private Sub end_finsh()
+    Private Sub CategoriesAdded()
         ProgressBar1.Visible = False
         MessageBox.Show("导入一级栏目完成", "提示信息", MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Sub
