@@ -513,7 +513,7 @@ Public Partial Class Form2
             End If
         Next
         If 层级 = 0 Then
-            Me.BeginInvoke(New MethodInvoker(AddressOf end_MethodInvoker))
+            Me.BeginInvoke(New MethodInvoker(AddressOf TasksAdded))
         End If
     End Sub
 
@@ -626,7 +626,7 @@ Public Partial Class Form2
     ''' <summary>
     ''' The mission list is refreshed once, after every task is queued.
     ''' </summary>
-    Private Sub end_MethodInvoker()
+    Private Sub TasksAdded()
         ProgressBar1.Visible = False
         Runing.AddMissionList()
         MessageBox.Show("成功创建任务", "创建采集任务", MessageBoxButtons.OK, MessageBoxIcon.Warning)
