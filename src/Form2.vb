@@ -526,7 +526,6 @@ Public Partial Class Form2
         Dim tag As String = nd.Tag
         Dim t_title As String = nd.Text
         Dim t_url As String = "自动采集"
-        Dim ct As String = String.Empty
         Dim uploadRules As New Runing.UpRules("自动采集规则")
         ' A node tagged "自动采集" is refused. Any other tag becomes the rule's type id.
         If tag <> "自动采集" Then
@@ -549,7 +548,7 @@ Public Partial Class Form2
                 .Typeid(tag)
                 .TypeName(t_title)
                 .Typeid2(t_url)
-                .TypeName2(ct)
+                .TypeName2(String.Empty)
                 .AppKey(String.Empty)
                 .AppSecret(String.Empty)
                 .Pid(String.Empty)
