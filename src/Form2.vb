@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 Imports System.IO
 Public Partial Class Form2
     Dim sites As String()
-    Dim qccj As Hashtable
+    Dim termTree As Hashtable
     ''' <summary>
     ''' Every term collected in this run, seeds and suggestions alike. It is used for de-duplication
     ''' and for counts.
@@ -13,14 +13,14 @@ Public Partial Class Form2
     ''' <summary>
     ''' Stop flag: the UI thread sets it and the collection worker reads it.
     ''' </summary>
-    Dim cjzt As Boolean
+    Dim stopRequested As Boolean
     Dim net As 公共.Website
     Dim updir As String
     Dim upnodeid As String
     ''' <summary>
     ''' The selected database name, copied into each task's upload rules.
     ''' </summary>
-    Dim upct As String
+    Dim databaseName As String
     Public Sub New()
 
         ' 此调用是 Windows 窗体设计器所必需的。
@@ -96,7 +96,7 @@ Public Partial Class Form2
     Private Sub 开始采词Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 开始采词Button.Click
         If 开始采词Button.Text = "开始采词" Then
             已采词TreeView.Nodes.Clear()
-            qccj = New Hashtable
+            termTree = New Hashtable
             ' Empty entries from ";;" are kept and counted in the total.
             sites = TextBox1.Text.Trim.Split(";")
             GroupBox2.Text = "站点(共" & sites.Length & "个)"
@@ -106,13 +106,13 @@ Public Partial Class Form2
             开始采词Button.Text = "停止采词"
             ' Cleared before the worker starts, so a stop from an earlier run does not end this
             ' one at once.
-            cjzt = False
+            stopRequested = False
             Dim 采集线程 As New Threading.Thread(AddressOf 开始采集)
             采集线程.Start(NumericUpDown1.Value)
         Else
             ' The button offers a new start only when ReFresh reports that this worker has ended.
             开始采词Button.Enabled = False
-            cjzt = True
+            stopRequested = True
         End If
 
     End Sub
@@ -122,7 +122,7 @@ Public Partial Class Form2
         Dim sites As String() = Me.sites
         Dim cookie As CookieContainer = Runing.GetCookie
         SiteMap = New List(Of String)
-        qccj = New Hashtable
+        termTree = New Hashtable
         For i As Integer = 0 To UBound(sites)
             ' SiteMap also holds every suggestion collected so far, so a later seed that already
             ' appeared as a suggestion is skipped like a duplicate seed.
@@ -134,12 +134,12 @@ Public Partial Class Form2
             ' Invoke waits for the UI thread and returns the node, which becomes the parent for
             ' the recursion. The tree itself is only touched on the UI thread.
             Dim tn As TreeNode = Me.Invoke(New AddNodeCallback(AddressOf TreeView1_创建节点), New Object() {Nothing, sites(i)})
-            ' qccj mirrors the tree. Each key is a term and its value is a Hashtable of that
+            ' termTree mirrors the tree. Each key is a term and its value is a Hashtable of that
             ' term's children, starting from one table per seed. The drag-drop pruning walks it by
             ' the node's full path.
-            qccj.Add(sites(i), New Hashtable())
-            搜索(tn.Nodes, qccj(sites(i)), sites(i), 1, 页数, cookie, SiteMap)
-            If cjzt Then
+            termTree.Add(sites(i), New Hashtable())
+            搜索(tn.Nodes, termTree(sites(i)), sites(i), 1, 页数, cookie, SiteMap)
+            If stopRequested Then
                 Exit For
             End If
         Next
@@ -153,14 +153,14 @@ Public Partial Class Form2
         ' number of seeds.
         If 节点 Is Nothing Then
             采词进度ProgressBar.Value += 1
-            Dim ListViewItem As TreeNode = 已采词TreeView.Nodes.Add(标题)
-            ListViewItem.EnsureVisible()
-            Return ListViewItem
+            Dim newNode As TreeNode = 已采词TreeView.Nodes.Add(标题)
+            newNode.EnsureVisible()
+            Return newNode
         Else
 
-            Dim ListViewItem As TreeNode = 节点.Add(标题)
-            ListViewItem.EnsureVisible()
-            Return ListViewItem
+            Dim newNode As TreeNode = 节点.Add(标题)
+            newNode.EnsureVisible()
+            Return newNode
         End If
     End Function
     Public Delegate Sub UiRefreshCallback()
@@ -173,12 +173,12 @@ Public Partial Class Form2
     End Sub
 
     '递归采集
-    Private Sub 搜索(ByRef 节点 As TreeNodeCollection, ByRef 临时qccj As Hashtable, ByVal 标题 As String, ByVal 页码 As Integer, ByVal 最大页码 As Integer, ByVal cookie As CookieContainer, ByRef 采集的列表 As List(Of String))
-        If cjzt Then Exit Sub
+    Private Sub 搜索(ByRef 节点 As TreeNodeCollection, ByRef subtree As Hashtable, ByVal 标题 As String, ByVal 页码 As Integer, ByVal 最大页码 As Integer, ByVal cookie As CookieContainer, ByRef 采集的列表 As List(Of String))
+        If stopRequested Then Exit Sub
         Dim 新节点 As TreeNode
-        Dim info As String = "http://www.google.com/complete/search?q=" & 标题
+        Dim url As String = "http://www.google.com/complete/search?q=" & 标题
         Try
-            Dim html As String = Runing.ReadUrl(info, cookie, Nothing, Nothing, True, False, Nothing)
+            Dim html As String = Runing.ReadUrl(url, cookie, Nothing, Nothing, True, False, Nothing)
             Dim r As Match = Regex.Match(html, "\[.*\]", RegexOptions.Singleline)
             If r.Value.Length > 0 Then
                 Dim 节点标题 As String
@@ -196,7 +196,7 @@ Public Partial Class Form2
                         If 页码 = 最大页码 Then
                             新节点 = Me.Invoke(New AddNodeCallback(AddressOf TreeView1_创建节点), New Object() {节点, 节点标题})
                         End If
-                        临时qccj.Add(节点标题, New Hashtable)
+                        subtree.Add(节点标题, New Hashtable)
                     End If
                 Next
 
@@ -206,12 +206,12 @@ Public Partial Class Form2
                 If 页码 <> 最大页码 Then
                     ' Hashtable enumeration is not insertion order, so sibling order in the tree
                     ' can differ from the suggestion order.
-                    For Each i As DictionaryEntry In 临时qccj
+                    For Each i As DictionaryEntry In subtree
                         新节点 = Me.Invoke(New AddNodeCallback(AddressOf TreeView1_创建节点), New Object() {节点, i.Key})
                         搜索(新节点.Nodes, i.Value, i.Key, 页码 + 1, 最大页码, cookie, 采集的列表)
                         ' The stop flag is checked after each child, so a stop request skips the
                         ' remaining siblings at every level.
-                        If cjzt Then Exit Sub
+                        If stopRequested Then Exit Sub
                     Next
                 End If
             End If
@@ -223,10 +223,10 @@ Public Partial Class Form2
         ' Only between runs: the worker walks and fills these tables and SiteMap while it runs.
         If 已采词TreeView.SelectedNode IsNot Nothing AndAlso 开始采词Button.Text = "开始采词" Then
             ' Dropping a dragged tree node on the form prunes it. The node's full path walks the
-            ' nested tables: "a\b\c" gives qccj("a")("b").Remove("c"). The first element keys qccj
+            ' nested tables: "a\b\c" gives termTree("a")("b").Remove("c"). The first element keys termTree
             ' and the last is removed from its parent table.
             Dim 路径 As String() = 已采词TreeView.SelectedNode.FullPath.Split(CChar(已采词TreeView.PathSeparator))
-            Dim 表 As Hashtable = qccj(路径(0))
+            Dim 表 As Hashtable = termTree(路径(0))
             For i As Integer = 1 To UBound(路径) - 1
                 表 = 表(路径(i))
             Next
@@ -256,9 +256,9 @@ Public Partial Class Form2
     End Sub
 
     Private Sub 已采词TreeView_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles 已采词TreeView.MouseDown
-        Dim sss As TreeNode = Me.已采词TreeView.HitTest(e.Location).Node()
-        If sss IsNot Nothing Then
-            Me.已采词TreeView.SelectedNode = sss
+        Dim hitNode As TreeNode = Me.已采词TreeView.HitTest(e.Location).Node()
+        If hitNode IsNot Nothing Then
+            Me.已采词TreeView.SelectedNode = hitNode
             ' The node is selected first because the drop handler reads SelectedNode, not the
             ' dragged data. DoDragDrop blocks until the drag ends.
             Me.已采词TreeView.DoDragDrop(Me.已采词TreeView.SelectedNode, DragDropEffects.Move)
@@ -358,7 +358,7 @@ Public Partial Class Form2
         Next
         ' Only the outermost call posts completion, after the whole tree has been written.
         If 层级 = 0 Then
-            Me.BeginInvoke(New MethodInvoker(AddressOf end_finsh))
+            Me.BeginInvoke(New MethodInvoker(AddressOf CategoriesAdded))
         End If
     End Sub
 
@@ -400,7 +400,7 @@ Public Partial Class Form2
             End If
         Next
         If 层级 = 0 Then
-            Me.BeginInvoke(New MethodInvoker(AddressOf end_finsh))
+            Me.BeginInvoke(New MethodInvoker(AddressOf CategoriesAdded))
         End If
     End Sub
 
@@ -416,7 +416,7 @@ Public Partial Class Form2
     Private Sub update()
         ProgressBar1.Value += 1
     End Sub
-    Private Sub end_finsh()
+    Private Sub CategoriesAdded()
         ProgressBar1.Visible = False
         MessageBox.Show("导入一级栏目完成", "提示信息", MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Sub
@@ -470,7 +470,7 @@ Public Partial Class Form2
     End Sub
     Private Sub 站点名称ComboBox_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles 站点名称ComboBox.SelectedIndexChanged
         If 站点名称ComboBox.SelectedItem IsNot Nothing Then
-            upct = 站点名称ComboBox.SelectedItem
+            databaseName = 站点名称ComboBox.SelectedItem
             ' The next 获取栏目 reaches the newly chosen site; until then no tree of the old one is offered.
             net = Nothing
             TreeView1.Nodes.Clear()
@@ -499,21 +499,21 @@ Public Partial Class Form2
             Runing.AppInfo.ThumbnailCases.Add("自动采集", New Runing.ApplicationData.ThumbnailCase("自动采集", New Point(230, 0)))
             Runing.AppInfo.Save()
         End If
-        Dim addm As New Threading.Thread(AddressOf tr_add)
-        addm.Start(TreeView1.Nodes)
+        Dim taskThread As New Threading.Thread(AddressOf AddCheckedTasks)
+        taskThread.Start(TreeView1.Nodes)
     End Sub
-    Private Sub tr_add(ByVal nd As TreeNodeCollection, Optional ByVal 层级 As Integer = 0)
+    Private Sub AddCheckedTasks(ByVal nd As TreeNodeCollection, Optional ByVal 层级 As Integer = 0)
         For Each t As TreeNode In nd
             If t.Checked Then
-                addnds(t)
+                AddTask(t)
             End If
             ' Children are visited whether or not their parent is checked.
             If t.Nodes.Count > 0 Then
-                tr_add(t.Nodes, 层级 + 1)
+                AddCheckedTasks(t.Nodes, 层级 + 1)
             End If
         Next
         If 层级 = 0 Then
-            Me.BeginInvoke(New MethodInvoker(AddressOf end_MethodInvoker))
+            Me.BeginInvoke(New MethodInvoker(AddressOf TasksAdded))
         End If
     End Sub
 
@@ -522,17 +522,16 @@ Public Partial Class Form2
     ''' </summary>
     ''' <param name="nd"></param>
     ''' <remarks></remarks>
-    Private Sub addnds(ByVal nd As TreeNode)
+    Private Sub AddTask(ByVal nd As TreeNode)
         Dim tag As String = nd.Tag
         Dim t_title As String = nd.Text
         Dim t_url As String = "自动采集"
-        Dim ct As String = String.Empty
-        Dim gz As New Runing.UpRules("自动采集规则")
+        Dim uploadRules As New Runing.UpRules("自动采集规则")
         ' A node tagged "自动采集" is refused. Any other tag becomes the rule's type id.
         If tag <> "自动采集" Then
 
-            With gz
-                .Database(upct)
+            With uploadRules
+                .Database(databaseName)
                 .SystemType(net.生成系统类型)
                 .LitPicName("自动采集")
                 .WaterMarkName(String.Empty)
@@ -549,7 +548,7 @@ Public Partial Class Form2
                 .Typeid(tag)
                 .TypeName(t_title)
                 .Typeid2(t_url)
-                .TypeName2(ct)
+                .TypeName2(String.Empty)
                 .AppKey(String.Empty)
                 .AppSecret(String.Empty)
                 .Pid(String.Empty)
@@ -606,7 +605,7 @@ Public Partial Class Form2
             .SetDataLocation(System.Windows.Forms.Application.StartupPath & "\_data\Misson\")
             .SetExecute(True)
             .SetPicLocation(String.Empty)
-            .SetUploadRules(gz)
+            .SetUploadRules(uploadRules)
             .SetRateRnd(True)
         End With
 
@@ -626,7 +625,7 @@ Public Partial Class Form2
     ''' <summary>
     ''' The mission list is refreshed once, after every task is queued.
     ''' </summary>
-    Private Sub end_MethodInvoker()
+    Private Sub TasksAdded()
         ProgressBar1.Visible = False
         Runing.AddMissionList()
         MessageBox.Show("成功创建任务", "创建采集任务", MessageBoxButtons.OK, MessageBoxIcon.Warning)
