@@ -113,7 +113,7 @@ Partial Module Runing
             ' Batches hold at most MaxFilesPerTime entries. For example, 25 entries with a limit
             ' of 10 give batches of 10, 10 and 5. The limit must be at least 1, or the loop never
             ' shrinks FullAddress.
-            Dim MaxFilesPerTime As Integer = SettingsAccessor.GetSettings().DownImageQuantity
+            Dim MaxFilesPerTime As Integer = My.Settings.DownImageQuantity
             Dim TempFullAddress As New List(Of List(Of String))
             Dim TempFileAddress As New List(Of List(Of String()))
             Do While FullAddress.Count > 0

@@ -97,7 +97,7 @@ Partial Module Runing
                     End If
                 End If
             Next
-            DownImageQuantity = SettingsAccessor.GetSettings().DownImageQuantity
+            DownImageQuantity = My.Settings.DownImageQuantity
             MainCommand = New Generic.List(Of Generic.List(Of String))
             Dim AddImgsToRecord2 As Generic.List(Of Generic.List(Of String()))
             AddImgsToRecord2 = New Generic.List(Of Generic.List(Of String()))

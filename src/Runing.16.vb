@@ -172,7 +172,7 @@ Partial Public Module Runing
                 tmp.SetCaption(tmpkey2)
                 ' The task is re-added under its new caption so lookups by name find it.
                 Missions.Add(tmp.GetCaption(), tmp)
-                If Not SettingsAccessor.GetSettings().WebSiteSaveID Then
+                If Not My.Settings.WebSiteSaveID Then
 
                     tmp.SaveTextFile()
                 End If

@@ -295,7 +295,7 @@ Partial Public Module Runing
 
                 ' When the setting is on but the task has no web interface, nothing further
                 ' happens after the file is written.
-                If SettingsAccessor.GetSettings().WebSiteSaveID Then
+                If My.Settings.WebSiteSaveID Then
                     If Not e.WebInterface Is Nothing Then
                         e.WebInterface.aur()
                     End If

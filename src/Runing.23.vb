@@ -248,7 +248,7 @@ Partial Public Module Runing
                 ' with the current culture.
                 GetAcqTime().Add(CDate(Format(Date.Parse(TimeNode.ChildNodes(index).InnerText), "yyyy-MM-dd HH:mm:ss")))
             Next
-            If Not SettingsAccessor.GetSettings().WebSiteSaveID Then
+            If Not My.Settings.WebSiteSaveID Then
                 Dim MissionReportPath As String = IO.Path.GetDirectoryName(FileName)
                 ' The IDs come from a sibling file with the same base name, so C:\Task\A.XML reads
                 ' C:\Task\A.Data.

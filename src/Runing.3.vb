@@ -75,7 +75,7 @@ Partial Public Module Runing
                 result.Tags.TagTitle = AT.GetUploadRules.Typeid
             End If
             ids = New List(Of String)
-            If SettingsAccessor.GetSettings().WebSiteSaveID Then
+            If My.Settings.WebSiteSaveID Then
                 If AT.WebInterface Is Nothing Then
                     AT.WebInterface = New 公共.Website(AT.GetUploadRules.Database, String.Empty, Nothing)
                 End If
@@ -310,7 +310,7 @@ Partial Public Module Runing
             Loop
             ' The saved ids are the ones loaded at the start plus those accepted in this run. This
             ' line runs only when the loop exits normally.
-            If SettingsAccessor.GetSettings().WebSiteSaveID Then
+            If My.Settings.WebSiteSaveID Then
                 AT.WebInterface.SavedIds = ids
             Else
                 result.Task.SetCompleteResultId(ids)

@@ -258,7 +258,7 @@ Rty1:
         Dim listh As New List(Of String)
         ' Ids come from the website's akl list or from GetCompleteResultId. They are written
         ' back to the same place at the end.
-        If SettingsAccessor.GetSettings.WebSiteSaveID Then
+        If My.Settings.WebSiteSaveID Then
             If AT.WebInterface Is Nothing Then AT.WebInterface = New 公共.Website(AT.GetUploadRules.Database, String.Empty, Nothing)
             listh.AddRange(AT.WebInterface.akl.ToArray)
         Else
@@ -354,7 +354,7 @@ Rty1:
             ' The pause comes after every page, including failed fetches and the last page.
             Thread.Sleep(500)
         Next
-        If SettingsAccessor.GetSettings.WebSiteSaveID Then
+        If My.Settings.WebSiteSaveID Then
             AT.WebInterface.akl = listh
         Else
             AT.SetCompleteResultId(listh)

@@ -4,11 +4,11 @@ Public Class StartTests
 
     <Fact>
     Public Sub ImageBatchSizeIsSavedAndReadBackThroughTheDownloadersSettings()
-        Dim settings = SettingsAccessor.GetSettings()
+        Dim settings = Global.cyrivel.My.Settings
         settings.DownImageQuantity = 37
         settings.Save()
         settings.Reload()
-        Assert.Equal(37, SettingsAccessor.GetSettings().DownImageQuantity)
+        Assert.Equal(37, Global.cyrivel.My.Settings.DownImageQuantity)
     End Sub
 
     <Fact>
