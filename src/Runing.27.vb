@@ -144,10 +144,10 @@ Partial Module Runing
             End Sub
             ''' <summary>The database's character set, GB2312 unless data.xml names one.</summary>
             Public Function CodeName() As String
-                Return _prefix
+                Return _codeName
             End Function
             Public Sub CodeName(ByVal value As String)
-                _prefix = value
+                _codeName = value
             End Sub
             Public Function UserName() As String
                 Return _account
@@ -162,17 +162,17 @@ Partial Module Runing
                 _password = value
             End Sub
             Public Function DataBase() As String
-                Return _charset
+                Return _dataBase
             End Function
             Public Sub DataBase(ByVal value As String)
-                _charset = value
+                _dataBase = value
             End Sub
             ''' <summary>The CMS's table prefix, e.g. "dede_".</summary>
             Public Function TableName() As String
-                Return _collation
+                Return _tableName
             End Function
             Public Sub TableName(ByVal value As String)
-                _collation = value
+                _tableName = value
             End Sub
             Public Function TablePrefix() As String
                 Return TableName()
@@ -190,34 +190,34 @@ Partial Module Runing
                 _connectionString = value
             End Sub
             Public Function AppKey() As String
-                Return _engine
+                Return _appKey
             End Function
             Public Sub AppKey(ByVal value As String)
-                _engine = value
+                _appKey = value
             End Sub
             Public Function AppSecret() As String
-                Return _options
+                Return _appSecret
             End Function
             Public Sub AppSecret(ByVal value As String)
-                _options = value
+                _appSecret = value
             End Sub
             Public Function Pid() As String
-                Return _timeout
+                Return _pid
             End Function
             Public Sub Pid(ByVal value As String)
-                _timeout = value
+                _pid = value
             End Sub
             Public Function IsTDJPid() As String
-                Return _pooling
+                Return _isTDJPid
             End Function
             Public Sub IsTDJPid(ByVal value As String)
-                _pooling = value
+                _isTDJPid = value
             End Sub
             Public Function AddSql() As String
-                Return _port
+                Return _addSql
             End Function
             Public Sub AddSql(ByVal value As String)
-                _port = value
+                _addSql = value
             End Sub
         End Class
 

@@ -201,17 +201,17 @@ Partial Public Module Runing
             Private _name As String
             Private _type As DatabaseType
             Private _host As String
-            Private _port As String
-            Private _prefix As String = "GB2312"
+            Private _addSql As String
+            Private _codeName As String = "GB2312"
             Private _account As String
             Private _password As String
-            Private _charset As String
-            Private _collation As String
+            Private _dataBase As String
+            Private _tableName As String
             Private _connectionString As String
-            Private _engine As String
-            Private _options As String
-            Private _timeout As String
-            Private _pooling As String
+            Private _appKey As String
+            Private _appSecret As String
+            Private _pid As String
+            Private _isTDJPid As String
 #End Region
             ''' <summary>
             ''' Every field is set before the connection string is built, because the string reads
