@@ -320,10 +320,10 @@ Partial Module Runing
             End Sub
             ''' <summary>Width (X) and height (Y) of the scaled picture; 0 leaves that side free.</summary>
             Public Function Ration() As Point
-                Return _position
+                Return _size
             End Function
             Public Sub Ration(ByVal value As Point)
-                _position = value
+                _size = value
             End Sub
             Public Function GetSize() As Point
                 Return Ration()

@@ -280,7 +280,7 @@ Partial Public Module Runing
         '缩图
         Partial Public NotInheritable Class ThumbnailCase
             Private _key As String
-            Private _position As Point
+            Private _size As Point
             Public Sub New(ByVal Caption As String, ByVal Ration As Point)
                 Me.Caption(Caption)
                 Me.Ration(Ration)
