@@ -164,7 +164,7 @@ Partial Public Module Runing
                         Return Nothing
                     End If
                 End If
-                Dim words = _segmenter.Segment2(str)
+                Dim words = _segmenter.Segment(str)
                 Dim wordArr As New List(Of String)
                 If words.Count > 0 Then
                     If words(0).Length > 0 Then

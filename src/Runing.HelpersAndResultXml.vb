@@ -112,14 +112,14 @@ Partial Public Module Runing
         End Sub
         ''' <summary>
         ''' The dictionary is loaded once here, so a bad path fails at construction rather than
-        ''' on the first Segment2 call.
+        ''' on the first Segment call.
         ''' </summary>
         Sub New(ByVal dictPath As String, ByVal segmentMode As Integer)
             Mode = segmentMode
             Segmenter = New SharpICTCLAS.WordSegment()
             Segmenter.InitWordSegment(dictPath)
         End Sub
-        Function Segment2(ByVal text As String) As List(Of SharpICTCLAS.WordResult())
+        Function Segment(ByVal text As String) As List(Of SharpICTCLAS.WordResult())
             Dim result As List(Of WordResult()) = Segmenter.Segment(text, Mode)
             Return result
         End Function
