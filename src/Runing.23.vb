@@ -56,9 +56,9 @@ Partial Public Module Runing
                 End If
                 ' AndAlso binds tighter than OrElse, so this reads as (PseTitle with no synonym
                 ' library) or (PseBody with no synonym library). Because of the AndAlso below,
-                ' LoadSharp is only tried after LoadSynonyms succeeds.
+                ' LoadSegmenter is only tried after LoadSynonyms succeeds.
                 If GetUploadRules().PseTitle = True AndAlso AppInfo.SynonymsLib Is Nothing OrElse GetUploadRules().PseBody = True AndAlso AppInfo.SynonymsLib Is Nothing Then
-                    If Not (AppInfo.LoadSynonyms("系统百科词库") AndAlso AppInfo.LoadSharp()) Then
+                    If Not (AppInfo.LoadSynonyms("系统百科词库") AndAlso AppInfo.LoadSegmenter()) Then
                         Mform.BeginInvoke(New LogCallback(AddressOf ReportStepFour), TimeOfDay.TimeOfDay.ToString & "|" & GetCaption() & "|" & "中文分词库或者词库没有加载成功！")
                         SetState(MissionState.排错中)
                         Me.StateErrInfo = "中文分词库或者词库没有加载！"

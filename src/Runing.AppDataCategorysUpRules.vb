@@ -138,7 +138,7 @@ Partial Public Module Runing
             Return True
         End Function
 
-        Public Function LoadSharp() As Boolean
+        Public Function LoadSegmenter() As Boolean
             Try
                 Dim path As String = Application.StartupPath
                 ' Adds a separator only when the startup path lacks one, so "C:\App" becomes
@@ -160,7 +160,7 @@ Partial Public Module Runing
         Public Function Segment(ByVal str As String) As String()
             Try
                 If _segmenter Is Nothing Then
-                    If Not LoadSharp() Then
+                    If Not LoadSegmenter() Then
                         Return Nothing
                     End If
                 End If
