@@ -120,8 +120,7 @@ Partial Public Module Runing
             Segmenter.InitWordSegment(dictPath)
         End Sub
         Function Segment(ByVal text As String) As List(Of SharpICTCLAS.WordResult())
-            Dim result As List(Of WordResult()) = Segmenter.Segment(text, Mode)
-            Return result
+            Return Segmenter.Segment(text, Mode)
         End Function
         Private Sub OnSegment(ByVal sender As Object, ByVal e As SharpICTCLAS.SegmentEventArgs)
 
