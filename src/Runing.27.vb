@@ -246,7 +246,7 @@ Partial Module Runing
             End Function
         End Class
 
-        Partial Public NotInheritable Class ListPairSettings
+        Partial Public NotInheritable Class RandomNameSource
             Private Shared ReadOnly _random As New Random
 
             ''' <summary>A made-up author name: one primary item followed by one secondary item.</summary>

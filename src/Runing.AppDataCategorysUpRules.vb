@@ -233,7 +233,7 @@ Partial Public Module Runing
         End Class
 
         '类目
-        Public NotInheritable Class ListPairSettings
+        Public NotInheritable Class RandomNameSource
             Private _primaryItems As List(Of String)
             Private _secondaryItems As List(Of String)
             Public Sub New()

@@ -196,7 +196,7 @@ Partial Public Module Runing
         Private _tagLibMap As Dictionary(Of String, List(Of String))
         Private _synonymsLibMap As Dictionary(Of String, SynonymConfig)
         Private _segmenter As WordSegmenter
-        Private _randomNameSource As ListPairSettings
+        Private _randomNameSource As RandomNameSource
 
         ''' <summary>
         ''' KeyLinkLib, TagLib and SynonymsLib are not created here. The two Load methods create
@@ -286,7 +286,7 @@ Partial Public Module Runing
         Public ReadOnly Property RndName() As String
             Get
                 ' The name source is created on first read and then reused by later reads.
-                If Me._randomNameSource Is Nothing Then Me._randomNameSource = New ListPairSettings
+                If Me._randomNameSource Is Nothing Then Me._randomNameSource = New RandomNameSource
                 Return Me._randomNameSource.RndRiverName
             End Get
         End Property
