@@ -304,9 +304,9 @@ Partial Public Module Runing
                 If Me.KeyLinkLib Is Nothing Then Me.KeyLinkLib = New Dictionary(Of String, Dictionary(Of String, String))
                 ' Splitting on CR alone leaves the LF of a CRLF file at the start of the next
                 ' line. The Trim calls below remove it from both key and link.
-                Dim redict() As String = File.ReadAllText(base & "Conf\" & filename & ".txt").Split(vbCr)
+                Dim lines() As String = File.ReadAllText(base & "Conf\" & filename & ".txt").Split(vbCr)
                 Dim linklib As New Dictionary(Of String, String)
-                For Each line As String In redict
+                For Each line As String In lines
                     Dim xs() As String = line.Split("|")
                     ' Lines without "|" are skipped, and fields after the second are ignored. When
                     ' a key appears more than once, the first link is kept. For example,
@@ -333,8 +333,8 @@ Partial Public Module Runing
                 Dim TagLib As New List(Of String)
                 ' Entries are neither trimmed nor filtered. For example, "a, b," gives "a", " b"
                 ' and "".
-                Dim redict() As String = File.ReadAllText(base & "Conf\" & filename & ".txt").Split(",")
-                TagLib.AddRange(redict)
+                Dim tags() As String = File.ReadAllText(base & "Conf\" & filename & ".txt").Split(",")
+                TagLib.AddRange(tags)
                 ' As in LoadKeyLinkLib, loading the same filename twice throws ArgumentException.
                 Me.TagLib.Add(filename, TagLib)
                 Return True
