@@ -117,20 +117,20 @@ Partial Public Module Runing
             Dim arr = txt.Split(New Char() {vbCrLf})
             SynonymsLib = New Dictionary(Of String, ApplicationData.SynonymConfig)
             For i = 0 To UBound(arr)
-                Dim dv As New List(Of String)
+                Dim words As New List(Of String)
                 ' Each line is one comma-separated group of synonyms. For example, "a, b ,c" gives
                 ' the keys a, b and c, all pointing to the list [a, b, c].
-                dv.AddRange(arr(i).Trim.Split(","))
-                For j As Integer = 0 To dv.Count - 1
+                words.AddRange(arr(i).Trim.Split(","))
+                For j As Integer = 0 To words.Count - 1
                     ' The list is trimmed in place. The entries built from this line share this
                     ' one list object, so they see the trimmed words, and a change made through
                     ' one entry shows in all of them.
-                    dv(j) = dv(j).Trim
+                    words(j) = words(j).Trim
                     ' The first line that contains a word wins; later lines do not replace it.
                     ' Empty words get no key, but they stay in the shared list.
-                    If (Not SynonymsLib.ContainsKey(dv(j)) AndAlso dv(j).Length > 0) Then
-                        Dim d As New SynonymConfig(dv(j), dv)
-                        SynonymsLib.Add(dv(j), d)
+                    If (Not SynonymsLib.ContainsKey(words(j)) AndAlso words(j).Length > 0) Then
+                        Dim d As New SynonymConfig(words(j), words)
+                        SynonymsLib.Add(words(j), d)
                     End If
                 Next
 
