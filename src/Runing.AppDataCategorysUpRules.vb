@@ -330,13 +330,13 @@ Partial Public Module Runing
         ''' not call Load2 again.
         ''' </summary>
         Public Function Load2() As Boolean
-            Dim files As System.IO.Stream = Nothing
+            Dim stream As System.IO.Stream = Nothing
             Dim path = Application.StartupPath & "\config.bin"
             If IO.File.Exists(path) Then
                 Try
-                    files = System.IO.File.Open(path, IO.FileMode.Open)
+                    stream = System.IO.File.Open(path, IO.FileMode.Open)
                     Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                    Dim caty As Categorys = bf.Deserialize(files)
+                    Dim caty As Categorys = bf.Deserialize(stream)
                     Me.GuangClassify = caty.GuangClassify
                     Me.MeilishuoClassify = caty.MeilishuoClassify
                     Me.MogujieClassify = caty.MogujieClassify
@@ -347,7 +347,7 @@ Partial Public Module Runing
                     Return False
                 Finally
                     ' Closes the file on both the success path and the failure path.
-                    If files IsNot Nothing Then files.Close()
+                    If stream IsNot Nothing Then stream.Close()
                 End Try
             End If
             Return False
