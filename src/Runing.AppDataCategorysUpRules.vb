@@ -336,12 +336,12 @@ Partial Public Module Runing
                 Try
                     stream = System.IO.File.Open(path, IO.FileMode.Open)
                     Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                    Dim caty As Categorys = bf.Deserialize(stream)
-                    Me.GuangClassify = caty.GuangClassify
-                    Me.MeilishuoClassify = caty.MeilishuoClassify
-                    Me.MogujieClassify = caty.MogujieClassify
-                    Me.AitaobaoClassify = caty.AitaobaoClassify
-                    Me.MyDomainCategory = caty.MyDomainCategory
+                    Dim loaded As Categorys = bf.Deserialize(stream)
+                    Me.GuangClassify = loaded.GuangClassify
+                    Me.MeilishuoClassify = loaded.MeilishuoClassify
+                    Me.MogujieClassify = loaded.MogujieClassify
+                    Me.AitaobaoClassify = loaded.AitaobaoClassify
+                    Me.MyDomainCategory = loaded.MyDomainCategory
                     Return True
                 Catch ex As Exception
                     Return False
