@@ -56,9 +56,9 @@ Partial Public Module Runing
                 End If
                 ' AndAlso binds tighter than OrElse, so this reads as (PseTitle with no synonym
                 ' library) or (PseBody with no synonym library). Because of the AndAlso below,
-                ' LoadSharp is only tried after LoadSynonyms succeeds.
+                ' LoadSegmenter is only tried after LoadSynonyms succeeds.
                 If GetUploadRules().PseTitle = True AndAlso AppInfo.SynonymsLib Is Nothing OrElse GetUploadRules().PseBody = True AndAlso AppInfo.SynonymsLib Is Nothing Then
-                    If Not (AppInfo.LoadSynonyms("系统百科词库") AndAlso AppInfo.LoadSharp()) Then
+                    If Not (AppInfo.LoadSynonyms("系统百科词库") AndAlso AppInfo.LoadSegmenter()) Then
                         Mform.BeginInvoke(New LogCallback(AddressOf ReportStepFour), TimeOfDay.TimeOfDay.ToString & "|" & GetCaption() & "|" & "中文分词库或者词库没有加载成功！")
                         SetState(MissionState.排错中)
                         Me.StateErrInfo = "中文分词库或者词库没有加载！"
@@ -248,7 +248,7 @@ Partial Public Module Runing
                 ' with the current culture.
                 GetAcqTime().Add(CDate(Format(Date.Parse(TimeNode.ChildNodes(index).InnerText), "yyyy-MM-dd HH:mm:ss")))
             Next
-            If Not SettingsAccessor.GetSettings().WebSiteSaveID Then
+            If Not My.Settings.WebSiteSaveID Then
                 Dim MissionReportPath As String = IO.Path.GetDirectoryName(FileName)
                 ' The IDs come from a sibling file with the same base name, so C:\Task\A.XML reads
                 ' C:\Task\A.Data.

@@ -117,20 +117,20 @@ Partial Public Module Runing
             Dim arr = txt.Split(New Char() {vbCrLf})
             SynonymsLib = New Dictionary(Of String, ApplicationData.SynonymConfig)
             For i = 0 To UBound(arr)
-                Dim dv As New List(Of String)
+                Dim words As New List(Of String)
                 ' Each line is one comma-separated group of synonyms. For example, "a, b ,c" gives
                 ' the keys a, b and c, all pointing to the list [a, b, c].
-                dv.AddRange(arr(i).Trim.Split(","))
-                For j As Integer = 0 To dv.Count - 1
+                words.AddRange(arr(i).Trim.Split(","))
+                For j As Integer = 0 To words.Count - 1
                     ' The list is trimmed in place. The entries built from this line share this
                     ' one list object, so they see the trimmed words, and a change made through
                     ' one entry shows in all of them.
-                    dv(j) = dv(j).Trim
+                    words(j) = words(j).Trim
                     ' The first line that contains a word wins; later lines do not replace it.
                     ' Empty words get no key, but they stay in the shared list.
-                    If (Not SynonymsLib.ContainsKey(dv(j)) AndAlso dv(j).Length > 0) Then
-                        Dim d As New SynonymConfig(dv(j), dv)
-                        SynonymsLib.Add(dv(j), d)
+                    If (Not SynonymsLib.ContainsKey(words(j)) AndAlso words(j).Length > 0) Then
+                        Dim d As New SynonymConfig(words(j), words)
+                        SynonymsLib.Add(words(j), d)
                     End If
                 Next
 
@@ -138,7 +138,7 @@ Partial Public Module Runing
             Return True
         End Function
 
-        Public Function LoadSharp() As Boolean
+        Public Function LoadSegmenter() As Boolean
             Try
                 Dim path As String = Application.StartupPath
                 ' Adds a separator only when the startup path lacks one, so "C:\App" becomes
@@ -160,11 +160,11 @@ Partial Public Module Runing
         Public Function Segment(ByVal str As String) As String()
             Try
                 If _segmenter Is Nothing Then
-                    If Not LoadSharp() Then
+                    If Not LoadSegmenter() Then
                         Return Nothing
                     End If
                 End If
-                Dim words = _segmenter.Segment2(str)
+                Dim words = _segmenter.Segment(str)
                 Dim wordArr As New List(Of String)
                 If words.Count > 0 Then
                     If words(0).Length > 0 Then
@@ -201,17 +201,17 @@ Partial Public Module Runing
             Private _name As String
             Private _type As DatabaseType
             Private _host As String
-            Private _port As String
-            Private _prefix As String = "GB2312"
+            Private _addSql As String
+            Private _codeName As String = "GB2312"
             Private _account As String
             Private _password As String
-            Private _charset As String
-            Private _collation As String
+            Private _dataBase As String
+            Private _tableName As String
             Private _connectionString As String
-            Private _engine As String
-            Private _options As String
-            Private _timeout As String
-            Private _pooling As String
+            Private _appKey As String
+            Private _appSecret As String
+            Private _pid As String
+            Private _isTDJPid As String
 #End Region
             ''' <summary>
             ''' Every field is set before the connection string is built, because the string reads
@@ -233,7 +233,7 @@ Partial Public Module Runing
         End Class
 
         '类目
-        Public NotInheritable Class ListPairSettings
+        Public NotInheritable Class RandomNameSource
             Private _primaryItems As List(Of String)
             Private _secondaryItems As List(Of String)
             Public Sub New()
@@ -280,7 +280,7 @@ Partial Public Module Runing
         '缩图
         Partial Public NotInheritable Class ThumbnailCase
             Private _key As String
-            Private _position As Point
+            Private _size As Point
             Public Sub New(ByVal Caption As String, ByVal Ration As Point)
                 Me.Caption(Caption)
                 Me.Ration(Ration)
@@ -330,24 +330,24 @@ Partial Public Module Runing
         ''' not call Load2 again.
         ''' </summary>
         Public Function Load2() As Boolean
-            Dim files As System.IO.Stream = Nothing
+            Dim stream As System.IO.Stream = Nothing
             Dim path = Application.StartupPath & "\config.bin"
             If IO.File.Exists(path) Then
                 Try
-                    files = System.IO.File.Open(path, IO.FileMode.Open)
+                    stream = System.IO.File.Open(path, IO.FileMode.Open)
                     Dim bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
-                    Dim caty As Categorys = bf.Deserialize(files)
-                    Me.GuangClassify = caty.GuangClassify
-                    Me.MeilishuoClassify = caty.MeilishuoClassify
-                    Me.MogujieClassify = caty.MogujieClassify
-                    Me.AitaobaoClassify = caty.AitaobaoClassify
-                    Me.MyDomainCategory = caty.MyDomainCategory
+                    Dim loaded As Categorys = bf.Deserialize(stream)
+                    Me.GuangClassify = loaded.GuangClassify
+                    Me.MeilishuoClassify = loaded.MeilishuoClassify
+                    Me.MogujieClassify = loaded.MogujieClassify
+                    Me.AitaobaoClassify = loaded.AitaobaoClassify
+                    Me.MyDomainCategory = loaded.MyDomainCategory
                     Return True
                 Catch ex As Exception
                     Return False
                 Finally
                     ' Closes the file on both the success path and the failure path.
-                    If files IsNot Nothing Then files.Close()
+                    If stream IsNot Nothing Then stream.Close()
                 End Try
             End If
             Return False
